@@ -1,0 +1,12 @@
+Imports System.Data.OleDb
+
+Imports HyDrawSystem
+Imports HyDrawDataManger
+Imports HyDrawLibraryManager.AddGeometry
+
+''' <summary>
+''' Declares no members, so instances carry no state or behavior.
+''' </summary>
+Public Class AssignComponentType
+
+End Class

@@ -1,0 +1,413 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FConnections
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
+        Me.CompCheckList = New System.Windows.Forms.CheckedListBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.LblComponentsSearch = New System.Windows.Forms.Label()
+        Me.TxtConnectionTypeSearch = New System.Windows.Forms.TextBox()
+        Me.CombType = New System.Windows.Forms.ComboBox()
+        Me.Panel3 = New System.Windows.Forms.Panel()
+        Me.BtnSelectAllGrid = New System.Windows.Forms.Button()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.Panel4 = New System.Windows.Forms.Panel()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Lblmsg = New System.Windows.Forms.Label()
+        Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+        Me.Pressure = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.NominalSize = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Material = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Status = New System.Windows.Forms.DataGridViewImageColumn()
+        Me.Panel2 = New System.Windows.Forms.Panel()
+        Me.labelCount = New System.Windows.Forms.Label()
+        Me.lblStaus = New System.Windows.Forms.Label()
+        Me.BtnOk = New System.Windows.Forms.Button()
+        Me.BtnAssignCompType = New System.Windows.Forms.Button()
+        Me.PanalAvailableLabel = New System.Windows.Forms.Panel()
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.ToolStripButton1 = New System.Windows.Forms.ToolStripButton()
+        Me.LblAvailable = New System.Windows.Forms.Label()
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer1.Panel1.SuspendLayout()
+        Me.SplitContainer1.Panel2.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+        Me.Panel3.SuspendLayout()
+        Me.Panel1.SuspendLayout()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel2.SuspendLayout()
+        Me.PanalAvailableLabel.SuspendLayout()
+        Me.ToolStrip1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SplitContainer1
+        '
+        Me.SplitContainer1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer1.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer1.Name = "SplitContainer1"
+        '
+        'SplitContainer1.Panel1
+        '
+        Me.SplitContainer1.Panel1.BackColor = System.Drawing.SystemColors.Window
+        Me.SplitContainer1.Panel1.Controls.Add(Me.CompCheckList)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Label2)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.LblComponentsSearch)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.TxtConnectionTypeSearch)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.CombType)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Panel3)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Panel1)
+        '
+        'SplitContainer1.Panel2
+        '
+        Me.SplitContainer1.Panel2.Controls.Add(Me.Lblmsg)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.DataGridView1)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.Panel2)
+        Me.SplitContainer1.Panel2.Controls.Add(Me.PanalAvailableLabel)
+        Me.SplitContainer1.Size = New System.Drawing.Size(903, 530)
+        Me.SplitContainer1.SplitterDistance = 215
+        Me.SplitContainer1.TabIndex = 0
+        '
+        'CompCheckList
+        '
+        Me.CompCheckList.AllowDrop = True
+        Me.CompCheckList.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.CompCheckList.CheckOnClick = True
+        Me.CompCheckList.FormattingEnabled = True
+        Me.CompCheckList.Location = New System.Drawing.Point(6, 130)
+        Me.CompCheckList.Margin = New System.Windows.Forms.Padding(3, 3, 3, 0)
+        Me.CompCheckList.Name = "CompCheckList"
+        Me.CompCheckList.Size = New System.Drawing.Size(204, 349)
+        Me.CompCheckList.TabIndex = 12
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(3, 37)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(31, 13)
+        Me.Label2.TabIndex = 11
+        Me.Label2.Text = "Type"
+        '
+        'LblComponentsSearch
+        '
+        Me.LblComponentsSearch.AutoSize = True
+        Me.LblComponentsSearch.Location = New System.Drawing.Point(3, 81)
+        Me.LblComponentsSearch.Name = "LblComponentsSearch"
+        Me.LblComponentsSearch.Size = New System.Drawing.Size(44, 13)
+        Me.LblComponentsSearch.TabIndex = 10
+        Me.LblComponentsSearch.Text = "Material"
+        '
+        'TxtConnectionTypeSearch
+        '
+        Me.TxtConnectionTypeSearch.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TxtConnectionTypeSearch.Location = New System.Drawing.Point(6, 99)
+        Me.TxtConnectionTypeSearch.Name = "TxtConnectionTypeSearch"
+        Me.TxtConnectionTypeSearch.Size = New System.Drawing.Size(204, 20)
+        Me.TxtConnectionTypeSearch.TabIndex = 9
+        '
+        'CombType
+        '
+        Me.CombType.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CombType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CombType.FormattingEnabled = True
+        Me.CombType.Location = New System.Drawing.Point(6, 55)
+        Me.CombType.Name = "CombType"
+        Me.CombType.Size = New System.Drawing.Size(204, 21)
+        Me.CombType.TabIndex = 8
+        '
+        'Panel3
+        '
+        Me.Panel3.BackColor = System.Drawing.SystemColors.Window
+        Me.Panel3.Controls.Add(Me.BtnSelectAllGrid)
+        Me.Panel3.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel3.Location = New System.Drawing.Point(0, 482)
+        Me.Panel3.Name = "Panel3"
+        Me.Panel3.Size = New System.Drawing.Size(213, 46)
+        Me.Panel3.TabIndex = 7
+        '
+        'BtnSelectAllGrid
+        '
+        Me.BtnSelectAllGrid.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnSelectAllGrid.Location = New System.Drawing.Point(135, 10)
+        Me.BtnSelectAllGrid.Name = "BtnSelectAllGrid"
+        Me.BtnSelectAllGrid.Size = New System.Drawing.Size(75, 25)
+        Me.BtnSelectAllGrid.TabIndex = 1
+        Me.BtnSelectAllGrid.Text = "Select All"
+        Me.BtnSelectAllGrid.UseVisualStyleBackColor = True
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.SystemColors.Control
+        Me.Panel1.Controls.Add(Me.Panel4)
+        Me.Panel1.Controls.Add(Me.Label1)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel1.Location = New System.Drawing.Point(0, 0)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(213, 32)
+        Me.Panel1.TabIndex = 5
+        '
+        'Panel4
+        '
+        Me.Panel4.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.Panel4.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel4.Location = New System.Drawing.Point(0, 31)
+        Me.Panel4.Name = "Panel4"
+        Me.Panel4.Size = New System.Drawing.Size(213, 1)
+        Me.Panel4.TabIndex = 5
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label1.ForeColor = System.Drawing.Color.Blue
+        Me.Label1.Location = New System.Drawing.Point(3, 9)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(55, 13)
+        Me.Label1.TabIndex = 4
+        Me.Label1.Text = "Search by"
+        '
+        'Lblmsg
+        '
+        Me.Lblmsg.AutoSize = True
+        Me.Lblmsg.BackColor = System.Drawing.Color.White
+        Me.Lblmsg.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Lblmsg.ForeColor = System.Drawing.Color.Blue
+        Me.Lblmsg.Location = New System.Drawing.Point(243, 241)
+        Me.Lblmsg.Name = "Lblmsg"
+        Me.Lblmsg.Size = New System.Drawing.Size(162, 16)
+        Me.Lblmsg.TabIndex = 7
+        Me.Lblmsg.Text = "No Connections available"
+        Me.Lblmsg.Visible = False
+        '
+        'DataGridView1
+        '
+        Me.DataGridView1.AllowUserToAddRows = False
+        Me.DataGridView1.AllowUserToDeleteRows = False
+        Me.DataGridView1.AllowUserToOrderColumns = True
+        Me.DataGridView1.AllowUserToResizeColumns = False
+        Me.DataGridView1.AllowUserToResizeRows = False
+        DataGridViewCellStyle1.BackColor = System.Drawing.Color.White
+        Me.DataGridView1.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
+        Me.DataGridView1.BackgroundColor = System.Drawing.SystemColors.Window
+        Me.DataGridView1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.DataGridView1.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None
+        Me.DataGridView1.ColumnHeadersHeight = 30
+        Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Pressure, Me.NominalSize, Me.Material, Me.Status})
+        Me.DataGridView1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DataGridView1.Location = New System.Drawing.Point(0, 30)
+        Me.DataGridView1.Name = "DataGridView1"
+        Me.DataGridView1.ReadOnly = True
+        Me.DataGridView1.RowHeadersVisible = False
+        Me.DataGridView1.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.DataGridView1.Size = New System.Drawing.Size(682, 452)
+        Me.DataGridView1.TabIndex = 6
+        '
+        'Pressure
+        '
+        Me.Pressure.HeaderText = "Pressure"
+        Me.Pressure.Name = "Pressure"
+        Me.Pressure.ReadOnly = True
+        Me.Pressure.ToolTipText = "Pressure present in V415"
+        '
+        'NominalSize
+        '
+        Me.NominalSize.HeaderText = "Nominal Size"
+        Me.NominalSize.Name = "NominalSize"
+        Me.NominalSize.ReadOnly = True
+        Me.NominalSize.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Me.NominalSize.Width = 80
+        '
+        'Material
+        '
+        Me.Material.HeaderText = "Material"
+        Me.Material.Name = "Material"
+        Me.Material.ReadOnly = True
+        Me.Material.Width = 170
+        '
+        'Status
+        '
+        Me.Status.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
+        Me.Status.HeaderText = "Status"
+        Me.Status.Name = "Status"
+        Me.Status.ReadOnly = True
+        Me.Status.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.Status.Width = 50
+        '
+        'Panel2
+        '
+        Me.Panel2.BackColor = System.Drawing.SystemColors.Window
+        Me.Panel2.Controls.Add(Me.labelCount)
+        Me.Panel2.Controls.Add(Me.lblStaus)
+        Me.Panel2.Controls.Add(Me.BtnOk)
+        Me.Panel2.Controls.Add(Me.BtnAssignCompType)
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel2.Location = New System.Drawing.Point(0, 482)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(682, 46)
+        Me.Panel2.TabIndex = 5
+        '
+        'labelCount
+        '
+        Me.labelCount.AutoSize = True
+        Me.labelCount.Location = New System.Drawing.Point(132, 16)
+        Me.labelCount.Name = "labelCount"
+        Me.labelCount.Size = New System.Drawing.Size(37, 13)
+        Me.labelCount.TabIndex = 11
+        Me.labelCount.Text = "10000"
+        Me.labelCount.Visible = False
+        '
+        'lblStaus
+        '
+        Me.lblStaus.AutoSize = True
+        Me.lblStaus.Location = New System.Drawing.Point(3, 16)
+        Me.lblStaus.Name = "lblStaus"
+        Me.lblStaus.Size = New System.Drawing.Size(124, 13)
+        Me.lblStaus.TabIndex = 11
+        Me.lblStaus.Text = "Importing Connections ..."
+        Me.lblStaus.Visible = False
+        '
+        'BtnOk
+        '
+        Me.BtnOk.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnOk.Location = New System.Drawing.Point(606, 10)
+        Me.BtnOk.Name = "BtnOk"
+        Me.BtnOk.Size = New System.Drawing.Size(67, 25)
+        Me.BtnOk.TabIndex = 6
+        Me.BtnOk.Text = "Import"
+        Me.BtnOk.UseVisualStyleBackColor = True
+        '
+        'BtnAssignCompType
+        '
+        Me.BtnAssignCompType.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnAssignCompType.Location = New System.Drawing.Point(450, 10)
+        Me.BtnAssignCompType.Name = "BtnAssignCompType"
+        Me.BtnAssignCompType.Size = New System.Drawing.Size(150, 25)
+        Me.BtnAssignCompType.TabIndex = 5
+        Me.BtnAssignCompType.Text = "Change Connection Type"
+        Me.BtnAssignCompType.UseVisualStyleBackColor = True
+        '
+        'PanalAvailableLabel
+        '
+        Me.PanalAvailableLabel.BackColor = System.Drawing.SystemColors.Control
+        Me.PanalAvailableLabel.Controls.Add(Me.ToolStrip1)
+        Me.PanalAvailableLabel.Controls.Add(Me.LblAvailable)
+        Me.PanalAvailableLabel.Dock = System.Windows.Forms.DockStyle.Top
+        Me.PanalAvailableLabel.Location = New System.Drawing.Point(0, 0)
+        Me.PanalAvailableLabel.Name = "PanalAvailableLabel"
+        Me.PanalAvailableLabel.Size = New System.Drawing.Size(682, 30)
+        Me.PanalAvailableLabel.TabIndex = 2
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ToolStrip1.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.ToolStrip1.Dock = System.Windows.Forms.DockStyle.None
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButton1})
+        Me.ToolStrip1.Location = New System.Drawing.Point(611, 2)
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.Size = New System.Drawing.Size(71, 25)
+        Me.ToolStrip1.TabIndex = 1
+        Me.ToolStrip1.Text = "ToolStrip1"
+        '
+        'ToolStripButton1
+        '
+        Me.ToolStripButton1.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.ToolStripButton1.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.ToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ToolStripButton1.Name = "ToolStripButton1"
+        Me.ToolStripButton1.Size = New System.Drawing.Size(59, 22)
+        Me.ToolStripButton1.Text = "Select All"
+        Me.ToolStripButton1.TextImageRelation = System.Windows.Forms.TextImageRelation.TextAboveImage
+        '
+        'LblAvailable
+        '
+        Me.LblAvailable.AutoSize = True
+        Me.LblAvailable.ForeColor = System.Drawing.Color.Blue
+        Me.LblAvailable.Location = New System.Drawing.Point(2, 9)
+        Me.LblAvailable.Name = "LblAvailable"
+        Me.LblAvailable.Size = New System.Drawing.Size(112, 13)
+        Me.LblAvailable.TabIndex = 0
+        Me.LblAvailable.Text = "Available Connections"
+        '
+        'FConnections
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(903, 530)
+        Me.Controls.Add(Me.SplitContainer1)
+        Me.Name = "FConnections"
+        Me.Text = "FConnections"
+        Me.SplitContainer1.Panel1.ResumeLayout(False)
+        Me.SplitContainer1.Panel1.PerformLayout()
+        Me.SplitContainer1.Panel2.ResumeLayout(False)
+        Me.SplitContainer1.Panel2.PerformLayout()
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer1.ResumeLayout(False)
+        Me.Panel3.ResumeLayout(False)
+        Me.Panel1.ResumeLayout(False)
+        Me.Panel1.PerformLayout()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel2.ResumeLayout(False)
+        Me.Panel2.PerformLayout()
+        Me.PanalAvailableLabel.ResumeLayout(False)
+        Me.PanalAvailableLabel.PerformLayout()
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents PanalAvailableLabel As System.Windows.Forms.Panel
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents LblAvailable As System.Windows.Forms.Label
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents BtnSelectAllGrid As System.Windows.Forms.Button
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents labelCount As System.Windows.Forms.Label
+    Friend WithEvents lblStaus As System.Windows.Forms.Label
+    Friend WithEvents BtnOk As System.Windows.Forms.Button
+    Friend WithEvents BtnAssignCompType As System.Windows.Forms.Button
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents CombType As System.Windows.Forms.ComboBox
+    Friend WithEvents TxtConnectionTypeSearch As System.Windows.Forms.TextBox
+    Friend WithEvents LblComponentsSearch As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents CompCheckList As System.Windows.Forms.CheckedListBox
+    Friend WithEvents Lblmsg As System.Windows.Forms.Label
+    Friend WithEvents Pressure As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents NominalSize As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Material As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Status As System.Windows.Forms.DataGridViewImageColumn
+End Class
