@@ -66,10 +66,11 @@ Namespace Global.System.Data.OleDb
             builder.DataSource = path
             builder.FailIfMissing = True
             builder.DefaultTimeout = 30
+            builder("Journal Mode") = "WAL"
             Dim connection As New SqliteConnection(builder.ToString())
             Try
                 connection.Open()
-                Using pragma As New SqliteCommand("PRAGMA busy_timeout=30000; PRAGMA journal_mode=WAL", connection)
+                Using pragma As New SqliteCommand("PRAGMA busy_timeout=30000", connection)
                     pragma.ExecuteNonQuery()
                 End Using
             Catch ex As SqliteException

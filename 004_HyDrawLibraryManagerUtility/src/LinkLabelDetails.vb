@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The details of an installed symbol: who changed it last (and how the caller names that), its
-''' dates, component type and path. Shown from the symbol lists and from Compare.
+''' dates, component type and path. Shown from the symbol lists and Compare of parts 002 and 003.
 ''' </summary>
 Public Class LinkLabelDetails
     Private DM, DC As Date
