@@ -63,7 +63,6 @@ Partial Public Class UpdateLibrary
     ''' </summary>
     Private LastUpdateDateStored As Date
     Private oLibList As CLibraryList
-    Private symbolLibPath As String
     Private tmpTableForTreeVw As DataTable
 
     Private DrawingNamesColl As Collection
@@ -129,6 +128,7 @@ Partial Public Class UpdateLibrary
     Private DiskID As String
     Private isFormClosed As Boolean
     Private IsVisioFile As Boolean
+    Private IsNewSymbol As Boolean
 
     Private Shared resManager As ResManager
     Private ServerDataTable As DataTable
@@ -158,5 +158,75 @@ Partial Public Class UpdateLibrary
         End If
         ' The base call runs on both paths, so the form's own resources are always released.
         MyBase.Dispose(disposing)
+    End Sub
+
+    ''' <summary>
+    ''' RootFolder is the source library and LibrariesPath its Symbol Library folder. The shared
+    ''' resource manager must already be set through SetResourceManager.
+    ''' </summary>
+    Public Sub New(ByVal RootFolder As String, ByVal LibrariesPath As String)
+        InitializeComponent()
+        strRootFolder = RootFolder
+        strlibarriespath = LibrariesPath
+        resManager.UpdateFromResourceFile(Me.Controls, Me.Text)
+    End Sub
+
+    Public Shared Sub SetResourceManager(ByVal oResourceManager As ResManager)
+        resManager = oResourceManager
+    End Sub
+
+    ''' <summary>
+    ''' Lists the source library's symbol libraries; choosing the first one shows its state.
+    ''' </summary>
+    Private Sub UpdateLibrary_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        oLibList = New CLibraryList(strRootFolder)
+        ComLibrary.Items.Clear()
+        For i As Short = 1 To oLibList.getCount()
+            ComLibrary.Items.Add(oLibList.GetLibraryName(i))
+        Next
+        If ComLibrary.Items.Count > 0 Then ComLibrary.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' Takes the chosen library's name, its database and the installed Symbol Library folder,
+    ''' which PublicModule and Compare read, and shows when the installed copy was last updated.
+    ''' </summary>
+    Private Sub ComLibrary_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComLibrary.SelectedIndexChanged
+        ComLibraryName = ComLibrary.Text
+        For i As Short = 1 To oLibList.getCount()
+            If UCase(oLibList.GetLibraryName(i)) = UCase(ComLibraryName) Then
+                LibraryName = oLibList.GetLibraryName(i)
+                DataBaseName = oLibList.GetDataBaseName(i)
+                symbolLibPath = oUtility.SymbolLibraryPath
+                ShowlastUpdateStatus(symbolLibPath & oLibList.GetDataBasePath(i))
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A library that the installed one does not hold yet has never been updated.
+    ''' </summary>
+    Private Sub ShowlastUpdateStatus(ByVal DatabaseFile As String)
+        Dim dtmLastUpdate As Date = Date.MinValue
+        If System.IO.File.Exists(DatabaseFile) Then dtmLastUpdate = New LibrariesData(DatabaseFile, String.Empty, Nothing).GetLastUpdateDate(IsVisioFile)
+        If dtmLastUpdate.Year = 1 Then
+            lblLasteUpdated.Text = resManager.GetString("UpdatingForTheFirstTime")
+        Else
+            lblLasteUpdated.Text = resManager.GetString("MyLastUpdate") & " " & dtmLastUpdate
+        End If
+        lblLasteUpdated.Visible = True
+    End Sub
+
+    Private Sub PopulateImages(ByVal oNode As TreeNode, ByVal IsNew As Boolean)
+        Throw New NotImplementedException("The Symbols tab's tree is not written yet.")
+    End Sub
+
+    Private Sub ExcludeModifiedSymbols()
+        Throw New NotImplementedException("The Symbols tab's tree is not written yet.")
+    End Sub
+
+    Private Sub CheckForUserModifiedSymbol()
+        Throw New NotImplementedException("The Symbols tab's tree is not written yet.")
     End Sub
 End Class

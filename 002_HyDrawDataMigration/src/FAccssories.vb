@@ -1,0 +1,3 @@
+Public Class FAccssories
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FCADFiles
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FExternalPorts
+    Inherits Form
+End Class
