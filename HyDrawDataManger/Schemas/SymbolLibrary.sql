@@ -3,4 +3,4 @@
 -- The template that a new library copies (Templates\SymbolLibraryTemplate.mdb) is made from it.
 CREATE TABLE GN_MENUDATA (NodeID INTEGER PRIMARY KEY AUTOINCREMENT, NodeName TEXT COLLATE NOCASE, ParentID INTEGER, IsStackable BOOLEAN DEFAULT 0, SortOrder INTEGER, FolderID TEXT COLLATE NOCASE);
 CREATE TABLE GN_PAGEDATA (DrawingName TEXT COLLATE NOCASE, NodeID INTEGER, Path TEXT COLLATE NOCASE, IsStackable BOOLEAN DEFAULT 0, ComponentTypeID INTEGER, ApplicationID INTEGER, DateCreated DATETIME, DateModified DATETIME, DisplayOrder INTEGER, ModifiedBy TEXT COLLATE NOCASE, VESTModified DATETIME);
-CREATE TABLE Last_Update_Info (Item_Name CHAR(25), Update_Date DATE);
+CREATE TABLE Last_Update_Info (Item_Name CHAR(25) COLLATE NOCASE, Update_Date DATE);

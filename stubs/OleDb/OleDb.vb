@@ -31,12 +31,8 @@ Namespace Global.System.Data.OleDb
         Implements IDisposable
 
         Private mSqlite As SqliteConnection
-        Friend ReadOnly OpenReaders As New List(Of OleDbDataReader)
 
-        Public Property ConnectionString As String = ""
-
-        Public Sub New()
-        End Sub
+        Public Property ConnectionString As String
 
         Public Sub New(ByVal connectionString As String)
             Me.ConnectionString = connectionString
@@ -56,7 +52,8 @@ Namespace Global.System.Data.OleDb
         End Property
 
         ' Opens the SQLite file named by Data Source. A missing file fails as in Access; no empty database
-        ' is made. WAL and a busy timeout let several connections on one file read and write at once.
+        ' is made. With readers that hold no lock (below), a busy timeout lets several connections on one
+        ' file read and write at once.
         Public Sub Open()
             If mSqlite IsNot Nothing Then Throw New InvalidOperationException("The connection was not closed.")
             Dim source As String = DataSource(ConnectionString)
@@ -66,7 +63,6 @@ Namespace Global.System.Data.OleDb
             builder.DataSource = path
             builder.FailIfMissing = True
             builder.DefaultTimeout = 30
-            builder("Journal Mode") = "WAL"
             Dim connection As New SqliteConnection(builder.ToString())
             Try
                 connection.Open()
@@ -80,11 +76,7 @@ Namespace Global.System.Data.OleDb
             mSqlite = connection
         End Sub
 
-        ' Closes the readers still open on it, as closing an OleDb connection does.
         Public Sub Close()
-            For Each reader As OleDbDataReader In OpenReaders.ToArray()
-                reader.Close()
-            Next
             If mSqlite IsNot Nothing Then mSqlite.Dispose()
             mSqlite = Nothing
         End Sub
@@ -92,10 +84,6 @@ Namespace Global.System.Data.OleDb
         Public Sub Dispose() Implements IDisposable.Dispose
             Close()
         End Sub
-
-        Public Function BeginTransaction() As OleDbTransaction
-            Return New OleDbTransaction(Me, Sqlite.BeginTransaction())
-        End Function
 
         Private Shared Function DataSource(ByVal connectionString As String) As String
             For Each pair As String In If(connectionString, "").Split(";"c)
@@ -109,7 +97,7 @@ Namespace Global.System.Data.OleDb
 
         ' Native SQLite does not see MONO_IOMAP: \ becomes /, a drive letter is dropped, and a segment
         ' missing in that case takes the existing entry whose name matches case-insensitively.
-        Friend Shared Function MapPath(ByVal source As String) As String
+        Private Shared Function MapPath(ByVal source As String) As String
             Dim p As String = source.Replace("\"c, "/"c)
             If p.Length >= 2 AndAlso p(1) = ":"c Then p = p.Substring(2)
             Dim current As String = If(p.StartsWith("/"), "/", Directory.GetCurrentDirectory())
@@ -133,36 +121,9 @@ Namespace Global.System.Data.OleDb
         End Function
     End Class
 
-    Friend Class OleDbTransaction
-        Implements IDisposable
-
-        Friend ReadOnly Sqlite As SqliteTransaction
-        Public ReadOnly Property Connection As OleDbConnection
-
-        Friend Sub New(ByVal connection As OleDbConnection, ByVal transaction As SqliteTransaction)
-            Me.Connection = connection
-            Sqlite = transaction
-        End Sub
-
-        Public Sub Commit()
-            Sqlite.Commit()
-        End Sub
-
-        Public Sub Rollback()
-            Sqlite.Rollback()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Sqlite.Dispose()
-        End Sub
-    End Class
-
     Friend Class OleDbParameter
         Public Property ParameterName As String
         Public Property Value As Object
-
-        Public Sub New()
-        End Sub
 
         Public Sub New(ByVal name As String, ByVal value As Object)
             ParameterName = name
@@ -174,13 +135,10 @@ Namespace Global.System.Data.OleDb
     Friend Class OleDbParameterCollection
         Private ReadOnly mItems As New List(Of OleDbParameter)
 
-        Public Function Add(ByVal parameter As OleDbParameter) As OleDbParameter
+        Public Function AddWithValue(ByVal name As String, ByVal value As Object) As OleDbParameter
+            Dim parameter As New OleDbParameter(name, value)
             mItems.Add(parameter)
             Return parameter
-        End Function
-
-        Public Function AddWithValue(ByVal name As String, ByVal value As Object) As OleDbParameter
-            Return Add(New OleDbParameter(name, value))
         End Function
 
         Public Sub Clear()
@@ -201,20 +159,16 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Friend Class OleDbCommand
-        Implements IDisposable
-
         Public Property CommandText As String = ""
         Public Property Connection As OleDbConnection
-        Public Property Transaction As OleDbTransaction
         Public ReadOnly Property Parameters As New OleDbParameterCollection
 
         Public Sub New()
         End Sub
 
-        Public Sub New(ByVal sql As String, Optional ByVal connection As OleDbConnection = Nothing, Optional ByVal transaction As OleDbTransaction = Nothing)
+        Public Sub New(ByVal sql As String, ByVal connection As OleDbConnection)
             CommandText = sql
             Me.Connection = connection
-            Me.Transaction = transaction
         End Sub
 
         Public Function ExecuteNonQuery() As Integer
@@ -229,24 +183,22 @@ Namespace Global.System.Data.OleDb
 
         ' Nothing when there is no row, DBNull for a NULL.
         Public Function ExecuteScalar() As Object
-            Using reader As OleDbDataReader = ExecuteReader()
-                If reader.FieldCount > 0 AndAlso reader.Read() Then Return reader.GetValue(0)
-                Return Nothing
-            End Using
+            Dim reader As OleDbDataReader = ExecuteReader()
+            If reader.Read() Then Return reader.GetValue(0)
+            Return Nothing
         End Function
 
         Public Function ExecuteReader() As OleDbDataReader
-            Dim command As SqliteCommand = Prepare()
-            Try
-                Return New OleDbDataReader(Connection, command, command.ExecuteReader())
-            Catch ex As SqliteException
-                command.Dispose()
-                Throw New OleDbException(ex.Message, ex)
-            End Try
+            Using command As SqliteCommand = Prepare()
+                Try
+                    Using reader As SqliteDataReader = command.ExecuteReader()
+                        Return New OleDbDataReader(reader)
+                    End Using
+                Catch ex As SqliteException
+                    Throw New OleDbException(ex.Message, ex)
+                End Try
+            End Using
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
 
         Private Function Prepare() As SqliteCommand
             If Connection Is Nothing OrElse Connection.State <> ConnectionState.Open Then
@@ -254,7 +206,6 @@ Namespace Global.System.Data.OleDb
             End If
             Dim marks As Integer
             Dim command As New SqliteCommand(Translate(CommandText, marks), Connection.Sqlite)
-            If Transaction IsNot Nothing Then command.Transaction = Transaction.Sqlite
             If Parameters.Count < marks Then
                 command.Dispose()
                 Throw New OleDbException("No value given for one or more required parameters.")
@@ -268,9 +219,8 @@ Namespace Global.System.Data.OleDb
         Private Const DateFormat As String = "yyyy-MM-dd HH:mm:ss"
 
         ' Jet SQL to SQLite, outside quoted text: ? to @p1, @p2...; #date# to 'yyyy-MM-dd HH:mm:ss';
-        ' True/False to 1/0; a number run into a word (1and) gets a space; in CREATE TABLE, text columns
-        ' compare without case as Jet does.
-        Friend Shared Function Translate(ByVal sql As String, ByRef marks As Integer) As String
+        ' True/False to 1/0; in CREATE TABLE, text columns compare without case as Jet does.
+        Private Shared Function Translate(ByVal sql As String, ByRef marks As Integer) As String
             Dim sb As New StringBuilder()
             Dim i As Integer = 0
             marks = 0
@@ -309,7 +259,6 @@ Namespace Global.System.Data.OleDb
                         j += 1
                     End While
                     sb.Append(sql, i, j - i)
-                    If j < sql.Length AndAlso Char.IsLetter(sql(j)) Then sb.Append(" "c)
                 Else
                     sb.Append(c)
                 End If
@@ -333,60 +282,47 @@ Namespace Global.System.Data.OleDb
         End Function
     End Class
 
+    ' Reads every row when the command runs, so that no SQLite read stays open to block a write made
+    ' meanwhile on this or another connection (Jet readers left open do not block writers).
     Friend Class OleDbDataReader
-        Implements IDisposable
+        Private ReadOnly mNames As String()
+        Friend ReadOnly Types As Type()
+        Private ReadOnly mRows As New List(Of Object())
+        Private mRow As Integer = -1
 
-        Private ReadOnly mConnection As OleDbConnection
-        Private ReadOnly mCommand As SqliteCommand
-        Private mReader As SqliteDataReader
-
-        Friend Sub New(ByVal connection As OleDbConnection, ByVal command As SqliteCommand, ByVal reader As SqliteDataReader)
-            mConnection = connection
-            mCommand = command
-            mReader = reader
-            connection.OpenReaders.Add(Me)
+        Friend Sub New(ByVal reader As SqliteDataReader)
+            ReDim mNames(reader.FieldCount - 1)
+            ReDim Types(reader.FieldCount - 1)
+            For i As Integer = 0 To mNames.Length - 1
+                mNames(i) = reader.GetName(i)
+                Types(i) = AccessType(reader.GetDataTypeName(i))
+            Next
+            While reader.Read()
+                Dim values(mNames.Length - 1) As Object
+                For i As Integer = 0 To mNames.Length - 1
+                    values(i) = AccessValue(reader.GetValue(i), Types(i))
+                Next
+                mRows.Add(values)
+            End While
         End Sub
 
         Public Function Read() As Boolean
-            Try
-                Return mReader.Read()
-            Catch ex As SqliteException
-                Throw New OleDbException(ex.Message, ex)
-            End Try
+            mRow += 1
+            Return mRow < mRows.Count
         End Function
 
         Public ReadOnly Property FieldCount As Integer
             Get
-                Return mReader.FieldCount
-            End Get
-        End Property
-
-        Public ReadOnly Property HasRows As Boolean
-            Get
-                Return mReader.HasRows
-            End Get
-        End Property
-
-        Public ReadOnly Property IsClosed As Boolean
-            Get
-                Return mReader Is Nothing
+                Return mNames.Length
             End Get
         End Property
 
         Public Function GetName(ByVal i As Integer) As String
-            Return mReader.GetName(i)
-        End Function
-
-        Public Function GetOrdinal(ByVal name As String) As Integer
-            Return mReader.GetOrdinal(name)
-        End Function
-
-        Public Function IsDBNull(ByVal i As Integer) As Boolean
-            Return mReader.IsDBNull(i)
+            Return mNames(i)
         End Function
 
         Public Function GetValue(ByVal i As Integer) As Object
-            Return AccessValue(mReader.GetValue(i), DeclaredType(i))
+            Return mRows(mRow)(i)
         End Function
 
         Default Public ReadOnly Property Item(ByVal i As Integer) As Object
@@ -395,27 +331,9 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(ByVal name As String) As Object
-            Get
-                Return GetValue(GetOrdinal(name))
-            End Get
-        End Property
-
-        Public Sub Close()
-            If mReader Is Nothing Then Return
-            mReader.Dispose()
-            mCommand.Dispose()
-            mReader = Nothing
-            mConnection.OpenReaders.Remove(Me)
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
-        End Sub
-
         ' The Access type of a column from its declared SQLite type; Nothing for an expression.
-        Friend Function DeclaredType(ByVal i As Integer) As Type
-            Dim name As String = mReader.GetDataTypeName(i).ToUpperInvariant()
+        Private Shared Function AccessType(ByVal declared As String) As Type
+            Dim name As String = If(declared, "").ToUpperInvariant()
             If name = "" Then Return Nothing
             If name.Contains("BOOL") OrElse name.StartsWith("BIT") OrElse name = "YESNO" OrElse name = "LOGICAL" Then Return GetType(Boolean)
             If name.Contains("DATE") OrElse name.Contains("TIME") Then Return GetType(DateTime)
@@ -427,7 +345,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         ' SQLite's Int64 becomes Int32 as Access gives a Long Integer (COUNT(*) too).
-        Friend Shared Function AccessValue(ByVal value As Object, ByVal target As Type) As Object
+        Private Shared Function AccessValue(ByVal value As Object, ByVal target As Type) As Object
             If value Is Nothing OrElse TypeOf value Is DBNull Then Return DBNull.Value
             If target Is Nothing Then target = If(TypeOf value Is Long, GetType(Integer), value.GetType())
             If target Is GetType(Integer) AndAlso TypeOf value Is Long AndAlso
@@ -464,10 +382,6 @@ Namespace Global.System.Data.OleDb
             Return Run(Function(reader) Load(table, reader))
         End Function
 
-        Public Function Fill(ByVal dataSet As DataSet) As Integer
-            Return Fill(dataSet, "Table")
-        End Function
-
         ' A statement that gives no columns (an UPDATE run through Fill) adds no table.
         Public Function Fill(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
             Return Run(Function(reader) If(reader.FieldCount = 0, 0,
@@ -483,9 +397,7 @@ Namespace Global.System.Data.OleDb
             Dim opened As Boolean = connection IsNot Nothing AndAlso connection.State = ConnectionState.Closed
             If opened Then connection.Open()
             Try
-                Using reader As OleDbDataReader = SelectCommand.ExecuteReader()
-                    Return fillFrom(reader)
-                End Using
+                Return fillFrom(SelectCommand.ExecuteReader())
             Finally
                 If opened Then connection.Close()
             End Try
@@ -505,7 +417,7 @@ Namespace Global.System.Data.OleDb
                     suffix += 1
                 End While
                 If suffix > 0 Then names(i) &= suffix.ToString()
-                types(i) = reader.DeclaredType(i)
+                types(i) = reader.Types(i)
             Next
             Dim rows As New List(Of Object())
             While reader.Read()
