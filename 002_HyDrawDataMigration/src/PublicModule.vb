@@ -117,15 +117,14 @@ Module PublicModule
 
         Dim i As Integer
         For i = 0 To SymbolNameList.Count - 1
-            ' The check is by ModelCodeID only, not by symbol name. Once the inserted model has
-            ' any link row, the remaining symbols are skipped, so a model with no links gets just
-            ' the first source symbol.
-            sql_Component = "Select SymbolName from SymbolComponentLink where ModelCodeID=?"
+            ' Each symbol is checked on its own, so a model gets every source symbol it lacks.
+            sql_Component = "Select SymbolName from SymbolComponentLink where ModelCodeID=? and SymbolName=?"
             CheckAvailability = New DataTable
             Using oradapter As OleDbDataAdapter = New OleDbDataAdapter(sql_Component, oConn)
                 ' InsertedModelCode must hold a whole number; CInt throws InvalidCastException on
                 ' any other text.
                 oradapter.SelectCommand.Parameters.AddWithValue("?", CInt(InsertedModelCode))
+                oradapter.SelectCommand.Parameters.AddWithValue("?", SymbolNameList(i))
                 oradapter.Fill(CheckAvailability)
             End Using
             If CheckAvailability.Rows.Count = 0 Then
@@ -259,9 +258,9 @@ Module PublicModule
                                 Continue For
 
                             End If
-                            ' Properties are attached to the ModelCodeID read back into
-                            ' finaldataCheck.
-                            AccmvarComponentData.UpdatePropertyValueImport(ModelProperty.Item(X).InternalName, finaldataCheck.Rows(0).Item(0), ModelProperty.Item(X).Value)
+                            ' Properties are attached to the accessory's destination row: the
+                            ' one read back into finaldataCheck, or the first one that existed.
+                            AccmvarComponentData.UpdatePropertyValueImport(ModelProperty.Item(X).InternalName, If(finaldataCheck.Rows.Count > 0, finaldataCheck, dataCheck).Rows(0).Item(0), ModelProperty.Item(X).Value)
                         Next
                     End If
                 End If
@@ -659,8 +658,9 @@ Module PublicModule
                 modelcodeID = dr.Item(0)
             End While
             ' Dictionary.Add throws ArgumentException on a repeated key. Two source rows that
-            ' resolve to the same destination ModelCodeID therefore fail here.
-            DesModelCodeIDList.Add(modelcodeID, modelData.Rows(index).Item(1))
+            ' resolve to the same destination ModelCodeID therefore fail here. A model that the
+            ' destination lacks is left out, so no symbol is linked to it.
+            If modelcodeID IsNot Nothing Then DesModelCodeIDList.Add(modelcodeID, modelData.Rows(index).Item(1))
             mvarComponentData = Nothing
             oConnNew.Close()
         Next
@@ -761,12 +761,14 @@ Module PublicModule
         Return FillUsingAdapterAndReturnDataTable(oCmd, "ComponentType")
     End Function
     ''' <summary>
-    ''' Appends to a fixed log file and ignores any write error, such as a missing C:\VEST folder.
+    ''' Appends to a fixed log file, making its folder where it is missing, and ignores any write
+    ''' error.
     ''' </summary>
     Public Sub log(ByVal str As String)
         Dim strFile As String
         strFile = "C:\VEST\ImportLibrary.log"
         Try
+            System.IO.Directory.CreateDirectory(System.IO.Path.GetDirectoryName(strFile.Replace("\"c, System.IO.Path.DirectorySeparatorChar)))
             Using objWriter As New System.IO.StreamWriter(strFile, True)
                 ' The timestamp uses the current culture's format. The extra vbNewLine leaves a
                 ' blank line after each entry.

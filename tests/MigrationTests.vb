@@ -1,0 +1,125 @@
+Imports System.IO
+Imports HyDrawDataMigration
+
+''' <summary>
+''' The Data Migration program (002) on two libraries made from the schemas: a source library and
+''' the installed one that Config.xml names.
+''' </summary>
+Public Class MigrationTests
+    Private ReadOnly Source As String = NewLibrary("Source")
+    Private ReadOnly Installed As String = NewLibrary("Installed")
+    Private ReadOnly SourceComponents As String = Path.Combine(Source, "ComponentData.mdb")
+    Private ReadOnly InstalledComponents As String = Path.Combine(Installed, "ComponentData.mdb")
+
+    Public Sub New()
+        Dim u = NewUtility() : u.DataPath = Installed : u.SymbolLibraryPath = Path.Combine(Path.GetDirectoryName(Installed), "Symbol Library")
+        PublicModule_New.oUtility = u
+        PublicModule.mvarComponentData = New HyDrawDataManger.ComponentData("", Nothing)
+        PublicModule.SourceDataPath = Source
+        PublicModule.DestinationDataPath = Installed
+        For Each DataPath As String In {Source, Installed}
+            Run(Path.Combine(DataPath, "HyDrawData.mdb"), "INSERT INTO LibraryDetails (LibraryName, DatabaseName, SymbolLibraryPath) VALUES ('Hydraulic Symbols', 'HydraulicGenericData.mdb', 'Hydraulic Symbols')")
+        Next
+        Run(SourceComponents,
+            "INSERT INTO ComponentTypes VALUES (7, 'Valve', 'V', 1, 1, 0), (8, 'Fitting', 'F', 0, 1, 0)",
+            "INSERT INTO Manufacturer VALUES (4, 'Acme')",
+            "INSERT INTO Components VALUES (1, 'V-100', 'Valve one', 4, 7, 'V100', 1), (2, 'V-200', 'Valve two', 4, 7, 'V200', 1), (3, 'F-1', 'Fitting', 4, 8, 'F', 1)",
+            "INSERT INTO ComponentProperties VALUES (1, 2, 'PN-100'), (2, 2, 'PN-200'), (3, 2, 'PN-F1')",
+            "INSERT INTO ComponentAccessories VALUES (1, 3, 1)",
+            "INSERT INTO SymbolComponentLink VALUES ('Valve4x2', 1, 1), ('Valve4x3', 1, 1), ('Valve2x2', 2, 1)",
+            "INSERT INTO DocumentMainFolders VALUES (1, 'C:\Docs')",
+            "INSERT INTO DocumentSubFolders VALUES (1, 'Valves', 1)",
+            "INSERT INTO DocumentDescription VALUES (1, 'Data Sheet')",
+            "INSERT INTO Document VALUES (1, 'v100.pdf', 1, 1), (2, 'v200.pdf', 1, 1)")
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the button of the next message box, from a timer that runs while it waits.
+    ''' </summary>
+    Private Shared Sub Answer(ByVal ButtonText As String)
+        Dim oTimer As New Timer With {.Interval = 100}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        For Each oButton As Button In oForm.Controls.OfType(Of Button).Where(Function(b) b.Text.Replace("&", "") = ButtonText).ToArray()
+                                            oTimer.Stop()
+                                            oButton.PerformClick()
+                                            Return
+                                        Next
+                                    Next
+                                End Sub
+        oTimer.Start()
+    End Sub
+
+    Private Function InstalledValue(ByVal Sql As String) As Object
+        Return Query(InstalledComponents, Sql)
+    End Function
+
+    <Fact>
+    Public Sub TheComponentsTabImportsTheSelectedModelsWithTheirPropertiesAndSymbols()
+        Run(InstalledComponents, "INSERT INTO Components (ModelCode, ComponentTypeID, ApplicationID) VALUES ('F-1', 8, 1)")
+        Using oForm As New FModelData
+            oForm.Show()
+            Application.DoEvents()
+            Assert.Equal(2, oForm.DataGridView1.Rows.Count)
+            For Each oRow As DataGridViewRow In oForm.DataGridView1.Rows
+                oRow.Selected = True
+            Next
+            Answer("Yes")
+            oForm.BtnOk.PerformClick()
+
+            Assert.Equal("2", oForm.labelCount.Text)
+            Assert.Equal("Successful Import", oForm.DataGridView1.Rows(1).Cells(5).ToolTipText)
+        End Using
+        Assert.Equal("Valve", InstalledValue("SELECT ComponentType FROM ComponentTypes WHERE ComponentTypeID = 7"))
+        Assert.Equal("PN-100", InstalledValue("SELECT PropertyValue FROM ComponentProperties p, Components c WHERE p.ModelCodeID = c.ModelCodeID AND c.ModelCode = 'V-100'"))
+        Assert.Equal("Acme", InstalledValue("SELECT Manufacturer FROM Manufacturer m, Components c WHERE m.ManufacturerID = c.ManufacturerID AND c.ModelCode = 'V-200'"))
+        Assert.Equal("Valve4x2,Valve4x3", InstalledValue("SELECT group_concat(SymbolName) FROM (SELECT SymbolName FROM SymbolComponentLink l, Components c WHERE l.ModelCodeID = c.ModelCodeID AND c.ModelCode = 'V-100' ORDER BY SymbolName)"))
+        Assert.Equal("PN-F1", InstalledValue("SELECT PropertyValue FROM ComponentProperties p, Components c, ComponentAccessories a WHERE p.ModelCodeID = c.ModelCodeID AND c.ModelCodeID = a.AccessoryModelCodeID AND c.ModelCode = 'F-1'"))
+    End Sub
+
+    <Fact>
+    Public Sub TheDocumentsTabImportsTheSelectedDocuments()
+        Using oForm As New FDocuments
+            oForm.Show()
+            Application.DoEvents()
+            Assert.Equal(2, oForm.DGVCategory.Rows.Count)
+            For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
+                oRow.Selected = True
+            Next
+            Answer("Yes")
+            oForm.BtnOK.PerformClick()
+
+            Assert.Equal("2", oForm.LblCount.Text)
+            Assert.Equal("Successful Import", oForm.DGVCategory.Rows(0).Cells(3).ToolTipText)
+        End Using
+        Assert.Equal("v100.pdf,v200.pdf", InstalledValue("SELECT group_concat(FileName) FROM (SELECT FileName FROM Document d, DocumentDescription e, DocumentSubFolders s, DocumentMainFolders m WHERE d.DescriptionID = e.DescriptionID AND e.Description = 'Data Sheet' AND d.SubFolderID = s.SubFolderID AND s.FolderName = 'Valves' AND s.FolderID = m.FolderID AND m.FolderPath = 'C:\Docs' ORDER BY FileName)"))
+    End Sub
+
+    <Fact>
+    Public Sub StartImportAcceptsOnlyAFolderWithTheLibraryDatabaseAndSymbols()
+        Dim Root As String = Path.GetDirectoryName(Source)
+        Directory.CreateDirectory(Path.Combine(Root, "Symbol Library"))
+        Using oForm As New StartImport
+            oForm.TxtBoxSourceLibraryPath.Text = Root
+            Assert.True(oForm.ValidatePath())
+            File.Delete(Path.Combine(Source, "HyDrawData.mdb"))
+            Answer("OK")
+            Assert.False(oForm.ValidatePath())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASymbolIsLinkedOnlyToTheModelsTheInstalledLibraryHolds()
+        Run(InstalledComponents, "INSERT INTO Components (ModelCodeID, ModelCode, ComponentTypeID, ApplicationID) VALUES (5, 'V-100', 7, 1)")
+        Dim Names As New Collection From {"Valve4x2", "Valve2x2"}
+        PublicModule.ImportmodelDataLinkedtoSymbols(Names, "Hydraulic Symbols")
+        Assert.Equal("Valve4x2|5", InstalledValue("SELECT group_concat(SymbolName || '|' || ModelCodeID) FROM SymbolComponentLink"))
+    End Sub
+
+    <Fact>
+    Public Sub ImportErrorsAreLoggedUnderTheWindowsPath()
+        Dim Text As String = "Import failed " & Guid.NewGuid().ToString()
+        PublicModule.log(Text)
+        Assert.Contains(Text, File.ReadAllText("C:\VEST\ImportLibrary.log"))
+    End Sub
+End Class
