@@ -96,6 +96,19 @@ Public Class MigrationTests
     End Sub
 
     <Fact>
+    Public Sub TheSymbolsTabListsTheSourceLibrariesAndWhenTheInstalledOneWasUpdated()
+        MakeDatabase(Path.Combine(PublicModule_New.oUtility.SymbolLibraryPath, "Hydraulic Symbols", "MenuData", "HydraulicGenericData.mdb"), "SymbolLibrary",
+                     "INSERT INTO Last_Update_Info VALUES ('Server_Time_DWG', '2024-05-01 10:00:00')")
+        UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
+        Using oForm As New UpdateLibrary(Path.GetDirectoryName(Source), Path.Combine(Path.GetDirectoryName(Source), "Symbol Library"))
+            oForm.Show()
+            Assert.Equal({"Hydraulic Symbols"}, oForm.ComLibrary.Items.Cast(Of String))
+            Assert.Equal("My last update: " & CStr(New Date(2024, 5, 1, 10, 0, 0)), oForm.lblLasteUpdated.Text)
+            Assert.Equal("HydraulicGenericData.mdb", PublicModule.DataBaseName)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StartImportAcceptsOnlyAFolderWithTheLibraryDatabaseAndSymbols()
         Dim Root As String = Path.GetDirectoryName(Source)
         Directory.CreateDirectory(Path.Combine(Root, "Symbol Library"))

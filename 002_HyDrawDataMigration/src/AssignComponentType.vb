@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 
 Imports HyDrawSystem
 Imports HyDrawDataManger
-Imports HyDrawLibraryManager.AddGeometry
+Imports HyDrawLibraryManager_AddGeometry
 
 ''' <summary>
 ''' Declares no members, so instances carry no state or behavior.
