@@ -1,10 +1,13 @@
 Imports HyDrawLibraryManager_Utility
+Imports VestLocalization
+Imports VelraLor
 
 ''' <summary>
 ''' The host's part for each library of this project, as the Library Manager program would do it.
-''' The first argument names the part: Utility.
+''' The first argument names the part: Utility, ImportfromExcel.
 ''' </summary>
 Module Program
+    <STAThread>
     Function Main(ByVal args As String()) As Integer
         Select Case If(args.Length > 0, args(0), String.Empty)
             Case "Utility"
@@ -14,8 +17,18 @@ Module Program
                 Console.WriteLine("SymbolLibraryPath: " & oUtility.SymbolLibraryPath)
                 Dim currentID As String = If(args.Length > 1, args(1), String.Empty)
                 Console.WriteLine("Next item ID after '" & currentID & "': " & CUtility.GetNewItemID(currentID))
+            Case "ImportfromExcel"
+                ' Launched as from a symbol of the application appID (1 Hydraulic, 2 Pneumatic,
+                ' 3 Electrical) and component type, as the Library Manager does.
+                ImportfromExcel.SetResourceManager(New ResManager)
+                Dim appID As Integer = If(args.Length > 1, CInt(args(1)), 1)
+                Dim componentType As String = If(args.Length > 2, args(2), String.Empty)
+                Dim oImport As New ImportfromExcel(appID, componentType, False, True)
+                Console.WriteLine("Result: " & oImport.ShowDialog().ToString())
+                Dim newIDs As Integer() = oImport.NewModelCodeIDArray()
+                Console.WriteLine("New model IDs: " & If(newIDs Is Nothing, "none", String.Join(", ", newIDs)))
             Case Else
-                Console.WriteLine("Usage: Examples.exe Utility [itemID]")
+                Console.WriteLine("Usage: Examples.exe Utility [itemID] | ImportfromExcel [appID] [componentType]")
                 Return 1
         End Select
         Return 0

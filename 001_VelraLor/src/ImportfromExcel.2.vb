@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 Imports VestLocalization
 Imports VB = Microsoft.VisualBasic
 Imports JalnoVikLibraryManager.My
-Imports JalnoVikDataManger
+Imports HyDrawDataManger
 
 Partial Public Class ImportfromExcel
     Inherits System.Windows.Forms.Form
@@ -52,7 +52,7 @@ Partial Public Class ImportfromExcel
 
         ' Only the unit type is needed here, so the data object is disposed at once rather than
         ' kept for the form's lifetime.
-        Dim moJalnoVikData As New JalnoVikGenData("", Nothing)
+        Dim moJalnoVikData As New HyDrawGenData("", Nothing)
         CurrentUnitInDatabase = moJalnoVikData.GetCurrentDataUnitType()
         moJalnoVikData.Dispose()
         moJalnoVikData = Nothing

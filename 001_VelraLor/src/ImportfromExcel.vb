@@ -91,7 +91,7 @@ Partial Public Class ImportfromExcel
     ''' ProgressChanged and RunWorkerCompleted come back on the UI thread when RunWorkerAsync is
     ''' called from it.
     ''' </summary>
-    Friend WithEvents BackgroundWorker1 As ComponentModel.BackgroundWorker
+    Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
     Friend WithEvents GroupLine1 As HyDrawControls.GroupLine
     Friend WithEvents PanelMapPropertiesTop As Windows.Forms.Panel
     Friend WithEvents PanelAvailableModelDataTop As Windows.Forms.Panel
