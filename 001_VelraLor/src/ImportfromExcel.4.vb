@@ -90,9 +90,9 @@ Partial Public Class ImportfromExcel
     Private Function FindColumnIndexFromExcel(ByVal ExcelColumnName As String) As Integer
         Dim i As Integer
         For i = 0 To oExcelTable.Columns.Count - 1
-            ' Row 0 of the table is matched against the header text, so the table's first row must
-            ' hold the column names. When nothing matches, the function returns 0.
-            If oExcelTable.Rows(0)(i).ToString.ToUpper.Trim = ExcelColumnName.ToUpper.Trim Then
+            ' The column list holds one label a table column, in the same order: the header text
+            ' or the "Column X" label. When nothing matches, the function returns 0.
+            If ChkListBoxSelectColumn.Items(i).ToString.ToUpper.Trim = ExcelColumnName.ToUpper.Trim Then
                 Return i
             End If
         Next
