@@ -18,8 +18,8 @@ Module Program
                 Dim currentID As String = If(args.Length > 1, args(1), String.Empty)
                 Console.WriteLine("Next item ID after '" & currentID & "': " & CUtility.GetNewItemID(currentID))
             Case "ImportfromExcel"
-                ' Launched as from a symbol of the application appID (1 Hydraulic, 2 Pneumatic,
-                ' 3 Electrical) and component type, as the Library Manager does.
+                ' For the application appID (1 Hydraulic, 2 Pneumatic, 3 Electrical) and component type,
+                ' not linked to a symbol: models may be added and updated.
                 ImportfromExcel.SetResourceManager(New ResManager)
                 Dim appID As Integer = If(args.Length > 1, CInt(args(1)), 1)
                 Dim componentType As String = If(args.Length > 2, args(2), String.Empty)

@@ -349,9 +349,8 @@ Partial Public Class ImportfromExcel
             DataGridViewMapProp.Rows(i).Cells(1).Tag = GetEquivalentHyDrawPropIntertnalName(ChkListBoxSelectColumn.CheckedItems(i).ToString.Trim)
         Next
         Dim ComponentTypeIndex As Integer = Array.IndexOf(ColumnsSelectedToImport, propertySetings.ComponentType)
-        ' Only an index above 0 restores the saved component type. A match at index 0 is treated
-        ' the same as no match, and the text box is cleared.
-        If ComponentTypeIndex > 0 Then
+        ' A match restores the saved component type; without one the text box is cleared.
+        If ComponentTypeIndex >= 0 Then
             TxtCompType.Tag = ComponentTypeIndex
             TxtCompType.Text = propertySetings.ComponentType
         Else

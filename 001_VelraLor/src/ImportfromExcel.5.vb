@@ -204,11 +204,11 @@ Partial Public Class ImportfromExcel
                         iExistingPartNumber = 0
                         strRowModelCode = String.Empty
                         strPartNumber = String.Empty
-                        If dgvModelList.Rows(dgvRowIndex).Cells("ModelCode") IsNot Nothing Then
+                        If dgvModelList.Columns.Contains("ModelCode") Then
                             strRowModelCode = dgvModelList.Rows(dgvRowIndex).Cells("ModelCode").Value
                         End If
                         If strRowModelCode = "" Then
-                            If dgvModelList.Rows(dgvRowIndex).Cells("ModelCode") IsNot Nothing Then
+                            If dgvModelList.Columns.Contains("ModelCode") Then
                                 strRowModelCode = dgvModelList.Rows(dgvRowIndex).Cells("ModelCode").Value
                             End If
                         End If
