@@ -89,14 +89,14 @@ Public Class ImportFromExcelTests
     ''' Opens the wizard on the workbook and takes it through the file, columns and mapping pages to
     ''' the model grid, with all columns chosen.
     ''' </summary>
-    Private Function ToModelGrid(ByVal FileName As String, ByVal HasHeaders As Boolean, ByVal AddNew As Boolean, ByVal ByPartNumber As Boolean) As ImportfromExcel
-        Dim oForm As New ImportfromExcel(1, String.Empty, False, True)
+    Private Function ToModelGrid(ByVal FileName As String, ByVal HasHeaders As Boolean, ByVal AddNew As Boolean, ByVal ByPartNumber As Boolean, Optional ByVal SymbolType As String = Nothing) As ImportfromExcel
+        Dim oForm As New ImportfromExcel(1, SymbolType, SymbolType IsNot Nothing, True)
         oForm.Show()
         Find(Of TextBox)(oForm, "TxtFilePath").Text = FileName
         GetType(ImportfromExcel).GetMethod("PopulateSheetsList", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oForm, Nothing)
         Find(Of ComboBox)(oForm, "CmbSheets").SelectedIndex = 0
         Find(Of CheckBox)(oForm, "chkAddNewModels").Checked = AddNew
-        Find(Of CheckBox)(oForm, "chkUpdateExistingModels").Checked = True
+        Find(Of CheckBox)(oForm, "chkUpdateExistingModels").Checked = SymbolType Is Nothing
         Find(Of RadioButton)(oForm, "rbtnPartNumber").Checked = ByPartNumber
         Find(Of Button)(oForm, "BtnPanelFileNext").PerformClick()
         Find(Of CheckBox)(oForm, "ChkMyDataHasHeader").Checked = HasHeaders
@@ -187,6 +187,20 @@ Public Class ImportFromExcelTests
         Mapping = Find(Of DataGridView)(oForm, "DataGridViewMapProp")
         Assert.Equal("Model Code", Mapping.Rows(1).Cells(1).Value)
         Assert.Equal("Type", Find(Of TextBox)(oForm, "TxtCompType").Text)
+        oForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnImportForASymbolKeepsOnlyModelsOfItsComponentType()
+        Dim oForm = ToModelGrid(Workbook({"Type", "Model Code", "Model Family", "Description", "Manufacturer"},
+                                         {"Valve", "PV-101", "PV", "Valve 101", "Acme"},
+                                         {"Pump", "PV-100", "PV", "Pump 100", "Acme"}), True, True, False, "Pump")
+        Find(Of CheckBox)(oForm, "ChkDataContainsCompType").Checked = True
+        Find(Of TextBox)(oForm, "TxtCompType").Tag = 0 : Find(Of TextBox)(oForm, "TxtCompType").Text = "Type"
+        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Dim Grid As DataGridView = Find(Of DataGridView)(oForm, "dgvModelList")
+        Assert.Equal(1, Grid.Rows.Count)
+        Assert.Equal("PV-100", Grid.Rows(0).Cells("ModelCode").Value)
         oForm.Close()
     End Sub
 

@@ -668,7 +668,7 @@ Partial Public Class ImportfromExcel
                 ' are kept only when their type matches SymbolComponentType. An exception leaves
                 ' it False, so no row is filtered by type.
                 If IsLinkToSymbol = True And ChkDataContainsCompType.Checked = True Then
-                    Compname = oExcelTable.Columns.Item(dgvModelList.Columns(resManager.GetString("ComponentType")).Tag).Caption
+                    Compname = oExcelTable.Columns.Item(FindColumnIndexFromExcel(TxtCompType.Text)).Caption
                     filter = "'" + Compname + "'=" + "'" + SymbolComponentType.Trim + "'"
                     foundRows = oExcelTable.Select(filter)
                     If foundRows.Length = 0 Then
