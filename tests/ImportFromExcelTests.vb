@@ -66,17 +66,18 @@ Public Class ImportFromExcelTests
     End Function
 
     ''' <summary>
-    ''' Runs the step, answering each dialog it shows (message boxes Yes/OK, the log OK) and keeping
-    ''' the log's text in Shown.
+    ''' Runs the step, answering each dialog it shows (with Answer, else Yes/OK) and keeping the
+    ''' log's text in Shown.
     ''' </summary>
-    Private Sub Answering(ByVal oForm As Form, ByVal Step_ As Action)
+    Private Sub Answering(ByVal oForm As Form, ByVal Step_ As Action, Optional ByVal Answer As Action(Of Form) = Nothing)
+        Dim Answered As New HashSet(Of Form)
         Using oTimer As New Timer With {.Interval = 50}
             AddHandler oTimer.Tick, Sub()
                                         For Each oOpen As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                            If oOpen IsNot oForm AndAlso oOpen.Modal Then
+                                            If oOpen IsNot oForm AndAlso oOpen.Modal AndAlso Answered.Add(oOpen) Then
                                                 Dim Log As Control() = oOpen.Controls.Find("TxtLog", True)
                                                 Shown.Add(If(Log.Length > 0, Log(0).Text, oOpen.Text))
-                                                oOpen.DialogResult = DialogResult.Yes
+                                                If Answer Is Nothing Then oOpen.DialogResult = DialogResult.Yes Else Answer(oOpen)
                                             End If
                                         Next
                                     End Sub
@@ -176,7 +177,13 @@ Public Class ImportFromExcelTests
                                           {"Pump", "PV-100", "PV", "Pump 100", "Acme"})
         Dim oForm = ToModelGrid(FileName, True, True, False)
         Dim Mapping As DataGridView = Find(Of DataGridView)(oForm, "DataGridViewMapProp")
-        Mapping.Rows(1).Cells(1).Value = "Model Code" : Mapping.Rows(1).Cells(1).Tag = "ModelCode"
+        Mapping.CurrentCell = Mapping.Rows(1).Cells(0)
+        Find(Of Button)(oForm, "BtnAssignPropr").Enabled = True
+        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropr").PerformClick(),
+                  Sub(oProperties)
+                      Find(Of ComboBox)(oProperties, "ComboBox1").SelectedItem = "Model Code"
+                      Find(Of Button)(oProperties, "BtnOK").PerformClick()
+                  End Sub)
         Find(Of CheckBox)(oForm, "ChkDataContainsCompType").Checked = True
         Find(Of TextBox)(oForm, "TxtCompType").Tag = 0 : Find(Of TextBox)(oForm, "TxtCompType").Text = "Type"
         Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())

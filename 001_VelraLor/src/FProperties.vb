@@ -18,8 +18,8 @@ Public Class FProperties
     End Sub
 
     Private Sub FProperties_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        ' Kept: under Mono the OK button closes the form before its Click handler reads the data.
         Me.oComponentData.Dispose()
-        Me.oComponentData = Nothing
     End Sub
 
     Private Sub FProperties_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
