@@ -19,7 +19,7 @@ Public Class ImportFromExcelTests
         File.Delete(Path.Combine(oUtility.LocalSettingsPath, "ImportModelDataProperty.xml"))
         Run(ComponentFile,
             "INSERT INTO Properties (InternalName, DisplayName, DataType) VALUES ('Pressure', 'Pressure', 'Numeric'), ('Sealed', 'Sealed', 'YesNo'), ('Price', 'Price', 'Currency')",
-            "INSERT INTO ComponentTypes (ComponentType, HasSymbol, ApplicationID) VALUES ('Pump', 1, 1)",
+            "INSERT INTO ComponentTypes (ComponentType, HasSymbol, ApplicationID) VALUES ('Pump', 1, 1), ('Valve', 1, 1)",
             "INSERT INTO ComponentTypeProperties (ComponentTypeID, PropertyID) SELECT 1, PropertyID FROM Properties",
             "INSERT INTO Manufacturer (Manufacturer) VALUES ('Acme')",
             "INSERT INTO Components (ModelCode, Description, ManufacturerID, ComponentTypeID, BaseModel, ApplicationID) VALUES ('PV-200', 'Pump 200', 1, 1, 'PV', 1)",
