@@ -665,8 +665,7 @@ Partial Public Class ImportfromExcel
 
             Try
                 ' If the Select below finds no rows, ComponenttypefromExcel becomes True and rows
-                ' are kept only when their type matches SymbolComponentType. An exception leaves
-                ' it False, so no row is filtered by type.
+                ' are kept only when their type matches SymbolComponentType.
                 If IsLinkToSymbol = True And ChkDataContainsCompType.Checked = True Then
                     Compname = oExcelTable.Columns.Item(FindColumnIndexFromExcel(TxtCompType.Text)).Caption
                     filter = "'" + Compname + "'=" + "'" + SymbolComponentType.Trim + "'"

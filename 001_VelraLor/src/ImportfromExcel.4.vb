@@ -90,7 +90,7 @@ Partial Public Class ImportfromExcel
     Private Function FindColumnIndexFromExcel(ByVal ExcelColumnName As String) As Integer
         Dim i As Integer
         For i = 0 To oExcelTable.Columns.Count - 1
-            ' The column list holds one label a table column, in the same order: the header text
+            ' The column list holds one label per table column, in the same order: the header text
             ' or the "Column X" label. When nothing matches, the function returns 0.
             If ChkListBoxSelectColumn.Items(i).ToString.ToUpper.Trim = ExcelColumnName.ToUpper.Trim Then
                 Return i
