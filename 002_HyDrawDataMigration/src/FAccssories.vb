@@ -145,6 +145,7 @@ Public Class FAccssories
         DialogCaption = oresmanager.GetString("HyDrawImportLibrary")
         If MsgBox(oresmanager.GetString("AreYouSureYouWantToImportTheAccessories"), MsgBoxStyle.YesNo, DialogCaption) <> MsgBoxResult.Yes Then Exit Sub
         lblStaus.Visible = True
+        labelCount.Visible = False
         Application.DoEvents()
         Dim TempCount As Integer = 0
         For Each oGridRow As DataGridViewRow In DataGridView1.SelectedRows

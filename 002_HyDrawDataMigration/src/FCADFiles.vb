@@ -96,6 +96,7 @@ Public Class FCADFiles
         DialogCaption = oresmanager.GetString("HyDrawImportLibrary")
         If MsgBox(oresmanager.GetString("AreYouSureYouWantToImportTheCADFiles"), MsgBoxStyle.YesNo, DialogCaption) <> MsgBoxResult.Yes Then Exit Sub
         lblStaus.Visible = True
+        labelCount.Visible = False
         Application.DoEvents()
         Dim Cnt As Integer = 0
         For Each oGridRow As DataGridViewRow In DGVCADFiles.SelectedRows
