@@ -36,7 +36,7 @@ Public Class MigrationTests
     ''' <summary>
     ''' Clicks the button of the next message box, from a timer that runs while it waits.
     ''' </summary>
-    Private Shared Sub Answer(ByVal ButtonText As String)
+    Friend Shared Sub Answer(ByVal ButtonText As String)
         Dim oTimer As New Timer With {.Interval = 100}
         AddHandler oTimer.Tick, Sub()
                                     For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()

@@ -8,7 +8,7 @@ Imports VestLocalization.VestLocalization
 Partial Public Class UpdateLibrary
     Inherits System.Windows.Forms.Form
 
-    Private Sub TVAdd_DrawNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs)
+    Private Sub TVAdd_DrawNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles TVAdd.DrawNode
         Dim r As Rectangle = e.Node.Bounds
         ' The highlight is widened by 5 and shifted 4 px left to cover the icon edge. X is then
         ' moved back so the icons and text keep their place, while the extra width stays.
@@ -94,7 +94,7 @@ Partial Public Class UpdateLibrary
     ''' Same layout as TVAdd_DrawNode, so both trees look alike; the text also falls back to TVAdd's
     ''' font when the node sets none.
     ''' </summary>
-    Private Sub TVModify_DrawNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs)
+    Private Sub TVModify_DrawNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles TVModify.DrawNode
         Dim r As Rectangle = e.Node.Bounds
         If e.Node.IsSelected Then
             r.Width += 5
@@ -167,7 +167,7 @@ Partial Public Class UpdateLibrary
 
     End Sub
 
-    Private Sub TVModify_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs)
+    Private Sub TVModify_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TVModify.NodeMouseClick
         ' A single click selects the node first, so later steps and menu items act on the clicked
         ' node.
         If e.Clicks = 1 Then

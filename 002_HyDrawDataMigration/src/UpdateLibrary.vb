@@ -132,6 +132,11 @@ Partial Public Class UpdateLibrary
 
     Private Shared resManager As ResManager
     Private ServerDataTable As DataTable
+    Private LocalPAGEDATA As DataTable
+    Private NewsymbolDT As New DataTable
+    Private ImageDataCollection As New BindingList(Of ImageData)
+    ''' <summary>The chosen library's MenuData database in the installed library.</summary>
+    Private oLibraryPath As String
     ''' <summary>
     ''' Win32 TVM_SETEXTENDEDSTYLE (0x112C, TV_FIRST + 44). In this message wParam is the mask of
     ''' extended styles to change and lParam their new values, so passing TVS_EX_DOUBLEBUFFER (4) in
@@ -198,7 +203,8 @@ Partial Public Class UpdateLibrary
                 LibraryName = oLibList.GetLibraryName(i)
                 DataBaseName = oLibList.GetDataBaseName(i)
                 symbolLibPath = oUtility.SymbolLibraryPath
-                ShowlastUpdateStatus(symbolLibPath & oLibList.GetDataBasePath(i))
+                oLibraryPath = symbolLibPath & oLibList.GetDataBasePath(i)
+                ShowlastUpdateStatus(oLibraryPath)
                 Exit For
             End If
         Next
@@ -218,15 +224,339 @@ Partial Public Class UpdateLibrary
         lblLasteUpdated.Visible = True
     End Sub
 
+    ''' <summary>
+    ''' Compares the chosen library of the source library with the installed one: the symbols the
+    ''' installed library lacks fill the New tab's tree, those modified at another time the Modified
+    ''' tab's, each under its source menu folders.
+    ''' </summary>
+    Private Sub butCheckUpdates_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles butCheckUpdates.Click
+        DetailsOfSelectedSymbol.Enabled = False
+        CompareSelectedItem.Enabled = False
+        CompareButton.Enabled = False
+        ChkExclude.Enabled = False
+        CntForExclude = 0
+        ExcludeForAnotherNode = 0
+        LstViewImages.Clear()
+        Me.Cursor = Cursors.WaitCursor
+        ServerDataTable = New LibrariesData(strlibarriespath & "\" & LibraryName & "\MenuData\" & DataBaseName, String.Empty, Nothing).GetNumberOfUpdates()
+        tempMenuDataTable = FetchMenuDataTable(LibraryName)
+        If System.IO.File.Exists(oLibraryPath) Then LocalPAGEDATA = New LibrariesData(oLibraryPath, String.Empty, Nothing).GetNumberOfUpdates() Else LocalPAGEDATA = ServerDataTable.Clone()
+        FetchNewAndModifiedSymbols()
+        NumberOfNewAndModifiedSymbols = NewsymbolDT.Rows.Count + ModifiedSymbolDT.Rows.Count
+        ImageDataCollection = FetchImages(LibraryName, NewsymbolDT, ModifiedSymbolDT)
+        For Each oImageData As ImageData In ImageDataCollection
+            AddTagToUserModifiedSymbols(oImageData)
+        Next
+        PanelUpdates.Enabled = True
+        PopulateTreeView(TVModify, False)
+        PopulateTreeView(TVAdd, True)
+        Me.Cursor = Cursors.Default
+        If NumberOfNewAndModifiedSymbols = 0 Then MsgBox(oresmanager.GetString("ThereIsNoUpdateAvailable"), , DialogCaption)
+    End Sub
+
+    ''' <summary>
+    ''' New: the source's symbols that the installed library lacks. Modified: those whose installed
+    ''' copy has another DateModified.
+    ''' </summary>
+    Private Sub FetchNewAndModifiedSymbols()
+        NewsymbolDT = ServerDataTable.Clone()
+        ModifiedSymbolDT = ServerDataTable.Clone()
+        For Each oRow As DataRow In ServerDataTable.Rows
+            Dim LocalRows As DataRow() = LocalPAGEDATA.Select("DrawingName='" & oRow("DrawingName") & "'")
+            If LocalRows.Length = 0 Then
+                NewsymbolDT.ImportRow(oRow)
+            ElseIf Not LocalRows(0)("DateModified").Equals(oRow("DateModified")) Then
+                ModifiedSymbolDT.ImportRow(oRow)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' An installed symbol that someone other than VEST modified last is the user's.
+    ''' </summary>
+    Private Sub AddTagToUserModifiedSymbols(ByVal ImagedataUser As ImageData)
+        For Each oRow As DataRow In LocalPAGEDATA.Select("DrawingName='" & ImagedataUser.DrawingName & "'")
+            ImagedataUser.IsUserModify = Not IsDBNull(oRow("ModifiedBy")) AndAlso UCase(oRow("ModifiedBy")) <> "VEST"
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Shows the source menu folders of the symbols of the tree's kind not yet imported, and
+    ''' "No ... symbols available" over an empty tree.
+    ''' </summary>
+    Private Sub PopulateTreeView(ByVal TreeView1 As TreeView, ByVal IsNewFlag As Boolean)
+        tmpTableForTreeVw = tempMenuDataTable.Clone()
+        For Each oImageData As ImageData In ImageDataCollection
+            If oImageData.IsNewSymbols = IsNewFlag And oImageData.IsUpdated = False Then FillTmpTableTreeVw(oImageData.NodeID)
+        Next
+        TreeView1.Nodes.Clear()
+        PopulateChildNode(TreeView1.Nodes, 0)
+        If IsNewFlag Then PanelNoNewSymbol.Visible = TreeView1.Nodes.Count = 0 Else PanelNoModifySymbol.Visible = TreeView1.Nodes.Count = 0
+        If TabControl1.SelectedIndex = 1 <> IsNewFlag Then BtnWholeLib.Enabled = TreeView1.Nodes.Count > 0
+    End Sub
+
+    ''' <summary>
+    ''' Takes a folder and its parents up to the top, stopping at one already taken.
+    ''' </summary>
+    Private Sub FillTmpTableTreeVw(ByVal nodeID As Integer)
+        Dim TmpRowSearchVar As DataRow() = tempMenuDataTable.Select("NodeID=" & nodeID)
+        If TmpRowSearchVar.Length > 0 AndAlso tmpTableForTreeVw.Select("NodeID=" & nodeID).Length = 0 Then
+            tmpTableForTreeVw.ImportRow(TmpRowSearchVar(0))
+            If TmpRowSearchVar(0)("ParentID") <> 0 Then FillTmpTableTreeVw(TmpRowSearchVar(0)("ParentID"))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Each folder's Tag is its NodeID.
+    ''' </summary>
+    Private Sub PopulateChildNode(ByVal oNodes As TreeNodeCollection, ByVal ParendID As Integer)
+        For Each oRow As DataRow In tmpTableForTreeVw.Select("ParentID=" & ParendID, "SortOrder")
+            Dim oTreeNode As TreeNode = oNodes.Add(oRow("NodeName"))
+            oTreeNode.Tag = oRow("NodeID").ToString
+            PopulateChildNode(oTreeNode.Nodes, oRow("NodeID"))
+        Next
+    End Sub
+
+    Private Sub GetNodeTages(ByVal node As TreeNode, ByRef nodeTags As Collection)
+        nodeTags.Add(node.Tag, CType(node.Tag, String))
+        For Each tmpNode As TreeNode In node.Nodes
+            GetNodeTages(tmpNode, nodeTags)
+        Next
+    End Sub
+
+    Private Sub TVAdd_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TVAdd.NodeMouseClick
+        If e.Clicks = 1 Then e.Node.TreeView.SelectedNode = e.Node
+        If Not e.Location.X <= e.Node.Bounds.X - 6 Then
+            IsNewSymbol = True
+            cnt = 0
+            CntSel = 0
+            UpdateSymbolsToolStripMenuItem.Text = oresmanager.GetString("ImportSymbol")
+            BtnUpSelectedSymbols.Text = oresmanager.GetString("ImportSelectedSymbols")
+            BtnWholeLib.Text = oresmanager.GetString("ImportAllSymbols")
+            BtnUpSelectedSymbols.Enabled = False
+            If e.Node.Tag Is Nothing Then Exit Sub
+            PopulateImages(e.Node, True)
+            butSelectAll.PerformClick()
+            CompareButton.Enabled = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Lists the symbols of the kind given under the folder and its sub-folders not yet imported, as
+    ''' images all drawn in one cell size, the largest image's (at most 256).
+    ''' </summary>
     Private Sub PopulateImages(ByVal oNode As TreeNode, ByVal IsNew As Boolean)
-        Throw New NotImplementedException("The Symbols tab's tree is not written yet.")
+        Dim collNodeTage As New Collection
+        GetNodeTages(oNode, collNodeTage)
+        LstViewImages.Clear()
+        Dim oImages As New List(Of Image)
+        Dim oNames As New List(Of String)
+        Dim imin As Integer = 16
+        Dim imayMax As Integer = 16
+        For Each oImageData As ImageData In ImageDataCollection
+            If collNodeTage.Contains(oImageData.NodeID) And oImageData.IsUpdated = False And oImageData.IsNewSymbols = IsNew Then
+                Dim image As Image = Image.FromStream(New System.IO.MemoryStream(oImageData.Image))
+                imin = Math.Max(imin, Math.Min(image.Width + 10, 256))
+                imayMax = Math.Max(imayMax, Math.Min(image.Height + 50, 256))
+                oImages.Add(image)
+                oNames.Add(oImageData.DrawingName)
+            End If
+        Next
+        Dim ImageList As New ImageList With {.ImageSize = New Size(imin, imayMax)}
+        For i As Integer = 0 To oImages.Count - 1
+            Dim bm As New Bitmap(imin, imayMax)
+            Dim y As Double = Math.Min(1, Math.Min(imin / oImages(i).Width, imayMax / oImages(i).Height))
+            Graphics.FromImage(bm).DrawImage(oImages(i), 0, 0, CInt(oImages(i).Width * y), CInt(oImages(i).Height * y))
+            ImageList.Images.Add(bm)
+            LstViewImages.Items.Add(New ListViewItem("", i) With {.Tag = oNames(i), .Name = oNames(i)})
+        Next
+        butSelectAll.Enabled = LstViewImages.Items.Count > 0
+        LstViewImages.LargeImageList = ImageList
     End Sub
 
+    Private Sub LstViewImages_DrawItem(sender As Object, e As DrawListViewItemEventArgs) Handles LstViewImages.DrawItem
+        e.DrawDefault = True
+    End Sub
+
+    ''' <summary>
+    ''' Takes the symbols the user modified off the list.
+    ''' </summary>
     Private Sub ExcludeModifiedSymbols()
-        Throw New NotImplementedException("The Symbols tab's tree is not written yet.")
+        For Each oImageData As ImageData In ImageDataCollection
+            If oImageData.IsUserModify Then LstViewImages.Items.RemoveByKey(oImageData.DrawingName)
+        Next
     End Sub
 
+    ''' <summary>
+    ''' "Exclude Symbols I Modified" can be changed only where the chosen folder holds such a symbol.
+    ''' </summary>
     Private Sub CheckForUserModifiedSymbol()
-        Throw New NotImplementedException("The Symbols tab's tree is not written yet.")
+        Try
+            Dim collNodeTage As New Collection
+            GetNodeTages(TVModify.SelectedNode, collNodeTage)
+            ChkExclude.Enabled = ImageDataCollection.Any(Function(o) o.IsUserModify And o.IsUpdated = False And collNodeTage.Contains(o.NodeID))
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Unticked, after a warning, the list shows the symbols the user modified too; ticked, it leaves
+    ''' them out.
+    ''' </summary>
+    Private Sub ChkExclude_CheckedChanged(sender As Object, e As EventArgs) Handles ChkExclude.CheckedChanged
+        If ChkExclude.Checked = False Then
+            If MsgBox(oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModifications"), MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton3, DialogCaption) = MsgBoxResult.Yes Then
+                CntForExclude = 1
+                CntSel = 0
+                PopulateImages(TVModify.SelectedNode, False)
+                butSelectAll.PerformClick()
+            Else
+                ChkExclude.Checked = True
+            End If
+        Else
+            CheckForUserModifiedSymbol()
+            ExcludeModifiedSymbols()
+            butSelectAll.Enabled = LstViewImages.Items.Count > 0
+            ExcludeForAnotherNode = 1
+        End If
+    End Sub
+
+    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
+        ChkExclude.Visible = TabControl1.SelectedIndex = 1
+        ChkExclude.Enabled = False
+        CompareButton.Enabled = False
+        BtnUpSelectedSymbols.Enabled = False
+        LstViewImages.Clear()
+        TVAdd.SelectedNode = Nothing
+        TVModify.SelectedNode = Nothing
+        BtnWholeLib.Enabled = If(TabControl1.SelectedIndex = 1, TVModify, TVAdd).Nodes.Count > 0
+    End Sub
+
+    ''' <summary>
+    ''' The first click after a folder is listed selects all its symbols; later clicks deselect all
+    ''' when all are selected and select all otherwise.
+    ''' </summary>
+    Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectAllToolStripMenuItem.Click, butSelectAll.Click
+        Dim SelectAll As Boolean = CntSel = 0 OrElse SelectAllToolStripMenuItem.Text = oresmanager.GetString("SelectAll")
+        CntSel = 1
+        For Each lstItem As ListViewItem In LstViewImages.Items
+            lstItem.Selected = SelectAll
+        Next
+        LstViewImages_ItemSelectionChanged(Nothing, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' The buttons follow the selection: Compare only on the Modified tab, and Select All turns
+    ''' into Deselect All when all are selected.
+    ''' </summary>
+    Private Sub LstViewImages_ItemSelectionChanged(sender As Object, e As ListViewItemSelectionChangedEventArgs) Handles LstViewImages.ItemSelectionChanged
+        Dim Selected As Boolean = LstViewImages.SelectedItems.Count > 0
+        BtnUpSelectedSymbols.Enabled = Selected
+        CompareButton.Enabled = Selected And cnt = 1
+        CompareSelectedItem.Enabled = CompareButton.Enabled
+        DetailsOfSelectedSymbol.Enabled = Selected
+        UpdateSymbolsToolStripMenuItem.Enabled = Selected
+        Dim strKey As String = If(Selected And LstViewImages.SelectedItems.Count = LstViewImages.Items.Count, "DeselectAll", "SelectAll")
+        butSelectAll.Text = oresmanager.GetString(strKey)
+        butSelectAll.ToolTipText = oresmanager.GetString(strKey & "Symbols")
+        SelectAllToolStripMenuItem.Text = butSelectAll.Text
+    End Sub
+
+    Private Sub LstViewImages_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LstViewImages.MouseUp
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso LstViewImages.Items.Count > 0 Then ContextMenuSelect.Show(LstViewImages, New Point(e.X, e.Y))
+    End Sub
+
+    ''' <summary>
+    ''' Imports the selected symbols after a confirmation, a warning where the user modified one.
+    ''' </summary>
+    Private Sub BtnUpSelectedSymbols_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnUpSelectedSymbols.Click
+        Dim DrgNamesColl As List(Of String) = LstViewImages.SelectedItems.Cast(Of ListViewItem).Select(Function(o) o.Name).ToList()
+        Dim confirmationstr As String = oresmanager.GetString(If(TabControl1.SelectedIndex = 1, "AreYouSureYouWantToReplaceAllTheSelectedSymbols", "AreYouSureYouWantToAddAllTheSelectedSymbols"))
+        If ImageDataCollection.Any(Function(o) o.IsUserModify And DrgNamesColl.Contains(o.DrawingName)) Then confirmationstr = oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
+        If MsgBox(confirmationstr, MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo, DialogCaption) = MsgBoxResult.Yes Then ImportSymbols(DrgNamesColl)
+    End Sub
+
+    ''' <summary>
+    ''' Imports every symbol of the current tab not yet imported.
+    ''' </summary>
+    Private Sub BtnWholeLib_Click(sender As Object, e As EventArgs) Handles BtnWholeLib.Click
+        IsNewSymbol = TabControl1.SelectedIndex <> 1
+        ImportSymbols(ImageDataCollection.Where(Function(o) o.IsNewSymbols = IsNewSymbol And o.IsUpdated = False).Select(Function(o) o.DrawingName).ToList())
+    End Sub
+
+    ''' <summary>
+    ''' Imports the symbol right-clicked, asking first where the user modified the installed one.
+    ''' </summary>
+    Private Sub UpdateSymbolsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UpdateSymbolsToolStripMenuItem.Click
+        Dim Drname As String = LstViewImages.FocusedItem.Name
+        If ImageDataCollection.First(Function(o) o.DrawingName = Drname).IsUserModify AndAlso MsgBox(oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols"), MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo, DialogCaption) <> MsgBoxResult.Yes Then Exit Sub
+        ImportSymbols(New List(Of String) From {Drname})
+    End Sub
+
+    ''' <summary>
+    ''' Takes the symbols' dwg files and page rows from the source library, writes them with the
+    ''' images into the installed library, then the model data linked to them, and takes them off
+    ''' the list (and the folders left empty off the tree).
+    ''' </summary>
+    Private Sub ImportSymbols(ByVal DrgNamesColl As List(Of String))
+        Me.Cursor = Cursors.WaitCursor
+        Dim DrName As Object() = DrgNamesColl.ToArray()
+        VisioDataCollection = New BindingList(Of VisioFilesData)(FetchUpdatedVisioFiles(LibraryName, DrName, False, ModifiedSymbolDT, IsVisioFile))
+        PageDataTableWithUpdates = FetchDatabaseForModifiedSymbolsAndServerDate(HyDrawSerialNo, LibraryName, DrName, False, DiskID, ModifiedSymbolDT)
+        SaveFilesAndUpdateDatabaseModule(DrgNamesColl, ImageDataCollection)
+        DrawingNamesColl = New Collection
+        For Each DrawingName As String In DrgNamesColl
+            DrawingNamesColl.Add(DrawingName)
+        Next
+        ImportmodelDataLinkedtoSymbols(DrawingNamesColl, LibraryName)
+        RemoveImportedSymbols(DrgNamesColl)
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub RemoveImportedSymbols(ByVal DrgNamesColl As List(Of String))
+        For Each DrawingName As String In DrgNamesColl
+            LstViewImages.Items.RemoveByKey(DrawingName)
+        Next
+        If LstViewImages.Items.Count = 0 Then PopulateTreeView(If(IsNewSymbol, TVAdd, TVModify), IsNewSymbol)
+        LstViewImages_ItemSelectionChanged(Nothing, Nothing)
+        ShowlastUpdateStatus(oLibraryPath)
+    End Sub
+
+    ''' <summary>
+    ''' Compares the selected symbols with the installed ones, one at a time, where each can be
+    ''' imported.
+    ''' </summary>
+    Private Sub CompareButton_Click(sender As Object, e As EventArgs) Handles CompareButton.Click, CompareSelectedItem.Click
+        Dim imgDataSel As List(Of ImageData) = ImageDataCollection.Where(Function(o) LstViewImages.Items.ContainsKey(o.DrawingName) AndAlso LstViewImages.Items(o.DrawingName).Selected).ToList()
+        If imgDataSel.Count = 0 Then
+            MsgBox(oresmanager.GetString("ItemsAreNotSelected"))
+            Exit Sub
+        End If
+        RepCount = 0
+        Dim frmComp As New Compare(symbolLibPath & "\" & LibraryName & "\Symbols", imgDataSel, ImageDataCollection, ComLibrary.Text)
+        frmComp.ShowDialog()
+        If RepCount <> 0 Then RemoveImportedSymbols(RepDrNameColl)
+    End Sub
+
+    ''' <summary>
+    ''' The properties of the right-clicked symbol: of the installed one, or of the source's for a
+    ''' new symbol.
+    ''' </summary>
+    Private Sub DetailsOfSelectedSymbol_Click(sender As System.Object, e As System.EventArgs) Handles DetailsOfSelectedSymbol.Click
+        Dim Symbol As String = LstViewImages.FocusedItem.Name
+        Dim oImageData As ImageData = ImageDataCollection.First(Function(o) o.DrawingName = Symbol)
+        Dim strRoot As String = If(oImageData.IsNewSymbols, strlibarriespath, symbolLibPath)
+        Dim ObjlibrariesData As New LibrariesData(strRoot & "\" & LibraryName & "\MenuData\" & DataBaseName, String.Empty, Nothing)
+        Dim ObjcompData As New ComponentData("", Nothing)
+        Dim Path As String = ObjlibrariesData.GetPath(Symbol)
+        Dim ModifiedBy As String = ObjlibrariesData.GetModifiedByOfSelectedItem(Symbol)
+        Dim ModifyBy As String = If(ModifiedBy = "NONE", "NONE", If(oImageData.IsUserModify, "USER", "VEST"))
+        Dim SymbolPath As String = strRoot & "\" & vbNewLine & LibraryName & "\Symbols\" & Path & "\" & Path & "dwg\" & vbNewLine & Symbol & ".dwg"
+        Dim FileDetails As New LinkLabelDetails(ModifyBy, ObjlibrariesData.GetDateModifiedOfSelectedItem(Symbol), ModifiedBy, Symbol & ".dwg", ObjcompData.GetCompTypeFromCompTypeID(ObjlibrariesData.GetComponentTypeID(Symbol)), SymbolPath,
+                                                ObjlibrariesData.GetVESTModifiedOfSelectedItem(Symbol).ToString(), ObjlibrariesData.GetDateCreatedOfSelectedItem(Symbol), If(oImageData.IsNewSymbols, "Source Symbol Property", "Destination Symbol Property"))
+        FileDetails.Location = MousePosition
+        FileDetails.Show()
+        ObjcompData.Dispose()
+        ObjlibrariesData.Dispose()
     End Sub
 End Class
