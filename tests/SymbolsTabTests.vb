@@ -20,6 +20,8 @@ Public Class SymbolsTabTests
         PublicModule.SourceDataPath = Path.Combine(Source, "Data")
         PublicModule.SourceSymbolLibraryPath = Path.Combine(Source, "Symbol Library")
         PublicModule.DestinationDataPath = Installed
+        ' The module made its HyDrawGenData when first touched, before this test named its installed library.
+        GetType(PublicModule).GetField("oHyDrawGenData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, New HyDrawDataManger.HyDrawGenData(Installed, Nothing))
         For Each DataPath As String In {PublicModule.SourceDataPath, Installed}
             Run(Path.Combine(DataPath, "HyDrawData.mdb"), "INSERT INTO LibraryDetails (LibraryName, DatabaseName, SymbolLibraryPath) VALUES ('Hydraulic Symbols', 'HydraulicGenericData.mdb', 'Hydraulic Symbols')")
             Run(Path.Combine(DataPath, "ComponentData.mdb"), "INSERT INTO Components VALUES (1, 'V-100', 'Valve', 0, 7, 'V100', 1)")
@@ -89,6 +91,8 @@ Public Class SymbolsTabTests
 
     <Fact>
     Public Sub CompareImportsTheModifiedSymbolShown()
+        Run(Path.Combine(Installed, "ComponentData.mdb"), "INSERT INTO SymbolComponentLink VALUES ('Pump1', 1, 1)")
+        PublicModule_New.DesModelCodeIDList = New Dictionary(Of Integer, Integer) From {{1, 1}}
         Using oForm As UpdateLibrary = NewForm()
             oForm.TabControl1.SelectedIndex = 1
             Click(oForm.TVModify.Nodes(0))
@@ -107,5 +111,50 @@ Public Class SymbolsTabTests
         End Using
         Assert.Equal("dwg of Pumps\Pump1", File.ReadAllText(Path.Combine(Symbols, "Symbols", "Pumps", "Pumpsdwg", "Pump1.dwg")))
         Assert.Equal("2024-03-01 00:00:00|VEST", InstalledValue("SELECT DateModified || '|' || ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'Pump1'"))
+        Assert.Equal("Pump1|1", Query(Path.Combine(Installed, "ComponentData.mdb"), "SELECT group_concat(SymbolName || '|' || ModelCodeID) FROM SymbolComponentLink"))
+    End Sub
+
+    <Fact>
+    Public Sub SymbolsTheUserModifiedAreLeftOutUntilExcludeIsUntickedAndAreImportedOnlyAfterAYes()
+        Using oForm As UpdateLibrary = NewForm()
+            oForm.TabControl1.SelectedIndex = 1
+            Click(oForm.TVModify.Nodes(0))
+            Assert.Equal("Pump1", Listed(oForm))
+            Assert.True(oForm.ChkExclude.Enabled)
+            MigrationTests.Answer("Yes")
+            oForm.ChkExclude.Checked = False
+            Assert.Equal("Pump1,Pump2", Listed(oForm))
+            oForm.LstViewImages.FocusedItem = oForm.LstViewImages.Items("Pump2")
+            MigrationTests.Answer("No")
+            oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
+            Assert.Equal("Jane", InstalledValue("SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'Pump2'"))
+            MigrationTests.Answer("Yes")
+            oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
+            Assert.Equal("Pump1", Listed(oForm))
+        End Using
+        Assert.Equal("VEST", InstalledValue("SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'Pump2'"))
+    End Sub
+
+    <Fact>
+    Public Sub ImportAllMakesALibraryTheInstalledOneLacksFromTheTemplate()
+        Dim MyLibrary As String = Path.Combine(PublicModule.SourceSymbolLibraryPath, "My Symbols")
+        Run(Path.Combine(PublicModule.SourceDataPath, "HyDrawData.mdb"), "INSERT INTO LibraryDetails (LibraryName, DatabaseName, SymbolLibraryPath) VALUES ('My Symbols', 'My Symbols.mdb', 'My Symbols')")
+        MakeDatabase(Path.Combine(MyLibrary, "MenuData", "My Symbols.mdb"), "SymbolLibrary", "INSERT INTO GN_MENUDATA VALUES (1, 'Tanks', 0, 0, 1, 'F-T')",
+                     "INSERT INTO GN_PAGEDATA VALUES ('Tank', 1, 'Tanks', 0, 7, 1, '2024-01-01 00:00:00', '2024-03-01 00:00:00', 1, 'VEST', '2024-03-01 00:00:00')")
+        Directory.CreateDirectory(Path.Combine(MyLibrary, "Symbols", "Tanks", "Tanksgif"))
+        Directory.CreateDirectory(Path.Combine(MyLibrary, "Symbols", "Tanks", "Tanksdwg"))
+        Call New Bitmap(40, 30).Save(Path.Combine(MyLibrary, "Symbols", "Tanks", "Tanksgif", "Tank.gif"), Imaging.ImageFormat.Gif)
+        File.WriteAllText(Path.Combine(MyLibrary, "Symbols", "Tanks", "Tanksdwg", "Tank.dwg"), "dwg of Tank")
+        Using oForm As New UpdateLibrary(Source, PublicModule.SourceSymbolLibraryPath)
+            oForm.Show()
+            oForm.ComLibrary.Text = "My Symbols"
+            Assert.Equal("Updating for the first time.", oForm.lblLasteUpdated.Text)
+            oForm.butCheckUpdates.PerformClick()
+            oForm.BtnWholeLib.PerformClick()
+            Assert.StartsWith("My last update:", oForm.lblLasteUpdated.Text)
+        End Using
+        Dim Installed As String = Path.Combine(Path.GetDirectoryName(Symbols), "My Symbols")
+        Assert.Equal("dwg of Tank", File.ReadAllText(Path.Combine(Installed, "Symbols", "Tanks", "Tanksdwg", "Tank.dwg")))
+        Assert.Equal("Tank|Tanks", Query(Path.Combine(Installed, "MenuData", "My Symbols.mdb"), "SELECT DrawingName || '|' || NodeName FROM GN_PAGEDATA p, GN_MENUDATA m WHERE p.NodeID = m.NodeID"))
     End Sub
 End Class

@@ -187,7 +187,7 @@ Public Class Compare
                 End If
 
                 If ModelDatadtbl.Rows.Count > 0 Then
-                    UpdateImportModelDataLinkedToSymbol(ModelDatadtbl, LibraryName)
+                    UpdateImportModelDataLinkedToSymbol(ModelDatadtbl, oCollection(SelCount).DrawingName)
                 End If
                 oCompTypeData = Nothing
             End If

@@ -343,7 +343,8 @@ Partial Public Class UpdateLibrary
 
     ''' <summary>
     ''' Lists the symbols of the kind given under the folder and its sub-folders not yet imported, as
-    ''' images all drawn in one cell size, the largest image's (at most 256).
+    ''' images all drawn in one cell size, the largest image's (at most 256), each with its name (an
+    ''' item without text takes a whole row under Mono).
     ''' </summary>
     Private Sub PopulateImages(ByVal oNode As TreeNode, ByVal IsNew As Boolean)
         Dim collNodeTage As New Collection
@@ -368,7 +369,7 @@ Partial Public Class UpdateLibrary
             Dim y As Double = Math.Min(1, Math.Min(imin / oImages(i).Width, imayMax / oImages(i).Height))
             Graphics.FromImage(bm).DrawImage(oImages(i), 0, 0, CInt(oImages(i).Width * y), CInt(oImages(i).Height * y))
             ImageList.Images.Add(bm)
-            LstViewImages.Items.Add(New ListViewItem("", i) With {.Tag = oNames(i), .Name = oNames(i)})
+            LstViewImages.Items.Add(New ListViewItem(oNames(i), i) With {.Tag = oNames(i), .Name = oNames(i)})
         Next
         butSelectAll.Enabled = LstViewImages.Items.Count > 0
         LstViewImages.LargeImageList = ImageList
@@ -519,6 +520,7 @@ Partial Public Class UpdateLibrary
         Next
         If LstViewImages.Items.Count = 0 Then PopulateTreeView(If(IsNewSymbol, TVAdd, TVModify), IsNewSymbol)
         LstViewImages_ItemSelectionChanged(Nothing, Nothing)
+        butSelectAll.Enabled = LstViewImages.Items.Count > 0
         ShowlastUpdateStatus(oLibraryPath)
     End Sub
 
