@@ -292,7 +292,7 @@ Partial Public Class UpdateLibrary
         TreeView1.Nodes.Clear()
         PopulateChildNode(TreeView1.Nodes, 0)
         If IsNewFlag Then PanelNoNewSymbol.Visible = TreeView1.Nodes.Count = 0 Else PanelNoModifySymbol.Visible = TreeView1.Nodes.Count = 0
-        If TabControl1.SelectedIndex = 1 <> IsNewFlag Then BtnWholeLib.Enabled = TreeView1.Nodes.Count > 0
+        If (TabControl1.SelectedIndex <> 1) = IsNewFlag Then BtnWholeLib.Enabled = TreeView1.Nodes.Count > 0
     End Sub
 
     ''' <summary>
