@@ -2,7 +2,7 @@ Imports HyDrawLibraryManager_Utility
 
 ''' <summary>
 ''' The host's part for each library of this project, as the Library Manager program would do it.
-''' The first argument names the part: Utility.
+''' The first argument names the part: Utility, UpdateLibrary.
 ''' </summary>
 Module Program
     Function Main(ByVal args As String()) As Integer
@@ -14,8 +14,11 @@ Module Program
                 Console.WriteLine("SymbolLibraryPath: " & oUtility.SymbolLibraryPath)
                 Dim currentID As String = If(args.Length > 1, args(1), String.Empty)
                 Console.WriteLine("Next item ID after '" & currentID & "': " & CUtility.GetNewItemID(currentID))
+            Case "UpdateLibrary"
+                GarleFen.UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
+                Application.Run(GarleFen.UpdateLibrary.GetInstance())
             Case Else
-                Console.WriteLine("Usage: Examples.exe Utility [itemID]")
+                Console.WriteLine("Usage: Examples.exe Utility [itemID] | UpdateLibrary")
                 Return 1
         End Select
         Return 0

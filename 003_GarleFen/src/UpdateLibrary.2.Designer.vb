@@ -616,7 +616,7 @@ Partial Class UpdateLibrary
 
             Exit Sub
         End If
-        Dim tmpColl As New ListView.ListViewItemCollection(LstViewImages)
+        Dim tmpColl As ListView.ListViewItemCollection = LstViewImages.Items
         Dim str As String = tmpColl(e.ItemIndex).Tag
 
         If Not e.Item.Name = String.Empty Then

@@ -273,4 +273,174 @@ Namespace HyDrawDataService
             RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
         End Sub
     End Class
+    
+    ''' <summary>
+    ''' The operations of the symbol data service. Action names follow from the contract's namespace
+    ''' and name, so the service must declare the same ones.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.ServiceModel.ServiceContractAttribute([Namespace]:="http://tempuri.org/", ConfigurationName:="HyDrawDataService.IHyDrawDataService")>  _
+    Public Interface IHyDrawDataService
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function GetComponentTypesWithSymbol(ByVal ApplicationID As Integer) As System.Data.DataTable
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function GetComponentTypesWithSymbol_UNI(ByVal SerialNo As String, ByVal ApplicationID As Integer, ByVal SymbolTypesOnly As Boolean, ByVal Language As String) As System.Data.DataTable
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function TotalUpdatedSymbols(ByVal LibraryName As String, ByVal UpdatedServerDate As Date, ByRef LastModifiedDateOnServer As Date) As Integer
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchMenuDataTable(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DiskID As String) As System.Data.DataTable
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchImages(ByVal LibraryName As String, ByVal UpdatedServerDate As Date) As ImageData()
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchUpdatedVisioFiles(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal UpdatedServerDate As Date, ByVal IsVisioFile As Boolean) As VisioFilesData()
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchNewVisioFiles(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal UpdatedServerDate As Date, ByVal IsVisioFile As Boolean) As VisioFilesData()
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchDatabaseForModifiedSymbolsAndServerDate(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, ByVal DiskID As String) As System.Data.DataTable
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchDatabaseForNewSymbolsAndServerDate(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, ByVal DiskID As String) As System.Data.DataTable
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function GetNumberOfUpdates_newByLibraryName(ByVal LibraryName As String) As System.Data.DataTable
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchImages_new(ByVal LibraryName As String, ByVal NewSymbols As System.Data.DataTable, ByVal ModifiedSymbols As System.Data.DataTable) As ImageData()
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchUpdatedVisioFiles_new(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal ModifiedSymbols As System.Data.DataTable, ByVal IsVisioFile As Boolean) As VisioFilesData()
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchNewVisioFiles_new(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal NewSymbols As System.Data.DataTable, ByVal IsVisioFile As Boolean) As VisioFilesData()
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchDatabaseForModifiedSymbolsAndServerDate_new(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal DiskID As String, ByVal ModifiedSymbols As System.Data.DataTable) As System.Data.DataTable
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function FetchDatabaseForNewSymbolsAndServerDate_new(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal DiskID As String, ByVal NewSymbols As System.Data.DataTable) As System.Data.DataTable
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function GetDateModifiedOfSelectedItemByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As Date
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function GetVESTModifiedOfSelectedItemByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As Date
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function GetDateCreatedOfSelectedItemByLibrary(ByVal LibraryName As String, ByVal DrawingName As String) As Date
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function GetComponentTypeIDByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As Integer
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function GetCompTypeFromCompTypeID(ByVal ComponentTypeID As Integer) As String
+        
+        <System.ServiceModel.OperationContractAttribute()>  _
+        Function GetPathByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As String
+    End Interface
+    
+    ''' <summary>
+    ''' The client of the symbol data service; each call goes through the channel that Open makes.
+    ''' </summary>
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")>  _
+    Partial Public Class HyDrawDataServiceClient
+        Inherits System.ServiceModel.ClientBase(Of IHyDrawDataService)
+        Implements IHyDrawDataService
+        
+        Public Sub New(ByVal binding As System.ServiceModel.Channels.Binding, ByVal remoteAddress As System.ServiceModel.EndpointAddress)
+            MyBase.New(binding, remoteAddress)
+        End Sub
+        
+        Public Function GetComponentTypesWithSymbol(ByVal ApplicationID As Integer) As System.Data.DataTable Implements IHyDrawDataService.GetComponentTypesWithSymbol
+            Return MyBase.Channel.GetComponentTypesWithSymbol(ApplicationID)
+        End Function
+        
+        Public Function GetComponentTypesWithSymbol_UNI(ByVal SerialNo As String, ByVal ApplicationID As Integer, ByVal SymbolTypesOnly As Boolean, ByVal Language As String) As System.Data.DataTable Implements IHyDrawDataService.GetComponentTypesWithSymbol_UNI
+            Return MyBase.Channel.GetComponentTypesWithSymbol_UNI(SerialNo, ApplicationID, SymbolTypesOnly, Language)
+        End Function
+        
+        Public Function TotalUpdatedSymbols(ByVal LibraryName As String, ByVal UpdatedServerDate As Date, ByRef LastModifiedDateOnServer As Date) As Integer Implements IHyDrawDataService.TotalUpdatedSymbols
+            Return MyBase.Channel.TotalUpdatedSymbols(LibraryName, UpdatedServerDate, LastModifiedDateOnServer)
+        End Function
+        
+        Public Function FetchMenuDataTable(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DiskID As String) As System.Data.DataTable Implements IHyDrawDataService.FetchMenuDataTable
+            Return MyBase.Channel.FetchMenuDataTable(SerialNo, LibraryName, DiskID)
+        End Function
+        
+        Public Function FetchImages(ByVal LibraryName As String, ByVal UpdatedServerDate As Date) As ImageData() Implements IHyDrawDataService.FetchImages
+            Return MyBase.Channel.FetchImages(LibraryName, UpdatedServerDate)
+        End Function
+        
+        Public Function FetchUpdatedVisioFiles(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal UpdatedServerDate As Date, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchUpdatedVisioFiles
+            Return MyBase.Channel.FetchUpdatedVisioFiles(LibraryName, DrawingNames, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile)
+        End Function
+        
+        Public Function FetchNewVisioFiles(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal UpdatedServerDate As Date, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchNewVisioFiles
+            Return MyBase.Channel.FetchNewVisioFiles(LibraryName, DrawingNames, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile)
+        End Function
+        
+        Public Function FetchDatabaseForModifiedSymbolsAndServerDate(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, ByVal DiskID As String) As System.Data.DataTable Implements IHyDrawDataService.FetchDatabaseForModifiedSymbolsAndServerDate
+            Return MyBase.Channel.FetchDatabaseForModifiedSymbolsAndServerDate(SerialNo, LibraryName, DrawingNames, IsWholeLibUpdated, UpdatedServerDate, DiskID)
+        End Function
+        
+        Public Function FetchDatabaseForNewSymbolsAndServerDate(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, ByVal DiskID As String) As System.Data.DataTable Implements IHyDrawDataService.FetchDatabaseForNewSymbolsAndServerDate
+            Return MyBase.Channel.FetchDatabaseForNewSymbolsAndServerDate(SerialNo, LibraryName, DrawingNames, IsWholeLibUpdated, UpdatedServerDate, DiskID)
+        End Function
+        
+        Public Function GetNumberOfUpdates_newByLibraryName(ByVal LibraryName As String) As System.Data.DataTable Implements IHyDrawDataService.GetNumberOfUpdates_newByLibraryName
+            Return MyBase.Channel.GetNumberOfUpdates_newByLibraryName(LibraryName)
+        End Function
+        
+        Public Function FetchImages_new(ByVal LibraryName As String, ByVal NewSymbols As System.Data.DataTable, ByVal ModifiedSymbols As System.Data.DataTable) As ImageData() Implements IHyDrawDataService.FetchImages_new
+            Return MyBase.Channel.FetchImages_new(LibraryName, NewSymbols, ModifiedSymbols)
+        End Function
+        
+        Public Function FetchUpdatedVisioFiles_new(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal ModifiedSymbols As System.Data.DataTable, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchUpdatedVisioFiles_new
+            Return MyBase.Channel.FetchUpdatedVisioFiles_new(LibraryName, DrawingNames, IsWholeLibUpdated, ModifiedSymbols, IsVisioFile)
+        End Function
+        
+        Public Function FetchNewVisioFiles_new(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal NewSymbols As System.Data.DataTable, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchNewVisioFiles_new
+            Return MyBase.Channel.FetchNewVisioFiles_new(LibraryName, DrawingNames, IsWholeLibUpdated, NewSymbols, IsVisioFile)
+        End Function
+        
+        Public Function FetchDatabaseForModifiedSymbolsAndServerDate_new(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal DiskID As String, ByVal ModifiedSymbols As System.Data.DataTable) As System.Data.DataTable Implements IHyDrawDataService.FetchDatabaseForModifiedSymbolsAndServerDate_new
+            Return MyBase.Channel.FetchDatabaseForModifiedSymbolsAndServerDate_new(SerialNo, LibraryName, DrawingNames, IsWholeLibUpdated, DiskID, ModifiedSymbols)
+        End Function
+        
+        Public Function FetchDatabaseForNewSymbolsAndServerDate_new(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal DiskID As String, ByVal NewSymbols As System.Data.DataTable) As System.Data.DataTable Implements IHyDrawDataService.FetchDatabaseForNewSymbolsAndServerDate_new
+            Return MyBase.Channel.FetchDatabaseForNewSymbolsAndServerDate_new(SerialNo, LibraryName, DrawingNames, IsWholeLibUpdated, DiskID, NewSymbols)
+        End Function
+        
+        Public Function GetDateModifiedOfSelectedItemByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As Date Implements IHyDrawDataService.GetDateModifiedOfSelectedItemByLibraryName
+            Return MyBase.Channel.GetDateModifiedOfSelectedItemByLibraryName(LibraryName, DrawingName)
+        End Function
+        
+        Public Function GetVESTModifiedOfSelectedItemByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As Date Implements IHyDrawDataService.GetVESTModifiedOfSelectedItemByLibraryName
+            Return MyBase.Channel.GetVESTModifiedOfSelectedItemByLibraryName(LibraryName, DrawingName)
+        End Function
+        
+        Public Function GetDateCreatedOfSelectedItemByLibrary(ByVal LibraryName As String, ByVal DrawingName As String) As Date Implements IHyDrawDataService.GetDateCreatedOfSelectedItemByLibrary
+            Return MyBase.Channel.GetDateCreatedOfSelectedItemByLibrary(LibraryName, DrawingName)
+        End Function
+        
+        Public Function GetComponentTypeIDByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As Integer Implements IHyDrawDataService.GetComponentTypeIDByLibraryName
+            Return MyBase.Channel.GetComponentTypeIDByLibraryName(LibraryName, DrawingName)
+        End Function
+        
+        Public Function GetCompTypeFromCompTypeID(ByVal ComponentTypeID As Integer) As String Implements IHyDrawDataService.GetCompTypeFromCompTypeID
+            Return MyBase.Channel.GetCompTypeFromCompTypeID(ComponentTypeID)
+        End Function
+        
+        Public Function GetPathByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As String Implements IHyDrawDataService.GetPathByLibraryName
+            Return MyBase.Channel.GetPathByLibraryName(LibraryName, DrawingName)
+        End Function
+    End Class
 End Namespace

@@ -43,6 +43,27 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        '''<summary>The address of the symbol data service.</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8733/HyDrawDataService")>  _
+        Public ReadOnly Property HyDrawDataServiceAddress() As String
+            Get
+                Return CType(Me("HyDrawDataServiceAddress"),String)
+            End Get
+        End Property
+        
+        '''<summary>Whether the Visio symbols, not the DWG symbols, are updated.</summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property UpdateVisioSymbols() As Boolean
+            Get
+                Return CType(Me("UpdateVisioSymbols"),Boolean)
+            End Get
+            Set
+                Me("UpdateVisioSymbols") = value
+            End Set
+        End Property
     End Class
 End Namespace
 

@@ -8,7 +8,7 @@ Imports HyDrawDataManger
 ''' Holds one row per installed library in parallel arrays that are 1-based. Slot 0 is created empty
 ''' and never filled, so valid indexes run from 1 to getCount.
 ''' </summary>
-Class FLibraryList
+Class CLibraryList
     Private mvarLibraryId() As String
     Private mvarLibraryName() As String
     Private mvarDatabaseName() As String
@@ -17,6 +17,7 @@ Class FLibraryList
     Private mvarIsUserData() As String
     Private mvarIsDefaultData() As String
     Private mvarParentLibraryID() As String
+    Private mvarIsSubSystem() As String
     ''' <summary>
     ''' Short caps the list at 32767 libraries; RedimArrays overflows past that.
     ''' </summary>
@@ -80,6 +81,7 @@ Class FLibraryList
             mvarIsDefaultData(mvarCount) = blnIsDefaultData
 
             mvarParentLibraryID(mvarCount) = strParentLibraryID
+            mvarIsSubSystem(mvarCount) = oDataTable.Rows(nRowCtr).Item("IsSubSystem")
         Next nRowCtr
         oDataTable = Nothing
     End Sub
@@ -97,6 +99,7 @@ Class FLibraryList
         ReDim Preserve mvarIsDefaultData(mvarCount)
 
         ReDim Preserve mvarParentLibraryID(mvarCount)
+        ReDim Preserve mvarIsSubSystem(mvarCount)
     End Sub
     ''' <summary>
     ''' Resets to a single empty slot 0 and then loads, so a new instance always reflects the
@@ -113,6 +116,7 @@ Class FLibraryList
         ReDim mvarIsDefaultData(mvarCount)
 
         ReDim Preserve mvarParentLibraryID(mvarCount)
+        ReDim mvarIsSubSystem(mvarCount)
         GetLibraryData()
 
     End Sub
@@ -148,6 +152,9 @@ Class FLibraryList
         Return mvarIsDefaultData(Index)
 
     End Function
+    Public Function IsSubSystem(ByVal Index As Short) As Boolean
+        Return mvarIsSubSystem(Index)
+    End Function
     ''' <summary>
     ''' Any non-empty parent ID marks a child. Slot 0 holds Nothing, which VB compares equal to
     ''' String.Empty, so index 0 returns False.
@@ -162,7 +169,7 @@ Class FLibraryList
 End Class
 
 ''' <summary>
-''' Uses the same 1-based layout as FLibraryList: AddNode fills slots 1 to getCount, and slot 0
+''' Uses the same 1-based layout as CLibraryList: AddNode fills slots 1 to getCount, and slot 0
 ''' stays empty.
 ''' </summary>
 Class FNodeData
