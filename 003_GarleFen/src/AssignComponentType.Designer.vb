@@ -28,6 +28,8 @@ Partial Class AssignComponentType
         Me.TableTypes.ColumnCount = 2
         Me.TableTypes.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
         Me.TableTypes.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.TableTypes.RowCount = 1
+        Me.TableTypes.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.AutoSize))
         Me.TableTypes.Controls.Add(Me.LblComponentType, 0, 0)
         Me.TableTypes.Controls.Add(Me.LblAssignTo, 1, 0)
         Me.TableTypes.Location = New System.Drawing.Point(9, 8)
@@ -81,7 +83,7 @@ Partial Class AssignComponentType
         Me.MinimizeBox = False
         Me.Name = "AssignComponentType"
         Me.ShowInTaskbar = False
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Assign Component Types"
         Me.TableTypes.ResumeLayout(False)
         Me.TableTypes.PerformLayout()

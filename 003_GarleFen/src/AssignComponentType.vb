@@ -34,8 +34,10 @@ Public Class AssignComponentType
                 oCombo.Items.Add(oRow("ComponentType"))
             Next
             AddHandler oCombo.SelectedIndexChanged, AddressOf Combo_SelectedIndexChanged
-            TableTypes.Controls.Add(New Label With {.Text = MissingType, .AutoSize = True, .Anchor = AnchorStyles.Left})
-            TableTypes.Controls.Add(oCombo)
+            TableTypes.RowStyles.Add(New RowStyle(SizeType.AutoSize))
+            TableTypes.Controls.Add(New Label With {.Text = MissingType, .AutoSize = True, .Anchor = AnchorStyles.Left}, 0, TableTypes.RowCount)
+            TableTypes.Controls.Add(oCombo, 1, TableTypes.RowCount)
+            TableTypes.RowCount += 1
         Next
         Dim Assigned As Boolean = ShowDialog() = DialogResult.OK
         If Assigned Then

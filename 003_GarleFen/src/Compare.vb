@@ -376,7 +376,7 @@ Public Class Compare
                             If VESTModified = DateModified Then
                                 'Here Date Modified of GSTV-LIB_1 and GSTV_LIB_2 database are the same for a particular Symbol, So  Date modified is showing 
                                 'corresponding time and for VEST modified nothing is displaying
-                                Dim oLinkLabelDetails1 As New LinkLabelDetails(DisplayCompanyString, DateModified, DesignedBy, DrgName, CompType, Sourcedir, CDate("NONE"), DateCreated)
+                                Dim oLinkLabelDetails1 As New LinkLabelDetails(DisplayCompanyString, DateModified, DesignedBy, DrgName, CompType, Sourcedir, "NONE", DateCreated, Nothing)
                                 oLinkLabelDetails1.EnterValues()
                                 oLinkLabelDetails1.Location = MousePosition
                                 oLinkLabelDetails1.ShowDialog()

@@ -438,7 +438,12 @@ Partial Public Class UpdateLibrary
             cnt = 1
             Dim vcoll As BindingList(Of HyDrawDataService.VisioFilesData) = New BindingList(Of HyDrawDataService.VisioFilesData)
             Try
-                vcoll = New BindingList(Of HyDrawDataService.VisioFilesData)(PubFuns.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, ComLibrary.Text, list, False, ModifiedSymbolDT, False))
+                ' The modified-symbol operations serve the modified tab (1), the new-symbol ones the new tab.
+                If TabControl1.SelectedIndex = 1 Then
+                    vcoll = New BindingList(Of HyDrawDataService.VisioFilesData)(PubFuns.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, ComLibrary.Text, list, False, ModifiedSymbolDT, False))
+                Else
+                    vcoll = New BindingList(Of HyDrawDataService.VisioFilesData)(PubFuns.FetchNewVisioFilesService_new(ExceptionOccurred, ServiceEx, ComLibrary.Text, list, False, False))
+                End If
             Catch ex As Exception
             End Try
             ' vcoll(0) needs the service to return at least one entry. The Try above leaves vcoll
@@ -451,7 +456,11 @@ Partial Public Class UpdateLibrary
             Catch ex As Exception
             End Try
 
-            PageDataTableWithUpdates = PubFuns.FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibrary.Text, list, False, DiskID, ModifiedSymbolDT)
+            If TabControl1.SelectedIndex = 1 Then
+                PageDataTableWithUpdates = PubFuns.FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibrary.Text, list, False, DiskID, ModifiedSymbolDT)
+            Else
+                PageDataTableWithUpdates = PubFuns.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibrary.Text, list, False, DiskID)
+            End If
             SaveFilesAndUpdateDatabaseModule(DrgNamesColl)
             If RepCount <> 0 Then
                 Dim SelText As String

@@ -229,8 +229,8 @@ Partial Public Class UpdateLibrary
             Dim root As String = System.IO.Path.GetFullPath(strSymbolLibraryPath & "\")
             ' The trailing backslash keeps a sibling such as "C:\Library\x" from matching the root
             ' "C:\Lib".
-            If Not root.EndsWith("\") Then
-                root &= "\"
+            If Not root.EndsWith(System.IO.Path.DirectorySeparatorChar) Then
+                root &= System.IO.Path.DirectorySeparatorChar
             End If
             For Each p As String In paths
                 Dim full As String = System.IO.Path.GetFullPath(p)
