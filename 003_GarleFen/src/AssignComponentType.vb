@@ -35,7 +35,7 @@ Public Class AssignComponentType
             Next
             AddHandler oCombo.SelectedIndexChanged, AddressOf Combo_SelectedIndexChanged
             TableTypes.RowStyles.Add(New RowStyle(SizeType.AutoSize))
-            TableTypes.Controls.Add(New Label With {.Text = MissingType, .AutoSize = True, .Anchor = AnchorStyles.Left}, 0, TableTypes.RowCount)
+            TableTypes.Controls.Add(New Label With {.Text = MissingType, .AutoSize = True, .Anchor = AnchorStyles.Left Or AnchorStyles.Top}, 0, TableTypes.RowCount)
             TableTypes.Controls.Add(oCombo, 1, TableTypes.RowCount)
             TableTypes.RowCount += 1
         Next

@@ -355,13 +355,13 @@ Partial Class UpdateLibrary
             Dim StrToBeDeletedNode As TreeNode = node
             Try
                 node = node.Parent
-                If IsNothing(StrToBeDeletedNode) Then
+                If Not IsNothing(StrToBeDeletedNode) Then
                     TVModify.Nodes.Remove(StrToBeDeletedNode)
                 End If
                 Call DeleteNode(node)
             Catch excep As Exception
                 Try
-                    If IsNothing(StrToBeDeletedNode) Then
+                    If Not IsNothing(StrToBeDeletedNode) Then
                         TVModify.Nodes.Remove(StrToBeDeletedNode)
                         Exit Sub
                     End If

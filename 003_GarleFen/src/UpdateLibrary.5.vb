@@ -79,13 +79,13 @@ Partial Public Class UpdateLibrary
                     missingType = missingType.Trim()
                     compTypeID = oComponentData.GetCompTypeIDFromCompType(missingType, rowIndex)
                     If compTypeID = 0 Then
-                        If Not (AssignedComponnentTypesHyd.Contains(missingType)) Then
-                            If Not (uniqueMissingCompTypesHyd.Contains(missingType)) Then
-                                uniqueMissingCompTypesHyd.Add(missingType, missingType)
+                        If Not (AssignedComponnentTypesPneum.Contains(missingType)) Then
+                            If Not (uniqueMissingCompTypesPneum.Contains(missingType)) Then
+                                uniqueMissingCompTypesPneum.Add(missingType, missingType)
                             End If
                             indexList.Add(index)
                         Else
-                            PageDataTableWithUpdates.Rows(index).Item("ComponentTypeID") = AssignedComponnentTypesHyd.Item(missingType)
+                            PageDataTableWithUpdates.Rows(index).Item("ComponentTypeID") = AssignedComponnentTypesPneum.Item(missingType)
                         End If
                     Else
                         If compTypeID <> tempCompTypeID Then
@@ -102,13 +102,13 @@ Partial Public Class UpdateLibrary
                     missingType = missingType.Trim()
                     compTypeID = oComponentData.GetCompTypeIDFromCompType(missingType, rowIndex)
                     If compTypeID = 0 Then
-                        If Not (AssignedComponnentTypesHyd.Contains(missingType)) Then
-                            If Not (uniqueMissingCompTypesHyd.Contains(missingType)) Then
-                                uniqueMissingCompTypesHyd.Add(missingType, missingType)
+                        If Not (AssignedComponnentTypesElect.Contains(missingType)) Then
+                            If Not (uniqueMissingCompTypesElect.Contains(missingType)) Then
+                                uniqueMissingCompTypesElect.Add(missingType, missingType)
                             End If
                             indexList.Add(index)
                         Else
-                            PageDataTableWithUpdates.Rows(index).Item("ComponentTypeID") = AssignedComponnentTypesHyd.Item(missingType)
+                            PageDataTableWithUpdates.Rows(index).Item("ComponentTypeID") = AssignedComponnentTypesElect.Item(missingType)
                         End If
                     Else
                         If compTypeID <> tempCompTypeID Then
@@ -134,6 +134,7 @@ Partial Public Class UpdateLibrary
             ' one-based.
             For i As Integer = 1 To indexList.Count
                 i2 = indexList.Item(i)
+                If PageDataTableWithUpdates.Rows(i2).Item("ApplicationID") <> 1 Then Continue For
                 compTypeID = PageDataTableWithUpdates.Rows(i2).Item("ComponentTypeID")
                 ' Rows in indexList still carry the incoming ID. The name is therefore looked up
                 ' again to find its assigned ID.
@@ -157,6 +158,7 @@ Partial Public Class UpdateLibrary
             End If
             For i As Integer = 1 To indexList.Count
                 i2 = indexList.Item(i)
+                If PageDataTableWithUpdates.Rows(i2).Item("ApplicationID") <> 2 Then Continue For
                 compTypeID = PageDataTableWithUpdates.Rows(i2).Item("ComponentTypeID")
                 dtReturn = PneumComponentTypes.Select("ComponentTypeID=" & compTypeID).GetValue(0)
                 If oUtility.Language = "it-IT" Then
@@ -177,6 +179,7 @@ Partial Public Class UpdateLibrary
             End If
             For i As Integer = 1 To indexList.Count
                 i2 = indexList.Item(i)
+                If PageDataTableWithUpdates.Rows(i2).Item("ApplicationID") <> 3 Then Continue For
                 compTypeID = PageDataTableWithUpdates.Rows(i2).Item("ComponentTypeID")
                 dtReturn = ElectComponentTypes.Select("ComponentTypeID=" & compTypeID).GetValue(0)
                 If oUtility.Language = "it-IT" Then
