@@ -1,0 +1,202 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Threading
+Imports GarleFen
+Imports HyDrawLibraryManager_Utility
+
+''' <summary>
+''' The Update Symbol Library dialog (003) against the symbol data service stand-in, hosted on a free
+''' loopback port over a service folder. The installed library has V1 and V2 (Valves) and P1 (Pumps);
+''' the service has V2 changed and C1, C2 new in Cylinders\Double acting, of its type Cylinder, which
+''' the installed library lacks (it has Valve 1, Pump 2, Actuator 5).
+''' </summary>
+Public Class UpdateLibraryTests
+    Implements IDisposable
+
+    Private ReadOnly LibraryFile, SymbolsPath, ServiceFolder As String
+    Private ReadOnly oHost As ServiceModel.ServiceHost
+    Private oForm As UpdateLibrary
+
+    Private Const Pages As String = "INSERT INTO GN_PAGEDATA VALUES ('V1',1,'Valves',0,1,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',1,'VEST','2020-01-01 10:00:00'), ('V2',1,'Valves',0,1,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',2,'VEST','2020-01-01 10:00:00'), ('P1',2,'Pumps',0,2,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',1,'VEST','2020-01-01 10:00:00')"
+    Private Const Menu As String = "INSERT INTO GN_MENUDATA VALUES (1,'Valves',0,0,1,'00000000-0000-0000-0000-000000000001'), (2,'Pumps',0,0,2,'00000000-0000-0000-0000-000000000002')"
+
+    Public Sub New()
+        Dim DataPath As String = NewLibrary("Update")
+        Run(Path.Combine(DataPath, "HyDrawData.mdb"), "INSERT INTO LibraryDetails (LibraryName, DatabaseName, SymbolLibraryPath) VALUES ('Hydraulic Symbols', 'HydraulicGenericData.mdb', 'Hydraulic Symbols')")
+        Run(Path.Combine(DataPath, "ComponentData.mdb"), "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, HasSymbol, ApplicationID) VALUES (1,'Valve',1,1), (2,'Pump',1,1), (5,'Actuator',1,1), (6,'Air Cylinder',1,2)")
+        Dim Library As String = Path.Combine(DataPath, "..", "Symbol Library", "Hydraulic Symbols")
+        LibraryFile = Path.Combine(Library, "MenuData", "HydraulicGenericData.mdb")
+        SymbolsPath = Path.Combine(Library, "Symbols")
+        MakeDatabase(LibraryFile, "SymbolLibrary", Menu, Pages)
+        For Each Name As String In {"V1", "V2"}
+            SaveSymbol(SymbolsPath, "Valves", Name, Color.Gray)
+        Next
+
+        ServiceFolder = Path.Combine(Path.GetDirectoryName(DataPath), "Service")
+        MakeDatabase(Path.Combine(ServiceFolder, "ComponentData.mdb"), "ComponentData", "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, HasSymbol, ApplicationID) VALUES (1,'Valve',1,1), (2,'Pump',1,1), (3,'Cylinder',1,1), (4,'Pneumatic Cylinder',1,2)")
+        MakeDatabase(Path.Combine(ServiceFolder, "Hydraulic Symbols", "MenuData", "HydraulicGenericData.mdb"), "SymbolLibrary", Menu, Pages,
+                     "INSERT INTO GN_MENUDATA VALUES (3,'Cylinders',0,0,3,'00000000-0000-0000-0000-000000000003'), (4,'Double acting',3,0,1,'00000000-0000-0000-0000-000000000004')",
+                     "UPDATE GN_PAGEDATA SET DateModified='2024-05-01 12:00:00', VESTModified='2024-05-01 12:00:00' WHERE DrawingName='V2'",
+                     "INSERT INTO GN_PAGEDATA VALUES ('C1',4,'Cylinders',0,3,1,'2024-06-01 12:00:00','2024-06-01 12:00:00',1,'VEST','2024-06-01 12:00:00'), ('C2',4,'Cylinders',0,3,1,'2024-06-01 12:00:00','2024-06-01 12:00:00',2,'VEST','2024-06-01 12:00:00')")
+        For Each Name As String In {"V1", "V2", "C1", "C2"}
+            SaveSymbol(Path.Combine(ServiceFolder, "Hydraulic Symbols", "Symbols"), If(Name.StartsWith("V"), "Valves", "Cylinders"), Name, Color.Green)
+        Next
+
+        Dim oUtility As CUtility = NewUtility()
+        oUtility.DataPath = DataPath
+        oUtility.SymbolLibraryPath = Path.GetDirectoryName(Library)
+        PublicModule.oUtility = oUtility
+        Dim oListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        oListener.Start()
+        Dim Port As Integer = CType(oListener.LocalEndpoint, Net.IPEndPoint).Port
+        oListener.Stop()
+        oHost = Global.SymbolDataService.SymbolDataService.Start(ServiceFolder, Port)
+        GarleFen.My.MySettings.Default("HyDrawDataServiceAddress") = "http://127.0.0.1:" & Port & "/HyDrawDataService"
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If oForm IsNot Nothing AndAlso Not oForm.IsDisposed Then
+            Using New DialogAnswers
+                oForm.Close()
+            End Using
+        End If
+        oHost.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A symbol's gif and dwg as the library keeps them: Path\Pathgif\Name.gif, Path\Pathdwg\Name.dwg.
+    ''' </summary>
+    Private Shared Sub SaveSymbol(ByVal Symbols As String, ByVal SymbolPath As String, ByVal Name As String, ByVal Colour As Color)
+        Dim Folder As String = Path.Combine(Symbols, SymbolPath, SymbolPath)
+        Directory.CreateDirectory(Folder & "gif")
+        Directory.CreateDirectory(Folder & "dwg")
+        Using oBitmap As New Bitmap(40, 30)
+            Graphics.FromImage(oBitmap).Clear(Colour)
+            oBitmap.Save(Path.Combine(Folder & "gif", Name & ".gif"), Imaging.ImageFormat.Gif)
+        End Using
+        File.WriteAllText(Path.Combine(Folder & "dwg", Name & ".dwg"), Name & " " & Colour.Name)
+    End Sub
+
+    Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean))
+        Dim Deadline As Date = Date.Now.AddSeconds(60)
+        Do Until Condition() OrElse Date.Now > Deadline
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+        Assert.True(Condition(), "Open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(oOpen) oOpen.Text)))
+    End Sub
+
+    ''' <summary>
+    ''' Answers the modal dialogs while it lives: Yes to a message box, and in AssignComponentType
+    ''' the library type that Choices names for each missing type (noting the types offered).
+    ''' </summary>
+    Private Class DialogAnswers
+        Implements IDisposable
+        Private WithEvents oTimer As New Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
+        Public ReadOnly Choices As New Dictionary(Of String, String)
+        Public ReadOnly Offered As New Dictionary(Of String, String())
+
+        Private Sub Answer() Handles oTimer.Tick
+            For Each oDialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                If TypeOf oDialog Is AssignComponentType Then
+                    For Each oCombo As ComboBox In CType(oDialog, AssignComponentType).TableTypes.Controls.OfType(Of ComboBox)()
+                        Offered(oCombo.Tag) = oCombo.Items.Cast(Of String)().ToArray()
+                        oCombo.SelectedItem = Choices(oCombo.Tag)
+                    Next
+                    CType(oDialog, AssignComponentType).BtnOK.PerformClick()
+                ElseIf oDialog.GetType().Name = "MessageBoxForm" Then
+                    oDialog.Controls.OfType(Of Button)().First(Function(oButton) oButton.Text.Replace("&", "") = "Yes").PerformClick()
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            oTimer.Dispose()
+        End Sub
+    End Class
+
+    Private Sub OpenAndCheckForUpdates()
+        UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
+        oForm = UpdateLibrary.GetInstance()
+        oForm.Show()
+        oForm.butCheckUpdates.PerformClick()
+        WaitFor(Function() oForm.butCheckUpdates.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub UpdatesAreFoundThenTwoSymbolsAddedAndOneReplaced()
+        OpenAndCheckForUpdates()
+        Assert.Equal({"Cylinders"}, oForm.TVAdd.Nodes.Cast(Of TreeNode)().Select(Function(oNode) oNode.Text))
+        Assert.Equal({"Valves"}, oForm.TVModify.Nodes.Cast(Of TreeNode)().Select(Function(oNode) oNode.Text))
+
+        ' A folder's new symbols, both selected and added; Cylinder is assigned to Actuator.
+        oForm.PopulateImages(oForm.TVAdd.Nodes(0), True)
+        Assert.Equal({"C1", "C2"}, oForm.LstViewImages.Items.Cast(Of ListViewItem)().Select(Function(oItem) oItem.Name))
+        For Each oItem As ListViewItem In oForm.LstViewImages.Items
+            oItem.Selected = True
+        Next
+        Using oAnswers As New DialogAnswers
+            oAnswers.Choices("Cylinder") = "Actuator"
+            oForm.BtnUpSelectedSymbols.PerformClick()
+            WaitFor(Function() oForm.butCheckUpdates.Enabled AndAlso oAnswers.Offered.Count = 1)
+        End Using
+        Assert.True(File.Exists(Path.Combine(SymbolsPath, "Cylinders", "Cylindersgif", "C2.gif")))
+        Assert.Equal("C2 Green", File.ReadAllText(Path.Combine(SymbolsPath, "Cylinders", "Cylindersdwg", "C2.dwg")))
+        Assert.Equal(2L, Query(LibraryFile, "SELECT COUNT(*) FROM GN_PAGEDATA WHERE ComponentTypeID = 5 AND NodeID = (SELECT NodeID FROM GN_MENUDATA WHERE NodeName = 'Double acting' AND ParentID = (SELECT NodeID FROM GN_MENUDATA WHERE FolderID = '00000000-0000-0000-0000-000000000003'))"))
+        Assert.NotNull(Query(LibraryFile, "SELECT Update_Date FROM Last_Update_Info WHERE Item_Name = 'Server_Time_DWG'"))
+        Run(LibraryFile, "UPDATE Last_Update_Info SET Update_Date = '2020-01-02 08:00:00'")
+
+        ' The modified symbol replaced from the list's context menu.
+        oForm.TabControl1.SelectedIndex = 1
+        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
+        oForm.LstViewImages.Items(0).Focused = True
+        oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
+        Assert.Equal("V2 Green", File.ReadAllText(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg")))
+        Assert.Equal(#5/1/2024 12:00:00 PM#, CDate(Query(LibraryFile, "SELECT DateModified FROM GN_PAGEDATA WHERE DrawingName = 'V2'")))
+        Assert.Equal("VEST", Query(LibraryFile, "SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'V2'"))
+        Assert.NotEqual(#1/2/2020 8:00:00 AM#, CDate(Query(LibraryFile, "SELECT Update_Date FROM Last_Update_Info WHERE Item_Name = 'Server_Time_DWG'")))
+        Assert.Equal(0, oForm.LstViewImages.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub MissingComponentTypesAreAssignedWithinTheirApplication()
+        ' PC1 is pneumatic, of a type the library lacks; C3's type Pump has another ID in the service.
+        Run(Path.Combine(ServiceFolder, "Hydraulic Symbols", "MenuData", "HydraulicGenericData.mdb"),
+            "INSERT INTO GN_PAGEDATA VALUES ('PC1',4,'Cylinders',0,4,2,'2024-06-01 12:00:00','2024-06-01 12:00:00',3,'VEST','2024-06-01 12:00:00'), ('C3',4,'Cylinders',0,12,1,'2024-06-01 12:00:00','2024-06-01 12:00:00',4,'VEST','2024-06-01 12:00:00')")
+        Run(Path.Combine(ServiceFolder, "ComponentData.mdb"), "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, HasSymbol, ApplicationID) VALUES (12,'Pump',1,1)")
+        SaveSymbol(Path.Combine(ServiceFolder, "Hydraulic Symbols", "Symbols"), "Cylinders", "PC1", Color.Blue)
+        SaveSymbol(Path.Combine(ServiceFolder, "Hydraulic Symbols", "Symbols"), "Cylinders", "C3", Color.Blue)
+        OpenAndCheckForUpdates()
+
+        Using oAnswers As New DialogAnswers
+            oAnswers.Choices("Cylinder") = "Actuator"
+            oAnswers.Choices("Pneumatic Cylinder") = "Air Cylinder"
+            oForm.BtnWholeLib.PerformClick()
+            WaitFor(Function() oForm.butCheckUpdates.Enabled AndAlso oAnswers.Offered.Count = 2)
+            Assert.Equal({"Air Cylinder"}, oAnswers.Offered("Pneumatic Cylinder"))
+        End Using
+        For Each Symbol As String() In {({"C1", "5"}), ({"PC1", "6"}), ({"C3", "2"})}
+            Assert.Equal(CLng(Symbol(1)), Query(LibraryFile, "SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = '" & Symbol(0) & "'"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub OnlySymbolsTheLibraryLacksAreNewAndOnlyChangedOnesModified()
+        Dim oServer As New DataTable, oLocal As New DataTable
+        For Each oTable As DataTable In {oServer, oLocal}
+            oTable.Columns.Add("DrawingName", GetType(String))
+            oTable.Columns.Add("NodeID", GetType(Integer))
+            oTable.Columns.Add("DateModified", GetType(Date))
+        Next
+        oServer.Rows.Add("A", 1, #1/1/2020#) : oServer.Rows.Add("B", 1, #5/1/2024#) : oServer.Rows.Add("C", 2, #6/1/2024#) : oServer.Rows.Add("E", 3, #1/1/2020#)
+        oLocal.Rows.Add("A", 1, #1/1/2020#) : oLocal.Rows.Add("B", 1, #1/1/2020#) : oLocal.Rows.Add("D", 1, #1/1/2020#) : oLocal.Rows.Add("E", 2, #1/1/2020#)
+        UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
+        Using oList As New UpdateLibrary
+            Dim oNew As DataTable = oList.FetchNewSymbolsFromServer(oServer.Copy(), oLocal.Copy())
+            Dim oModified As DataTable = oList.FetchModifiedSymbolsFromServer(oList.FetchNewAndModifiedSymbolsFromServer(oServer, oLocal), oNew)
+            Assert.Equal({"C"}, oNew.Rows.Cast(Of DataRow)().Select(Function(oRow) oRow(0)))
+            Assert.Equal({"B", "E"}, oModified.Rows.Cast(Of DataRow)().Select(Function(oRow) oRow(0)))
+        End Using
+    End Sub
+End Class
