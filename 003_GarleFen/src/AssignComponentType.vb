@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 
 Imports HyDrawSystem
 Imports HyDrawDataManger
-Imports HyDrawLibraryManager.AddGeometry
+Imports HyDrawLibraryManager_AddGeometry
 
 ''' <summary>
 ''' Lets the user give each component type of the symbol service that the installed library lacks

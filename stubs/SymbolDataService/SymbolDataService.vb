@@ -38,15 +38,15 @@ Public Class SymbolDataService
 #Region "Folder"
     Private Function Query(ByVal DatabaseFile As String, ByVal TableName As String, ByVal Sql As String, ByVal ParamArray Values() As Object) As DataTable
         Dim oTable As New DataTable(TableName)
-        Using oCmd As New OleDbCommand(Sql, New OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & DatabaseFile))
+        Using oConn As New OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & DatabaseFile)
+            oConn.Open()
+            Dim oCmd As New OleDbCommand(Sql, oConn)
             For Each oValue As Object In Values
                 oCmd.Parameters.AddWithValue("?", oValue)
             Next
-            oCmd.Connection.Open()
             Using oAdapter As New OleDbDataAdapter(oCmd)
                 oAdapter.Fill(oTable)
             End Using
-            oCmd.Connection.Close()
         End Using
         Return oTable
     End Function
