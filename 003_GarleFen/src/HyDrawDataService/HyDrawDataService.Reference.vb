@@ -359,12 +359,26 @@ Namespace HyDrawDataService
             MyBase.New(binding, remoteAddress)
         End Sub
         
+        ''' <summary>
+        ''' Runs a call without the caller's synchronization context: Mono's HTTP client may post the
+        ''' end of a request to it, and a window's thread that waits for the call never runs it.
+        ''' </summary>
+        Private Function WithoutContext(Of T)(ByVal Operation As System.Func(Of T)) As T
+            Dim Context As System.Threading.SynchronizationContext = System.Threading.SynchronizationContext.Current
+            System.Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+            Try
+                Return Operation()
+            Finally
+                System.Threading.SynchronizationContext.SetSynchronizationContext(Context)
+            End Try
+        End Function
+        
         Public Function GetComponentTypesWithSymbol(ByVal ApplicationID As Integer) As System.Data.DataTable Implements IHyDrawDataService.GetComponentTypesWithSymbol
-            Return MyBase.Channel.GetComponentTypesWithSymbol(ApplicationID)
+            Return WithoutContext(Function() MyBase.Channel.GetComponentTypesWithSymbol(ApplicationID))
         End Function
         
         Public Function GetComponentTypesWithSymbol_UNI(ByVal SerialNo As String, ByVal ApplicationID As Integer, ByVal SymbolTypesOnly As Boolean, ByVal Language As String) As System.Data.DataTable Implements IHyDrawDataService.GetComponentTypesWithSymbol_UNI
-            Return MyBase.Channel.GetComponentTypesWithSymbol_UNI(SerialNo, ApplicationID, SymbolTypesOnly, Language)
+            Return WithoutContext(Function() MyBase.Channel.GetComponentTypesWithSymbol_UNI(SerialNo, ApplicationID, SymbolTypesOnly, Language))
         End Function
         
         Public Function TotalUpdatedSymbols(ByVal LibraryName As String, ByVal UpdatedServerDate As Date, ByRef LastModifiedDateOnServer As Date) As Integer Implements IHyDrawDataService.TotalUpdatedSymbols
@@ -372,19 +386,19 @@ Namespace HyDrawDataService
         End Function
         
         Public Function FetchMenuDataTable(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DiskID As String) As System.Data.DataTable Implements IHyDrawDataService.FetchMenuDataTable
-            Return MyBase.Channel.FetchMenuDataTable(SerialNo, LibraryName, DiskID)
+            Return WithoutContext(Function() MyBase.Channel.FetchMenuDataTable(SerialNo, LibraryName, DiskID))
         End Function
         
         Public Function FetchImages(ByVal LibraryName As String, ByVal UpdatedServerDate As Date) As ImageData() Implements IHyDrawDataService.FetchImages
-            Return MyBase.Channel.FetchImages(LibraryName, UpdatedServerDate)
+            Return WithoutContext(Function() MyBase.Channel.FetchImages(LibraryName, UpdatedServerDate))
         End Function
         
         Public Function FetchUpdatedVisioFiles(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal UpdatedServerDate As Date, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchUpdatedVisioFiles
-            Return MyBase.Channel.FetchUpdatedVisioFiles(LibraryName, DrawingNames, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile)
+            Return WithoutContext(Function() MyBase.Channel.FetchUpdatedVisioFiles(LibraryName, DrawingNames, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile))
         End Function
         
         Public Function FetchNewVisioFiles(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal UpdatedServerDate As Date, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchNewVisioFiles
-            Return MyBase.Channel.FetchNewVisioFiles(LibraryName, DrawingNames, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile)
+            Return WithoutContext(Function() MyBase.Channel.FetchNewVisioFiles(LibraryName, DrawingNames, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile))
         End Function
         
         Public Function FetchDatabaseForModifiedSymbolsAndServerDate(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, ByVal DiskID As String) As System.Data.DataTable Implements IHyDrawDataService.FetchDatabaseForModifiedSymbolsAndServerDate
@@ -396,51 +410,51 @@ Namespace HyDrawDataService
         End Function
         
         Public Function GetNumberOfUpdates_newByLibraryName(ByVal LibraryName As String) As System.Data.DataTable Implements IHyDrawDataService.GetNumberOfUpdates_newByLibraryName
-            Return MyBase.Channel.GetNumberOfUpdates_newByLibraryName(LibraryName)
+            Return WithoutContext(Function() MyBase.Channel.GetNumberOfUpdates_newByLibraryName(LibraryName))
         End Function
         
         Public Function FetchImages_new(ByVal LibraryName As String, ByVal NewSymbols As System.Data.DataTable, ByVal ModifiedSymbols As System.Data.DataTable) As ImageData() Implements IHyDrawDataService.FetchImages_new
-            Return MyBase.Channel.FetchImages_new(LibraryName, NewSymbols, ModifiedSymbols)
+            Return WithoutContext(Function() MyBase.Channel.FetchImages_new(LibraryName, NewSymbols, ModifiedSymbols))
         End Function
         
         Public Function FetchUpdatedVisioFiles_new(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal ModifiedSymbols As System.Data.DataTable, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchUpdatedVisioFiles_new
-            Return MyBase.Channel.FetchUpdatedVisioFiles_new(LibraryName, DrawingNames, IsWholeLibUpdated, ModifiedSymbols, IsVisioFile)
+            Return WithoutContext(Function() MyBase.Channel.FetchUpdatedVisioFiles_new(LibraryName, DrawingNames, IsWholeLibUpdated, ModifiedSymbols, IsVisioFile))
         End Function
         
         Public Function FetchNewVisioFiles_new(ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal NewSymbols As System.Data.DataTable, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchNewVisioFiles_new
-            Return MyBase.Channel.FetchNewVisioFiles_new(LibraryName, DrawingNames, IsWholeLibUpdated, NewSymbols, IsVisioFile)
+            Return WithoutContext(Function() MyBase.Channel.FetchNewVisioFiles_new(LibraryName, DrawingNames, IsWholeLibUpdated, NewSymbols, IsVisioFile))
         End Function
         
         Public Function FetchDatabaseForModifiedSymbolsAndServerDate_new(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal DiskID As String, ByVal ModifiedSymbols As System.Data.DataTable) As System.Data.DataTable Implements IHyDrawDataService.FetchDatabaseForModifiedSymbolsAndServerDate_new
-            Return MyBase.Channel.FetchDatabaseForModifiedSymbolsAndServerDate_new(SerialNo, LibraryName, DrawingNames, IsWholeLibUpdated, DiskID, ModifiedSymbols)
+            Return WithoutContext(Function() MyBase.Channel.FetchDatabaseForModifiedSymbolsAndServerDate_new(SerialNo, LibraryName, DrawingNames, IsWholeLibUpdated, DiskID, ModifiedSymbols))
         End Function
         
         Public Function FetchDatabaseForNewSymbolsAndServerDate_new(ByVal SerialNo As String, ByVal LibraryName As String, ByVal DrawingNames() As Object, ByVal IsWholeLibUpdated As Boolean, ByVal DiskID As String, ByVal NewSymbols As System.Data.DataTable) As System.Data.DataTable Implements IHyDrawDataService.FetchDatabaseForNewSymbolsAndServerDate_new
-            Return MyBase.Channel.FetchDatabaseForNewSymbolsAndServerDate_new(SerialNo, LibraryName, DrawingNames, IsWholeLibUpdated, DiskID, NewSymbols)
+            Return WithoutContext(Function() MyBase.Channel.FetchDatabaseForNewSymbolsAndServerDate_new(SerialNo, LibraryName, DrawingNames, IsWholeLibUpdated, DiskID, NewSymbols))
         End Function
         
         Public Function GetDateModifiedOfSelectedItemByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As Date Implements IHyDrawDataService.GetDateModifiedOfSelectedItemByLibraryName
-            Return MyBase.Channel.GetDateModifiedOfSelectedItemByLibraryName(LibraryName, DrawingName)
+            Return WithoutContext(Function() MyBase.Channel.GetDateModifiedOfSelectedItemByLibraryName(LibraryName, DrawingName))
         End Function
         
         Public Function GetVESTModifiedOfSelectedItemByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As Date Implements IHyDrawDataService.GetVESTModifiedOfSelectedItemByLibraryName
-            Return MyBase.Channel.GetVESTModifiedOfSelectedItemByLibraryName(LibraryName, DrawingName)
+            Return WithoutContext(Function() MyBase.Channel.GetVESTModifiedOfSelectedItemByLibraryName(LibraryName, DrawingName))
         End Function
         
         Public Function GetDateCreatedOfSelectedItemByLibrary(ByVal LibraryName As String, ByVal DrawingName As String) As Date Implements IHyDrawDataService.GetDateCreatedOfSelectedItemByLibrary
-            Return MyBase.Channel.GetDateCreatedOfSelectedItemByLibrary(LibraryName, DrawingName)
+            Return WithoutContext(Function() MyBase.Channel.GetDateCreatedOfSelectedItemByLibrary(LibraryName, DrawingName))
         End Function
         
         Public Function GetComponentTypeIDByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As Integer Implements IHyDrawDataService.GetComponentTypeIDByLibraryName
-            Return MyBase.Channel.GetComponentTypeIDByLibraryName(LibraryName, DrawingName)
+            Return WithoutContext(Function() MyBase.Channel.GetComponentTypeIDByLibraryName(LibraryName, DrawingName))
         End Function
         
         Public Function GetCompTypeFromCompTypeID(ByVal ComponentTypeID As Integer) As String Implements IHyDrawDataService.GetCompTypeFromCompTypeID
-            Return MyBase.Channel.GetCompTypeFromCompTypeID(ComponentTypeID)
+            Return WithoutContext(Function() MyBase.Channel.GetCompTypeFromCompTypeID(ComponentTypeID))
         End Function
         
         Public Function GetPathByLibraryName(ByVal LibraryName As String, ByVal DrawingName As String) As String Implements IHyDrawDataService.GetPathByLibraryName
-            Return MyBase.Channel.GetPathByLibraryName(LibraryName, DrawingName)
+            Return WithoutContext(Function() MyBase.Channel.GetPathByLibraryName(LibraryName, DrawingName))
         End Function
     End Class
 End Namespace
