@@ -8,7 +8,7 @@ Imports HyDrawLibraryManager_Utility
 ''' The Update Symbol Library dialog (003) against the symbol data service stand-in, hosted on a free
 ''' loopback port over a service folder. The installed library has V1 and V2 (Valves) and P1 (Pumps);
 ''' the service has V2 changed and C1, C2 new in Cylinders\Double acting, of its type Cylinder, which
-''' the installed library lacks (it has Valve 1, Pump 2, Actuator 5).
+''' the installed library lacks (it has Valve 1, Pump 2, Actuator 5 and the pneumatic Air Cylinder 6).
 ''' </summary>
 Public Class UpdateLibraryTests
     Implements IDisposable
