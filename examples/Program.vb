@@ -4,7 +4,7 @@ Imports VelraLor
 
 ''' <summary>
 ''' The host's part for each library of this project, as the Library Manager program would do it.
-''' The first argument names the part: Utility, ImportfromExcel.
+''' The first argument names the part: Utility, ImportfromExcel, UpdateLibrary.
 ''' </summary>
 Module Program
     <STAThread>
@@ -27,8 +27,11 @@ Module Program
                 Console.WriteLine("Result: " & oImport.ShowDialog().ToString())
                 Dim newIDs As Integer() = oImport.NewModelCodeIDArray()
                 Console.WriteLine("New model IDs: " & If(newIDs Is Nothing, "none", String.Join(", ", newIDs)))
+            Case "UpdateLibrary"
+                GarleFen.UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
+                Application.Run(GarleFen.UpdateLibrary.GetInstance())
             Case Else
-                Console.WriteLine("Usage: Examples.exe Utility [itemID] | ImportfromExcel [appID] [componentType]")
+                Console.WriteLine("Usage: Examples.exe Utility [itemID] | ImportfromExcel [appID] [componentType] | UpdateLibrary")
                 Return 1
         End Select
         Return 0

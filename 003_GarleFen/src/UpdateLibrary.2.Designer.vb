@@ -355,13 +355,13 @@ Partial Class UpdateLibrary
             Dim StrToBeDeletedNode As TreeNode = node
             Try
                 node = node.Parent
-                If IsNothing(StrToBeDeletedNode) Then
+                If Not IsNothing(StrToBeDeletedNode) Then
                     TVModify.Nodes.Remove(StrToBeDeletedNode)
                 End If
                 Call DeleteNode(node)
             Catch excep As Exception
                 Try
-                    If IsNothing(StrToBeDeletedNode) Then
+                    If Not IsNothing(StrToBeDeletedNode) Then
                         TVModify.Nodes.Remove(StrToBeDeletedNode)
                         Exit Sub
                     End If
@@ -616,7 +616,7 @@ Partial Class UpdateLibrary
 
             Exit Sub
         End If
-        Dim tmpColl As New ListView.ListViewItemCollection(LstViewImages)
+        Dim tmpColl As ListView.ListViewItemCollection = LstViewImages.Items
         Dim str As String = tmpColl(e.ItemIndex).Tag
 
         If Not e.Item.Name = String.Empty Then
