@@ -41,14 +41,6 @@ Public Class FAccssories
         Lblmsg.Visible = DataGridView1.Rows.Count = 0
     End Sub
 
-    ''' <summary>
-    ''' The application of a library, by the names the import uses: 1, 2 or 3 for the hydraulic,
-    ''' pneumatic and electrical symbols, otherwise 0 (every application).
-    ''' </summary>
-    Private Function FindAppID(ByVal LibraryName As String) As Integer
-        Return Array.IndexOf({"Hydraulic Symbols", "Pneumatic Symbols", "Electrical Symbols"}, LibraryName) + 1
-    End Function
-
     Private Function FillTable(ByVal DataFile As String, ByVal Sql As String) As DataTable
         Dim dt As New DataTable
         Using dataAdapter As New OleDbDataAdapter(Sql, "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & DataFile)

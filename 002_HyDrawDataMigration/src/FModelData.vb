@@ -268,20 +268,6 @@ Public Class FModelData
         End Using
         Return dt
     End Function
-    ''' <summary>
-    ''' The application of a library, by the names the import uses: 1, 2 or 3 for the hydraulic,
-    ''' pneumatic and electrical symbols, otherwise 0.
-    ''' </summary>
-    Private Function FindAppID(ByVal LibraryName As String) As Integer
-        If LibraryName = "Hydraulic Symbols" Then
-            Return 1
-        ElseIf LibraryName = "Pneumatic Symbols" Then
-            Return 2
-        ElseIf LibraryName = "Electrical Symbols" Then
-            Return 3
-        End If
-        Return 0
-    End Function
     Private Function List(Path As String, Index As Integer) As DataTable
         OpenSourceConnection(Path)
         Lblmsg.Visible = False

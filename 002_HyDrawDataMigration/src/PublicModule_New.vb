@@ -39,6 +39,14 @@ Module PublicModule_New
     Public tempMenuDataTable As New DataTable
 
     ''' <summary>
+    ''' The application of a library, by the names the import uses: 1, 2 or 3 for the hydraulic,
+    ''' pneumatic and electrical symbols, otherwise 0 (every application).
+    ''' </summary>
+    Public Function FindAppID(ByVal LibraryName As String) As Integer
+        Return Array.IndexOf({"Hydraulic Symbols", "Pneumatic Symbols", "Electrical Symbols"}, LibraryName) + 1
+    End Function
+
+    ''' <summary>
     ''' Keeps the caller's list itself, so later changes to it are seen through RepDrNameColl.
     ''' </summary>
     Public Sub GetReplaceDrName(ByVal NewColl As List(Of String))
