@@ -36,23 +36,6 @@ Public Class AccessoriesAndCADTests
         File.WriteAllText(Path.Combine(SourceCAD, "Hyd", "v200.dwg"), "v200")
     End Sub
 
-    ''' <summary>
-    ''' Clicks the button of the next message box, from a timer that runs while it waits.
-    ''' </summary>
-    Private Shared Sub Answer(ByVal ButtonText As String)
-        Dim oTimer As New Timer With {.Interval = 100}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                        For Each oButton As Button In oForm.Controls.OfType(Of Button).Where(Function(b) b.Text.Replace("&", "") = ButtonText).ToArray()
-                                            oTimer.Stop()
-                                            oButton.PerformClick()
-                                            Return
-                                        Next
-                                    Next
-                                End Sub
-        oTimer.Start()
-    End Sub
-
     Private Function InstalledValue(ByVal Database As String, ByVal Sql As String) As Object
         Return Query(Path.Combine(Installed, Database), Sql)
     End Function

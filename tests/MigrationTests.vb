@@ -33,23 +33,6 @@ Public Class MigrationTests
             "INSERT INTO Document VALUES (1, 'v100.pdf', 1, 1), (2, 'v200.pdf', 1, 1)")
     End Sub
 
-    ''' <summary>
-    ''' Clicks the button of the next message box, from a timer that runs while it waits.
-    ''' </summary>
-    Friend Shared Sub Answer(ByVal ButtonText As String)
-        Dim oTimer As New Timer With {.Interval = 100}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                        For Each oButton As Button In oForm.Controls.OfType(Of Button).Where(Function(b) b.Text.Replace("&", "") = ButtonText).ToArray()
-                                            oTimer.Stop()
-                                            oButton.PerformClick()
-                                            Return
-                                        Next
-                                    Next
-                                End Sub
-        oTimer.Start()
-    End Sub
-
     Private Function InstalledValue(ByVal Sql As String) As Object
         Return Query(InstalledComponents, Sql)
     End Function

@@ -23,4 +23,21 @@ Public Module TestEnvironment
         Root()
         Return New CUtility()
     End Function
+
+    ''' <summary>
+    ''' Clicks the button of the next message box, from a timer that runs while it waits.
+    ''' </summary>
+    Public Sub Answer(ByVal ButtonText As String)
+        Dim oTimer As New Timer With {.Interval = 100}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        For Each oButton As Button In oForm.Controls.OfType(Of Button).Where(Function(b) b.Text.Replace("&", "") = ButtonText).ToArray()
+                                            oTimer.Stop()
+                                            oButton.PerformClick()
+                                            Return
+                                        Next
+                                    Next
+                                End Sub
+        oTimer.Start()
+    End Sub
 End Module
