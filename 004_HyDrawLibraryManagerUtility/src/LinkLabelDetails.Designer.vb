@@ -69,7 +69,7 @@ Partial Class LinkLabelDetails
         'Label3
         '
         Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(12, 52)
+        Me.Label3.Location = New System.Drawing.Point(12, 132)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(110, 13)
         Me.Label3.TabIndex = 4
@@ -78,7 +78,7 @@ Partial Class LinkLabelDetails
         'LblPP
         '
         Me.LblPP.AutoSize = True
-        Me.LblPP.Location = New System.Drawing.Point(130, 52)
+        Me.LblPP.Location = New System.Drawing.Point(130, 132)
         Me.LblPP.Name = "LblPP"
         Me.LblPP.Size = New System.Drawing.Size(400, 13)
         Me.LblPP.TabIndex = 5
@@ -87,7 +87,7 @@ Partial Class LinkLabelDetails
         'Label4
         '
         Me.Label4.AutoSize = True
-        Me.Label4.Location = New System.Drawing.Point(12, 72)
+        Me.Label4.Location = New System.Drawing.Point(12, 52)
         Me.Label4.Name = "Label4"
         Me.Label4.Size = New System.Drawing.Size(110, 13)
         Me.Label4.TabIndex = 6
@@ -96,7 +96,7 @@ Partial Class LinkLabelDetails
         'LblDC
         '
         Me.LblDC.AutoSize = True
-        Me.LblDC.Location = New System.Drawing.Point(130, 72)
+        Me.LblDC.Location = New System.Drawing.Point(130, 52)
         Me.LblDC.Name = "LblDC"
         Me.LblDC.Size = New System.Drawing.Size(400, 13)
         Me.LblDC.TabIndex = 7
@@ -105,7 +105,7 @@ Partial Class LinkLabelDetails
         'Label5
         '
         Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(12, 92)
+        Me.Label5.Location = New System.Drawing.Point(12, 72)
         Me.Label5.Name = "Label5"
         Me.Label5.Size = New System.Drawing.Size(110, 13)
         Me.Label5.TabIndex = 8
@@ -114,7 +114,7 @@ Partial Class LinkLabelDetails
         'LblDM
         '
         Me.LblDM.AutoSize = True
-        Me.LblDM.Location = New System.Drawing.Point(130, 92)
+        Me.LblDM.Location = New System.Drawing.Point(130, 72)
         Me.LblDM.Name = "LblDM"
         Me.LblDM.Size = New System.Drawing.Size(400, 13)
         Me.LblDM.TabIndex = 9
@@ -123,7 +123,7 @@ Partial Class LinkLabelDetails
         'Label6
         '
         Me.Label6.AutoSize = True
-        Me.Label6.Location = New System.Drawing.Point(12, 112)
+        Me.Label6.Location = New System.Drawing.Point(12, 92)
         Me.Label6.Name = "Label6"
         Me.Label6.Size = New System.Drawing.Size(110, 13)
         Me.Label6.TabIndex = 10
@@ -132,7 +132,7 @@ Partial Class LinkLabelDetails
         'LblMB
         '
         Me.LblMB.AutoSize = True
-        Me.LblMB.Location = New System.Drawing.Point(130, 112)
+        Me.LblMB.Location = New System.Drawing.Point(130, 92)
         Me.LblMB.Name = "LblMB"
         Me.LblMB.Size = New System.Drawing.Size(400, 13)
         Me.LblMB.TabIndex = 11
@@ -141,7 +141,7 @@ Partial Class LinkLabelDetails
         'Label7
         '
         Me.Label7.AutoSize = True
-        Me.Label7.Location = New System.Drawing.Point(12, 132)
+        Me.Label7.Location = New System.Drawing.Point(12, 112)
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(110, 13)
         Me.Label7.TabIndex = 12
@@ -150,7 +150,7 @@ Partial Class LinkLabelDetails
         'LblVM
         '
         Me.LblVM.AutoSize = True
-        Me.LblVM.Location = New System.Drawing.Point(130, 132)
+        Me.LblVM.Location = New System.Drawing.Point(130, 112)
         Me.LblVM.Name = "LblVM"
         Me.LblVM.Size = New System.Drawing.Size(400, 13)
         Me.LblVM.TabIndex = 13
@@ -158,7 +158,7 @@ Partial Class LinkLabelDetails
         '
         'LinkLabelDetails
         '
-        Me.ClientSize = New System.Drawing.Size(540, 156)
+        Me.ClientSize = New System.Drawing.Size(540, 190)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.LblSN)
         Me.Controls.Add(Me.Label2)
