@@ -10,14 +10,8 @@ Public Module TestLibrary
 
     Public Sub MakeDatabase(ByVal DatabaseFile As String, ByVal Schema As String, ByVal ParamArray Statements() As String)
         Directory.CreateDirectory(Path.GetDirectoryName(DatabaseFile))
-        Using oConn As New SqliteConnection("Data Source=" & DatabaseFile)
-            oConn.Open()
-            For Each Sql As String In {File.ReadAllText(Path.Combine(SchemaFolder, Schema & ".sql"))}.Concat(Statements)
-                Using oCmd As New SqliteCommand(Sql, oConn)
-                    oCmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
+        File.WriteAllBytes(DatabaseFile, {})
+        Run(DatabaseFile, {File.ReadAllText(Path.Combine(SchemaFolder, Schema & ".sql"))}.Concat(Statements).ToArray())
     End Sub
 
     ''' <summary>
