@@ -81,7 +81,7 @@ Public Class MigrationTests
     <Fact>
     Public Sub TheSymbolsTabListsTheSourceLibrariesAndWhenTheInstalledOneWasUpdated()
         MakeDatabase(Path.Combine(PublicModule_New.oUtility.SymbolLibraryPath, "Hydraulic Symbols", "MenuData", "HydraulicGenericData.mdb"), "SymbolLibrary",
-                     "INSERT INTO Last_Update_Info VALUES ('Server_Time_DWG', '2024-05-01 10:00:00')")
+                     "UPDATE Last_Update_Info SET Update_Date = '2024-05-01 10:00:00' WHERE Item_Name = 'Server_Time_DWG'")
         UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
         Using oForm As New UpdateLibrary(Path.GetDirectoryName(Source), Path.Combine(Path.GetDirectoryName(Source), "Symbol Library"))
             oForm.Show()
@@ -110,6 +110,15 @@ Public Class MigrationTests
         Dim Names As New Collection From {"Valve4x2", "Valve2x2"}
         PublicModule.ImportmodelDataLinkedtoSymbols(Names, "Hydraulic Symbols")
         Assert.Equal("Valve4x2|5", InstalledValue("SELECT group_concat(SymbolName || '|' || ModelCodeID) FROM SymbolComponentLink"))
+    End Sub
+
+    <Fact>
+    Public Sub HelpOpensTheHelpLinkOfTheLibraryManagersConfigurationAndTheProgramStaysOpen()
+        Using oForm As New FMigrateData
+            oForm.TsbhelpToolStripMenuItem.PerformClick()
+            Assert.Equal("file://" & Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(FMigrateData).Assembly.Location), "..", "..", "..", "..", "stubs", "LibraryManager", "Help.html")), GetType(FMigrateData).GetField("strOnlineHelp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm))
+            Assert.False(oForm.IsDisposed)
+        End Using
     End Sub
 
     <Fact>

@@ -34,7 +34,7 @@ Public Class SymbolsTabTests
         MakeDatabase(InstalledMenuData, "SymbolLibrary",
                      "INSERT INTO GN_MENUDATA VALUES (1, 'Pumps', 0, 0, 1, 'F-P')",
                      "INSERT INTO GN_PAGEDATA VALUES ('Pump1', 1, 'Pumps', 0, 7, 1, '2024-01-01 00:00:00', '2024-01-01 00:00:00', 1, 'VEST', '2024-01-01 00:00:00'), ('Pump2', 1, 'Pumps', 0, 7, 1, '2024-01-01 00:00:00', '2024-02-01 00:00:00', 2, 'Jane', '2024-01-01 00:00:00'), ('Motor', 1, 'Pumps', 0, 7, 1, '2024-01-01 00:00:00', '2024-01-01 00:00:00', 3, 'VEST', '2024-01-01 00:00:00')",
-                     "INSERT INTO Last_Update_Info VALUES ('Server_Time_DWG', '2024-05-01 10:00:00')")
+                     "UPDATE Last_Update_Info SET Update_Date = '2024-05-01 10:00:00' WHERE Item_Name = 'Server_Time_DWG'")
         For Each Symbol As String In {"Valves\Valve2x2", "Valves\Valve4x2", "Pumps\Pump1", "Pumps\Pump2", "Pumps\Motor"}
             Dim Folder As String = Path.Combine(PublicModule.SourceSymbolLibraryPath, "Hydraulic Symbols", "Symbols", Symbol.Split("\"c)(0), Symbol.Split("\"c)(0))
             Directory.CreateDirectory(Folder & "gif")
