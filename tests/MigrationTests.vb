@@ -61,6 +61,42 @@ Public Class MigrationTests
     End Sub
 
     <Fact>
+    Public Sub ChangeComponentTypeListsTheSourceLibrarysTypesAndTheModelIsImportedWithTheOneChosen()
+        Run(SourceComponents, "INSERT INTO ComponentTypes VALUES (9, 'Check Valve', 'CV', 1, 1, 0)")
+        Run(InstalledComponents, "INSERT INTO ComponentTypes VALUES (3, 'Motor', 'M', 1, 1, 0)")
+        Directory.CreateDirectory(Path.Combine(Path.GetDirectoryName(Source), "Symbol Library"))
+        Using oMigrate As New FMigrateData
+            oMigrate.TxtDataPath.Text = Path.GetDirectoryName(Source)
+            Assert.True(GetType(FMigrateData).GetMethod("ValidatePath", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oMigrate, Nothing))
+        End Using
+        Dim Listed As String = Nothing
+        Using oForm As New FModelData
+            oForm.Show()
+            Application.DoEvents()
+            For Each oRow As DataGridViewRow In oForm.DataGridView1.Rows
+                oRow.Selected = oRow.Cells(0).Value = "V-100"
+            Next
+            Dim oTimer As New Timer With {.Interval = 100}
+            AddHandler oTimer.Tick, Sub()
+                                        For Each oDialog As VelraLor.FAssignComponentType In Application.OpenForms.OfType(Of VelraLor.FAssignComponentType).ToArray()
+                                            oTimer.Stop()
+                                            Dim oList As ListBox = oDialog.Controls.Find("ListBox1", True)(0)
+                                            Listed = String.Join(",", oList.Items.Cast(Of String))
+                                            oList.SelectedItem = "Check Valve"
+                                            CType(oDialog.Controls.Find("BtnOK", True)(0), Button).PerformClick()
+                                            oDialog.Close()
+                                        Next
+                                    End Sub
+            oTimer.Start()
+            oForm.BtnAssignCompType.PerformClick()
+            Answer("Yes")
+            oForm.BtnOk.PerformClick()
+        End Using
+        Assert.Equal("Check Valve,Fitting,Valve", Listed)
+        Assert.Equal("Check Valve", InstalledValue("SELECT t.ComponentType FROM Components c, ComponentTypes t WHERE c.ComponentTypeID = t.ComponentTypeID AND c.ModelCode = 'V-100'"))
+    End Sub
+
+    <Fact>
     Public Sub TheDocumentsTabImportsTheSelectedDocuments()
         Using oForm As New FDocuments
             oForm.Show()

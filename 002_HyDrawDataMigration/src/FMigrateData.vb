@@ -178,6 +178,7 @@ Public Class FMigrateData
             ' values in place.
             DestinationDataPath = PublicModule_New.oUtility.DataPath
             SourceDataPath = TxtDataPath.Text.Trim & "\Data"
+            FAssignComponentType.SetDataPath(SourceDataPath)
             SourceSymbolLibraryPath = TxtDataPath.Text.Trim & "\Symbol Library"
             Return True
         End If
