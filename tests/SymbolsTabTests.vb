@@ -124,7 +124,7 @@ Public Class SymbolsTabTests
             Answer("Yes")
             oForm.ChkExclude.Checked = False
             Assert.Equal("Pump1,Pump2", Listed(oForm))
-            oForm.LstViewImages.FocusedItem = oForm.LstViewImages.Items("Pump2")
+            RightClick(oForm.LstViewImages, "Pump2")
             Answer("No")
             oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
             Assert.Equal("Jane", InstalledValue("SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'Pump2'"))

@@ -25,6 +25,14 @@ Public Module TestEnvironment
     End Function
 
     ''' <summary>
+    ''' Right-clicks the list's item, as a user does to open its context menu.
+    ''' </summary>
+    Public Sub RightClick(ByVal oList As ListView, ByVal Name As String)
+        Dim Bounds As Drawing.Rectangle = oList.Items(Name).Bounds
+        GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oList, {New MouseEventArgs(MouseButtons.Right, 1, Bounds.X + 5, Bounds.Y + 5, 0)})
+    End Sub
+
+    ''' <summary>
     ''' Clicks the button of the next message box, from a timer that runs while it waits.
     ''' </summary>
     Public Sub Answer(ByVal ButtonText As String)

@@ -150,7 +150,8 @@ Public Class UpdateLibraryTests
         ' The modified symbol replaced from the list's context menu.
         oForm.TabControl1.SelectedIndex = 1
         oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
-        oForm.LstViewImages.Items(0).Focused = True
+        oForm.LstViewImages.Items("V2").Selected = True
+        RightClick(oForm.LstViewImages, "V2")
         oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
         Assert.Equal("V2 Green", File.ReadAllText(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg")))
         Assert.Equal(#5/1/2024 12:00:00 PM#, CDate(Query(LibraryFile, "SELECT DateModified FROM GN_PAGEDATA WHERE DrawingName = 'V2'")))

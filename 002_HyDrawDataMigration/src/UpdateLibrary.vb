@@ -464,7 +464,11 @@ Partial Public Class UpdateLibrary
     End Sub
 
     Private Sub LstViewImages_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LstViewImages.MouseUp
-        If e.Button = Windows.Forms.MouseButtons.Right AndAlso LstViewImages.Items.Count > 0 Then ContextMenuSelect.Show(LstViewImages, New Point(e.X, e.Y))
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso LstViewImages.Items.Count > 0 Then
+            ' The menu acts on the focused item, which Windows, but not Mono, moves to the item right-clicked.
+            LstViewImages.FocusedItem = LstViewImages.GetItemAt(e.X, e.Y)
+            ContextMenuSelect.Show(LstViewImages, New Point(e.X, e.Y))
+        End If
     End Sub
 
     ''' <summary>

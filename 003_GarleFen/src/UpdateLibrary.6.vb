@@ -80,6 +80,8 @@ Partial Public Class UpdateLibrary
     'This Event Handler displays the popupmenu context menu
     Private Sub LstViewImages_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LstViewImages.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Right AndAlso LstViewImages.Items.Count > 0 Then
+            ' The menu acts on the focused item, which Windows, but not Mono, moves to the item right-clicked.
+            LstViewImages.FocusedItem = LstViewImages.GetItemAt(e.X, e.Y)
             ContextMenuSelect.Show(LstViewImages, New Point(e.X, e.Y))
             ' CollDrgNames must already exist here. The second menu entry is enabled only when it
             ' holds at least one name.
