@@ -161,6 +161,39 @@ Public Class UpdateLibraryTests
     End Sub
 
     <Fact>
+    Public Sub EachFolderClickedShowsItsImagesAtTheFirstClick()
+        Run(Path.Combine(ServiceFolder, "Hydraulic Symbols", "MenuData", "HydraulicGenericData.mdb"),
+            "INSERT INTO GN_MENUDATA VALUES (5,'Motors',0,0,4,'00000000-0000-0000-0000-000000000005')",
+            "INSERT INTO GN_PAGEDATA VALUES ('M1',5,'Motors',0,2,1,'2024-06-01 12:00:00','2024-06-01 12:00:00',1,'VEST','2024-06-01 12:00:00')")
+        SaveSymbol(Path.Combine(ServiceFolder, "Hydraulic Symbols", "Symbols"), "Motors", "M1", Color.Blue)
+        OpenAndCheckForUpdates()
+        For Each Folder As String() In {({"Motors", "M1"}), ({"Cylinders", "C1,C2"}), ({"Motors", "M1"})}
+            Dim oNode As TreeNode = oForm.TVAdd.Nodes.Cast(Of TreeNode)().Single(Function(o) o.Text = Folder(0))
+            For Each Handler As String In {"OnMouseDown", "OnMouseUp"}
+                GetType(Control).GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm.TVAdd, {New MouseEventArgs(MouseButtons.Left, 1, oNode.Bounds.X + 5, oNode.Bounds.Y + 5, 0)})
+            Next
+            Application.DoEvents()
+            Assert.Equal(Folder(1), String.Join(",", oForm.LstViewImages.Items.Cast(Of ListViewItem)().Select(Function(oItem) oItem.Name)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AfterNoAtTheCloseWarningTheDialogStillChecksForUpdates()
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
+        oForm.LstViewImages.Items("V2").Selected = True
+        RightClick(oForm.LstViewImages, "V2")
+        oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
+        Answer("No")
+        oForm.Close()
+        Assert.False(oForm.IsDisposed)
+        oForm.butCheckUpdates.PerformClick()
+        WaitFor(Function() oForm.butCheckUpdates.Enabled)
+        Assert.Equal({"Cylinders"}, oForm.TVAdd.Nodes.Cast(Of TreeNode)().Select(Function(oNode) oNode.Text))
+    End Sub
+
+    <Fact>
     Public Sub MissingComponentTypesAreAssignedWithinTheirApplication()
         ' PC1 is pneumatic, of a type the library lacks; C3's type Pump has another ID in the service.
         Run(Path.Combine(ServiceFolder, "Hydraulic Symbols", "MenuData", "HydraulicGenericData.mdb"),

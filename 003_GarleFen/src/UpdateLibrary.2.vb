@@ -85,8 +85,8 @@ Partial Public Class UpdateLibrary
                 msg = msg + Environment.NewLine + resManager.GetString("AreYouSureYouWantToCloseTheProgram")
 
                 ' Answering No cancels the close and returns before myInstance is released, so the
-                ' form and its instance stay usable.
-                If MsgBox(msg, vbYesNo, Me.Text) = MsgBoxResult.No Then e.Cancel = True : Exit Sub
+                ' form and its instance stay usable, its workers' results no longer ignored.
+                If MsgBox(msg, vbYesNo, Me.Text) = MsgBoxResult.No Then e.Cancel = True : isFormClosed = False : Exit Sub
             End If
         End If
         ' Clearing the reference makes later checks of myInstance see Nothing.

@@ -574,6 +574,9 @@ Partial Public Class UpdateLibrary
         ' Only clicks right of the node's left edge load images, so clicks on the expand glyph
         ' just expand or collapse.
         If e.Location.X > rBound.Location.X Then
+            ' Selected first, as on Windows, where the selection comes before the click, so that
+            ' BeforeSelect clears the list before it is filled; Mono selects after the click.
+            e.Node.TreeView.SelectedNode = e.Node
 
             cnt = 0
             BtnUpSelectedSymbols.Enabled = False

@@ -156,6 +156,9 @@ TVModify.DrawNode
         ' The reload runs only for clicks right of the node's X, on the text. Clicks on the glyph
         ' or folder icon drawn further left do nothing here.
         If e.Location.X > Rect.Location.X Then
+            ' Selected first, as on Windows, where the selection comes before the click, so that
+            ' BeforeSelect clears the list before it is filled; Mono selects after the click.
+            e.Node.TreeView.SelectedNode = e.Node
             LstViewImages.Clear()
             cnt = 1
             CntSel = 0
