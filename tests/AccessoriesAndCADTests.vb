@@ -49,8 +49,7 @@ Public Class AccessoriesAndCADTests
             For Each oRow As DataGridViewRow In oForm.DataGridView1.Rows
                 oRow.Selected = True
             Next
-            Answer("Yes")
-            oForm.BtnOk.PerformClick()
+            Answering(Sub() oForm.BtnOk.PerformClick())
 
             Assert.Equal("2", oForm.labelCount.Text)
             Assert.Equal("Successful Import", oForm.DataGridView1.Rows(1).Cells(5).ToolTipText)
@@ -69,8 +68,7 @@ Public Class AccessoriesAndCADTests
             For Each oRow As DataGridViewRow In oForm.DGVCADFiles.Rows
                 oRow.Selected = True
             Next
-            Answer("Yes")
-            oForm.BtnOk.PerformClick()
+            Answering(Sub() oForm.BtnOk.PerformClick())
 
             Assert.Equal("2", oForm.labelCount.Text)
             Assert.Equal("Successful Import", oForm.DGVCADFiles.Rows(0).Cells(4).ToolTipText)
@@ -86,8 +84,7 @@ Public Class AccessoriesAndCADTests
         Using oForm As New FCADFiles
             oForm.Show()
             Application.DoEvents()
-            Answer("Yes")
-            oForm.BtnOk.PerformClick()
+            Answering(Sub() oForm.BtnOk.PerformClick())
 
             Assert.Equal("Error in import view log file.", oForm.DGVCADFiles.Rows(0).Cells(4).ToolTipText)
         End Using

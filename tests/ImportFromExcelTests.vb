@@ -12,7 +12,6 @@ Imports VestLocalization
 Public Class ImportFromExcelTests
     Private ReadOnly DataPath As String = NewLibrary("Import")
     Private ReadOnly ComponentFile As String = Path.Combine(DataPath, "ComponentData.mdb")
-    Private ReadOnly Shown As New List(Of String)
 
     Public Sub New()
         Dim oUtility = NewUtility() : oUtility.DataPath = DataPath
@@ -66,27 +65,6 @@ Public Class ImportFromExcelTests
     End Function
 
     ''' <summary>
-    ''' Runs the step, answering each dialog it shows (with Answer, else Yes/OK) and keeping the
-    ''' log's text in Shown.
-    ''' </summary>
-    Private Sub Answering(ByVal oForm As Form, ByVal Step_ As Action, Optional ByVal Answer As Action(Of Form) = Nothing)
-        Dim Answered As New HashSet(Of Form)
-        Using oTimer As New Timer With {.Interval = 50}
-            AddHandler oTimer.Tick, Sub()
-                                        For Each oOpen As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                            If oOpen IsNot oForm AndAlso oOpen.Modal AndAlso Answered.Add(oOpen) Then
-                                                Dim Log As Control() = oOpen.Controls.Find("TxtLog", True)
-                                                Shown.Add(If(Log.Length > 0, Log(0).Text, oOpen.Text))
-                                                If Answer Is Nothing Then oOpen.DialogResult = DialogResult.Yes Else Answer(oOpen)
-                                            End If
-                                        Next
-                                    End Sub
-            oTimer.Start()
-            Step_()
-        End Using
-    End Sub
-
-    ''' <summary>
     ''' Opens the wizard on the workbook and takes it through the file, columns and mapping pages to
     ''' the model grid, with all columns chosen.
     ''' </summary>
@@ -102,7 +80,7 @@ Public Class ImportFromExcelTests
         Find(Of Button)(oForm, "BtnPanelFileNext").PerformClick()
         Find(Of CheckBox)(oForm, "ChkMyDataHasHeader").Checked = HasHeaders
         Find(Of Button)(oForm, "BtnSelection").PerformClick()
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnPanelSelectColumnNext").PerformClick())
+        Answering(Sub() Find(Of Button)(oForm, "BtnPanelSelectColumnNext").PerformClick())
         Return oForm
     End Function
 
@@ -112,7 +90,7 @@ Public Class ImportFromExcelTests
             If Row.Cells("Component Type").Value = "" Then Row.Cells("Component Type").Value = "Pump"
         Next
         Grid.SelectAll()
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnImport").PerformClick())
+        Answering(Sub() Find(Of Button)(oForm, "BtnImport").PerformClick())
     End Sub
 
     Private Function Description(ByVal ModelCode As String) As Object
@@ -124,7 +102,7 @@ Public Class ImportFromExcelTests
         Dim oForm = ToModelGrid(Workbook({"Model Code", "Model Family", "Description", "Manufacturer", "Part Number", "Pressure"},
                                          {"PV-100", "PV", "Pump 100", "Acme", "P100", 210},
                                          {"PV-200", "PV", "Pump 200 new", "Acme", "P200", 250}), True, True, False)
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         ImportAll(oForm)
 
         Assert.Equal("Pump 100", Description("PV-100"))
@@ -141,10 +119,8 @@ Public Class ImportFromExcelTests
         Dim oForm = ToModelGrid(Workbook({"Model Code", "Model Family", "Description", "Manufacturer", "Pressure", "Sealed", "Price"},
                                          {"PV-100", "PV", "Pump 100", "Acme", "high", "maybe", "cheap"},
                                          {"PV-101", "PV", "Pump 101", "Acme", "", "Yes", "12.5"}), True, True, False)
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
-        Answering(oForm, Sub() oForm.BtnErrorLog.PerformClick())
-
-        Dim Log As String = Shown.Last()
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Dim Log As String = Answering(Sub() oForm.BtnErrorLog.PerformClick()).Last()
         Assert.Contains("Pressure of PV-100 is invalid. The value should be numeric.", Log)
         Assert.Contains("Sealed of PV-100 is invalid. The value should be Yes or No.", Log)
         Assert.Contains("Price of PV-100 is invalid. The value should be a currency (numeric).", Log)
@@ -158,13 +134,13 @@ Public Class ImportFromExcelTests
         Dim FileName As String = Workbook({"Model Code", "Model Family", "Description", "Manufacturer", "Part Number"},
                                           {"PV-999", "PV", "Pump 999", "Acme", "P200"})
         Dim oForm = ToModelGrid(FileName, True, True, False)
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         Assert.Equal("", Find(Of DataGridView)(oForm, "dgvModelList").Rows(0).Cells("Component Type").Value)
         oForm.Close()
 
         ' By part number, and updating only, with no model code column: P200 is PV-200.
         oForm = ToModelGrid(Workbook({"Part Number", "Description"}, {"P200", "Pump 200 by part"}), True, False, True)
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         Assert.Equal("Pump", Find(Of DataGridView)(oForm, "dgvModelList").Rows(0).Cells("Component Type").Value)
         ImportAll(oForm)
         Assert.Equal("Pump 200 by part", Description("PV-200"))
@@ -179,14 +155,14 @@ Public Class ImportFromExcelTests
         Dim Mapping As DataGridView = Find(Of DataGridView)(oForm, "DataGridViewMapProp")
         Mapping.CurrentCell = Mapping.Rows(1).Cells(0)
         Find(Of Button)(oForm, "BtnAssignPropr").Enabled = True
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropr").PerformClick(),
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropr").PerformClick(), ,
                   Sub(oProperties)
                       Find(Of ComboBox)(oProperties, "ComboBox1").SelectedItem = "Model Code"
                       Find(Of Button)(oProperties, "BtnOK").PerformClick()
                   End Sub)
         Find(Of CheckBox)(oForm, "ChkDataContainsCompType").Checked = True
         Find(Of TextBox)(oForm, "TxtCompType").Tag = 0 : Find(Of TextBox)(oForm, "TxtCompType").Text = "Type"
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         Assert.Equal("Pump", Find(Of DataGridView)(oForm, "dgvModelList").Rows(0).Cells("Component Type").Value)
         oForm.Close()
 
@@ -204,7 +180,7 @@ Public Class ImportFromExcelTests
                                          {"Pump", "PV-100", "PV", "Pump 100", "Acme"}), True, True, False, "Pump")
         Find(Of CheckBox)(oForm, "ChkDataContainsCompType").Checked = True
         Find(Of TextBox)(oForm, "TxtCompType").Tag = 0 : Find(Of TextBox)(oForm, "TxtCompType").Text = "Type"
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         Dim Grid As DataGridView = Find(Of DataGridView)(oForm, "dgvModelList")
         Assert.Equal(1, Grid.Rows.Count)
         Assert.Equal("PV-100", Grid.Rows(0).Cells("ModelCode").Value)
@@ -219,7 +195,7 @@ Public Class ImportFromExcelTests
             Dim DisplayName As String = {"Model Code", "Model Family", "Description", "Manufacturer"}(Row.Index)
             Row.Cells(1).Value = DisplayName : Row.Cells(1).Tag = New HyDrawDataManger.ComponentData(DataPath, Nothing).GetPropertyInternalName(DisplayName)
         Next
-        Answering(oForm, Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         Assert.Equal("Pump 100", Find(Of DataGridView)(oForm, "dgvModelList").Rows(0).Cells("Description").Value)
         oForm.Close()
     End Sub

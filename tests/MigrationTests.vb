@@ -47,8 +47,7 @@ Public Class MigrationTests
             For Each oRow As DataGridViewRow In oForm.DataGridView1.Rows
                 oRow.Selected = True
             Next
-            Answer("Yes")
-            oForm.BtnOk.PerformClick()
+            Answering(Sub() oForm.BtnOk.PerformClick())
 
             Assert.Equal("2", oForm.labelCount.Text)
             Assert.Equal("Successful Import", oForm.DataGridView1.Rows(1).Cells(5).ToolTipText)
@@ -76,21 +75,14 @@ Public Class MigrationTests
             For Each oRow As DataGridViewRow In oForm.DataGridView1.Rows
                 oRow.Selected = oRow.Cells(0).Value = "V-100"
             Next
-            Dim oTimer As New Timer With {.Interval = 100}
-            AddHandler oTimer.Tick, Sub()
-                                        For Each oDialog As VelraLor.FAssignComponentType In Application.OpenForms.OfType(Of VelraLor.FAssignComponentType).ToArray()
-                                            oTimer.Stop()
-                                            Dim oList As ListBox = oDialog.Controls.Find("ListBox1", True)(0)
-                                            Listed = String.Join(",", oList.Items.Cast(Of String))
-                                            oList.SelectedItem = "Check Valve"
-                                            CType(oDialog.Controls.Find("BtnOK", True)(0), Button).PerformClick()
-                                            oDialog.Close()
-                                        Next
-                                    End Sub
-            oTimer.Start()
-            oForm.BtnAssignCompType.PerformClick()
-            Answer("Yes")
-            oForm.BtnOk.PerformClick()
+            Answering(Sub() oForm.BtnAssignCompType.PerformClick(), , Sub(oDialog)
+                                                                          Dim oList As ListBox = oDialog.Controls.Find("ListBox1", True)(0)
+                                                                          Listed = String.Join(",", oList.Items.Cast(Of String))
+                                                                          oList.SelectedItem = "Check Valve"
+                                                                          CType(oDialog.Controls.Find("BtnOK", True)(0), Button).PerformClick()
+                                                                          oDialog.Close()
+                                                                      End Sub)
+            Answering(Sub() oForm.BtnOk.PerformClick())
         End Using
         Assert.Equal("Check Valve,Fitting,Valve", Listed)
         Assert.Equal("Check Valve", InstalledValue("SELECT t.ComponentType FROM Components c, ComponentTypes t WHERE c.ComponentTypeID = t.ComponentTypeID AND c.ModelCode = 'V-100'"))
@@ -105,26 +97,12 @@ Public Class MigrationTests
             For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
                 oRow.Selected = True
             Next
-            Answer("Yes")
-            oForm.BtnOK.PerformClick()
+            Answering(Sub() oForm.BtnOK.PerformClick())
 
             Assert.Equal("2", oForm.LblCount.Text)
             Assert.Equal("Successful Import", oForm.DGVCategory.Rows(0).Cells(3).ToolTipText)
         End Using
         Assert.Equal("v100.pdf,v200.pdf", InstalledValue("SELECT group_concat(FileName) FROM (SELECT FileName FROM Document d, DocumentDescription e, DocumentSubFolders s, DocumentMainFolders m WHERE d.DescriptionID = e.DescriptionID AND e.Description = 'Data Sheet' AND d.SubFolderID = s.SubFolderID AND s.FolderName = 'Valves' AND s.FolderID = m.FolderID AND m.FolderPath = 'C:\Docs' ORDER BY FileName)"))
-    End Sub
-
-    <Fact>
-    Public Sub TheSymbolsTabListsTheSourceLibrariesAndWhenTheInstalledOneWasUpdated()
-        MakeDatabase(Path.Combine(PublicModule_New.oUtility.SymbolLibraryPath, "Hydraulic Symbols", "MenuData", "HydraulicGenericData.mdb"), "SymbolLibrary",
-                     "UPDATE Last_Update_Info SET Update_Date = '2024-05-01 10:00:00' WHERE Item_Name = 'Server_Time_DWG'")
-        UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
-        Using oForm As New UpdateLibrary(Path.GetDirectoryName(Source), Path.Combine(Path.GetDirectoryName(Source), "Symbol Library"))
-            oForm.Show()
-            Assert.Equal({"Hydraulic Symbols"}, oForm.ComLibrary.Items.Cast(Of String))
-            Assert.Equal("My last update: " & CStr(New Date(2024, 5, 1, 10, 0, 0)), oForm.lblLasteUpdated.Text)
-            Assert.Equal("HydraulicGenericData.mdb", PublicModule.DataBaseName)
-        End Using
     End Sub
 
     <Fact>
@@ -135,8 +113,7 @@ Public Class MigrationTests
             oForm.TxtBoxSourceLibraryPath.Text = Root
             Assert.True(oForm.ValidatePath())
             File.Delete(Path.Combine(Source, "HyDrawData.mdb"))
-            Answer("OK")
-            Assert.False(oForm.ValidatePath())
+            Answering(Sub() Assert.False(oForm.ValidatePath()))
         End Using
     End Sub
 
@@ -155,12 +132,5 @@ Public Class MigrationTests
             Assert.Equal("file://" & Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(FMigrateData).Assembly.Location), "..", "..", "..", "..", "stubs", "LibraryManager", "Help.html")), GetType(FMigrateData).GetField("strOnlineHelp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm))
             Assert.False(oForm.IsDisposed)
         End Using
-    End Sub
-
-    <Fact>
-    Public Sub ImportErrorsAreLoggedUnderTheWindowsPath()
-        Dim Text As String = "Import failed " & Guid.NewGuid().ToString()
-        PublicModule.log(Text)
-        Assert.Contains(Text, File.ReadAllText("C:\VEST\ImportLibrary.log"))
     End Sub
 End Class

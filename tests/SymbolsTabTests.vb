@@ -68,15 +68,17 @@ Public Class SymbolsTabTests
     End Function
 
     <Fact>
-    Public Sub CheckForUpdatesFindsNewAndModifiedSymbolsAndImportSelectedWritesTheNewOnesIntoTheInstalledLibrary()
+    Public Sub TheSourceLibrariesAreListedAndCheckForUpdatesFindsNewAndModifiedSymbolsAndImportSelectedWritesTheNewOnesAndTheDate()
         Using oForm As UpdateLibrary = NewForm()
+            Assert.Equal({"Hydraulic Symbols"}, oForm.ComLibrary.Items.Cast(Of String))
+            Assert.Equal("HydraulicGenericData.mdb", PublicModule.DataBaseName)
+            Assert.Equal("My last update: " & CStr(New Date(2024, 5, 1, 10, 0, 0)), oForm.lblLasteUpdated.Text)
             Assert.Equal("Valves", oForm.TVAdd.Nodes.Cast(Of TreeNode).Single().Text)
             Assert.Equal("Pumps", oForm.TVModify.Nodes.Cast(Of TreeNode).Single().Text)
             Click(oForm.TVAdd.Nodes(0))
             Assert.Equal("Valve2x2,Valve4x2", Listed(oForm))
             Assert.Equal(2, oForm.LstViewImages.SelectedItems.Count)
-            Answer("Yes")
-            oForm.BtnUpSelectedSymbols.PerformClick()
+            Answering(Sub() oForm.BtnUpSelectedSymbols.PerformClick())
             Assert.Equal(0, oForm.TVAdd.Nodes.Count)
             Assert.NotEqual("My last update: " & CStr(New Date(2024, 5, 1, 10, 0, 0)), oForm.lblLasteUpdated.Text)
         End Using
@@ -97,16 +99,10 @@ Public Class SymbolsTabTests
             oForm.TabControl1.SelectedIndex = 1
             Click(oForm.TVModify.Nodes(0))
             Assert.Equal("Pump1", Listed(oForm))
-            Dim oTimer As New Timer With {.Interval = 100}
-            AddHandler oTimer.Tick, Sub()
-                                        For Each oCompare As Compare In Application.OpenForms.OfType(Of Compare).ToArray()
-                                            oTimer.Stop()
-                                            oCompare.ButtonReplace.PerformClick()
-                                            oCompare.Button1.PerformClick()
-                                        Next
-                                    End Sub
-            oTimer.Start()
-            oForm.CompareButton.PerformClick()
+            Answering(Sub() oForm.CompareButton.PerformClick(), , Sub(oCompare)
+                                                                      CType(oCompare, Compare).ButtonReplace.PerformClick()
+                                                                      CType(oCompare, Compare).Button1.PerformClick()
+                                                                  End Sub)
             Assert.Equal("", Listed(oForm))
         End Using
         Assert.Equal("dwg of Pumps\Pump1", File.ReadAllText(Path.Combine(Symbols, "Symbols", "Pumps", "Pumpsdwg", "Pump1.dwg")))
@@ -121,15 +117,12 @@ Public Class SymbolsTabTests
             Click(oForm.TVModify.Nodes(0))
             Assert.Equal("Pump1", Listed(oForm))
             Assert.True(oForm.ChkExclude.Enabled)
-            Answer("Yes")
-            oForm.ChkExclude.Checked = False
+            Answering(Sub() oForm.ChkExclude.Checked = False)
             Assert.Equal("Pump1,Pump2", Listed(oForm))
             RightClick(oForm.LstViewImages, "Pump2")
-            Answer("No")
-            oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
+            Answering(Sub() oForm.UpdateSymbolsToolStripMenuItem.PerformClick(), DialogResult.No)
             Assert.Equal("Jane", InstalledValue("SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'Pump2'"))
-            Answer("Yes")
-            oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
+            Answering(Sub() oForm.UpdateSymbolsToolStripMenuItem.PerformClick())
             Assert.Equal("Pump1", Listed(oForm))
         End Using
         Assert.Equal("VEST", InstalledValue("SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'Pump2'"))

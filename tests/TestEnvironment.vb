@@ -33,19 +33,32 @@ Public Module TestEnvironment
     End Sub
 
     ''' <summary>
-    ''' Clicks the button of the next message box, from a timer that runs while it waits.
+    ''' Runs the step, answering each modal dialog that it opens, once, from a timer that runs while
+    ''' the dialog waits: a message box with Result, another dialog through Answer where one is given,
+    ''' else with Yes. Gives what the dialogs showed (a log's text, else the caption), in order.
     ''' </summary>
-    Public Sub Answer(ByVal ButtonText As String)
-        Dim oTimer As New Timer With {.Interval = 100}
-        AddHandler oTimer.Tick, Sub()
-                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                        For Each oButton As Button In oForm.Controls.OfType(Of Button).Where(Function(b) b.Text.Replace("&", "") = ButtonText).ToArray()
-                                            oTimer.Stop()
-                                            oButton.PerformClick()
-                                            Return
+    Public Function Answering(ByVal Step_ As Action, Optional ByVal Result As DialogResult = DialogResult.Yes, Optional ByVal Answer As Action(Of Form) = Nothing) As List(Of String)
+        Dim Answered As New HashSet(Of Form)
+        Dim Shown As New List(Of String)
+        Using oTimer As New Timer With {.Interval = 50}
+            AddHandler oTimer.Tick, Sub()
+                                        For Each oOpen As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                            If oOpen.Modal AndAlso Answered.Add(oOpen) Then
+                                                Dim Log As Control() = oOpen.Controls.Find("TxtLog", True)
+                                                Shown.Add(If(Log.Length > 0, Log(0).Text, oOpen.Text))
+                                                If oOpen.GetType().Name = "MessageBoxForm" Then
+                                                    oOpen.DialogResult = Result
+                                                ElseIf Answer IsNot Nothing Then
+                                                    Answer(oOpen)
+                                                Else
+                                                    oOpen.DialogResult = DialogResult.Yes
+                                                End If
+                                            End If
                                         Next
-                                    Next
-                                End Sub
-        oTimer.Start()
-    End Sub
+                                    End Sub
+            oTimer.Start()
+            Step_()
+        End Using
+        Return Shown
+    End Function
 End Module

@@ -57,9 +57,7 @@ Public Class UpdateLibraryTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If oForm IsNot Nothing AndAlso Not oForm.IsDisposed Then
-            Using New DialogAnswers
-                oForm.Close()
-            End Using
+            Answering(Sub() oForm.Close())
         End If
         oHost.Close()
     End Sub
@@ -88,33 +86,18 @@ Public Class UpdateLibraryTests
     End Sub
 
     ''' <summary>
-    ''' Answers the modal dialogs while it lives: Yes to a message box, and in AssignComponentType
-    ''' the library type that Choices names for each missing type (noting the types offered).
+    ''' Answers AssignComponentType: for each missing type, the library type that Choices names,
+    ''' noting the types offered in Offered.
     ''' </summary>
-    Private Class DialogAnswers
-        Implements IDisposable
-        Private WithEvents oTimer As New Windows.Forms.Timer With {.Interval = 100, .Enabled = True}
-        Public ReadOnly Choices As New Dictionary(Of String, String)
-        Public ReadOnly Offered As New Dictionary(Of String, String())
-
-        Private Sub Answer() Handles oTimer.Tick
-            For Each oDialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If TypeOf oDialog Is AssignComponentType Then
-                    For Each oCombo As ComboBox In CType(oDialog, AssignComponentType).TableTypes.Controls.OfType(Of ComboBox)()
-                        Offered(oCombo.Tag) = oCombo.Items.Cast(Of String)().ToArray()
-                        oCombo.SelectedItem = Choices(oCombo.Tag)
-                    Next
-                    CType(oDialog, AssignComponentType).BtnOK.PerformClick()
-                ElseIf oDialog.GetType().Name = "MessageBoxForm" Then
-                    oDialog.Controls.OfType(Of Button)().First(Function(oButton) oButton.Text.Replace("&", "") = "Yes").PerformClick()
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            oTimer.Dispose()
-        End Sub
-    End Class
+    Private Shared Function Assigning(ByVal Choices As Dictionary(Of String, String), ByVal Offered As Dictionary(Of String, String())) As Action(Of Form)
+        Return Sub(oDialog)
+                   For Each oCombo As ComboBox In CType(oDialog, AssignComponentType).TableTypes.Controls.OfType(Of ComboBox)()
+                       Offered(oCombo.Tag) = oCombo.Items.Cast(Of String)().ToArray()
+                       oCombo.SelectedItem = Choices(oCombo.Tag)
+                   Next
+                   CType(oDialog, AssignComponentType).BtnOK.PerformClick()
+               End Sub
+    End Function
 
     Private Sub OpenAndCheckForUpdates()
         UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
@@ -136,11 +119,11 @@ Public Class UpdateLibraryTests
         For Each oItem As ListViewItem In oForm.LstViewImages.Items
             oItem.Selected = True
         Next
-        Using oAnswers As New DialogAnswers
-            oAnswers.Choices("Cylinder") = "Actuator"
-            oForm.BtnUpSelectedSymbols.PerformClick()
-            WaitFor(Function() oForm.butCheckUpdates.Enabled AndAlso oAnswers.Offered.Count = 1)
-        End Using
+        Dim Offered As New Dictionary(Of String, String())
+        Answering(Sub()
+                      oForm.BtnUpSelectedSymbols.PerformClick()
+                      WaitFor(Function() oForm.butCheckUpdates.Enabled AndAlso Offered.Count = 1)
+                  End Sub, , Assigning(New Dictionary(Of String, String) From {{"Cylinder", "Actuator"}}, Offered))
         Assert.True(File.Exists(Path.Combine(SymbolsPath, "Cylinders", "Cylindersgif", "C2.gif")))
         Assert.Equal("C2 Green", File.ReadAllText(Path.Combine(SymbolsPath, "Cylinders", "Cylindersdwg", "C2.dwg")))
         Assert.Equal(2L, Query(LibraryFile, "SELECT COUNT(*) FROM GN_PAGEDATA WHERE ComponentTypeID = 5 AND NodeID = (SELECT NodeID FROM GN_MENUDATA WHERE NodeName = 'Double acting' AND ParentID = (SELECT NodeID FROM GN_MENUDATA WHERE FolderID = '00000000-0000-0000-0000-000000000003'))"))
@@ -185,8 +168,7 @@ Public Class UpdateLibraryTests
         oForm.LstViewImages.Items("V2").Selected = True
         RightClick(oForm.LstViewImages, "V2")
         oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
-        Answer("No")
-        oForm.Close()
+        Answering(Sub() oForm.Close(), DialogResult.No)
         Assert.False(oForm.IsDisposed)
         oForm.butCheckUpdates.PerformClick()
         WaitFor(Function() oForm.butCheckUpdates.Enabled)
@@ -203,13 +185,12 @@ Public Class UpdateLibraryTests
         SaveSymbol(Path.Combine(ServiceFolder, "Hydraulic Symbols", "Symbols"), "Cylinders", "C3", Color.Blue)
         OpenAndCheckForUpdates()
 
-        Using oAnswers As New DialogAnswers
-            oAnswers.Choices("Cylinder") = "Actuator"
-            oAnswers.Choices("Pneumatic Cylinder") = "Air Cylinder"
-            oForm.BtnWholeLib.PerformClick()
-            WaitFor(Function() oForm.butCheckUpdates.Enabled AndAlso oAnswers.Offered.Count = 2)
-            Assert.Equal({"Air Cylinder"}, oAnswers.Offered("Pneumatic Cylinder"))
-        End Using
+        Dim Offered As New Dictionary(Of String, String())
+        Answering(Sub()
+                      oForm.BtnWholeLib.PerformClick()
+                      WaitFor(Function() oForm.butCheckUpdates.Enabled AndAlso Offered.Count = 2)
+                  End Sub, , Assigning(New Dictionary(Of String, String) From {{"Cylinder", "Actuator"}, {"Pneumatic Cylinder", "Air Cylinder"}}, Offered))
+        Assert.Equal({"Air Cylinder"}, Offered("Pneumatic Cylinder"))
         For Each Symbol As String() In {({"C1", "5"}), ({"PC1", "6"}), ({"C3", "2"})}
             Assert.Equal(CLng(Symbol(1)), Query(LibraryFile, "SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = '" & Symbol(0) & "'"))
         Next
