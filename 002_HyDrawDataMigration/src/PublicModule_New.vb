@@ -79,8 +79,13 @@ Module PublicModule_New
         Dim ImageDataColl As New BindingList(Of ImageData)
         For Each oTable As DataTable In {NewsymbolDT, ModifiedSymbolDT}
             For Each oRow As DataRow In oTable.Rows
-                ImageDataColl.Add(New ImageData With {.DrawingName = oRow("DrawingName"), .NodeID = oRow("NodeID"), .Path = oRow("Path"), .IsNewSymbols = oTable Is NewsymbolDT,
-                    .Image = File.ReadAllBytes(SourceLibraryPath(Libraryname) & "\Symbols\" & oRow("Path") & "\" & oRow("Path") & "gif\" & oRow("DrawingName") & ".gif")})
+                Dim oImageData As New ImageData
+                oImageData.DrawingName = oRow("DrawingName")
+                oImageData.NodeID = oRow("NodeID")
+                oImageData.Path = oRow("Path")
+                oImageData.IsNewSymbols = oTable Is NewsymbolDT
+                oImageData.Image = File.ReadAllBytes(SourceLibraryPath(Libraryname) & "\Symbols\" & oRow("Path") & "\" & oRow("Path") & "gif\" & oRow("DrawingName") & ".gif")
+                ImageDataColl.Add(oImageData)
             Next
         Next
         Return ImageDataColl
@@ -93,8 +98,12 @@ Module PublicModule_New
     Public Function FetchUpdatedVisioFiles(ByVal Libraryname As String, ByVal CollArray As Object(), ByVal IsWholeLibUpdated As Boolean, ByVal ModifiedSymbolDT As DataTable, ByVal IsVisioFile As Boolean) As IList(Of VisioFilesData)
         Dim VisioFiles As New List(Of VisioFilesData)
         For Each oRow As DataRow In FetchDatabaseForModifiedSymbolsAndServerDate(String.Empty, Libraryname, CollArray, IsWholeLibUpdated, String.Empty, ModifiedSymbolDT).Rows
-            VisioFiles.Add(New VisioFilesData With {.Drawingname = oRow("DrawingName"), .NodeID = oRow("NodeID"), .Path = oRow("Path"),
-                .VisioFile = File.ReadAllBytes(SourceLibraryPath(Libraryname) & "\Symbols\" & oRow("Path") & "\" & oRow("Path") & "dwg\" & oRow("DrawingName") & ".dwg")})
+            Dim oVisioFile As New VisioFilesData
+            oVisioFile.Drawingname = oRow("DrawingName")
+            oVisioFile.NodeID = oRow("NodeID")
+            oVisioFile.Path = oRow("Path")
+            oVisioFile.VisioFile = File.ReadAllBytes(SourceLibraryPath(Libraryname) & "\Symbols\" & oRow("Path") & "\" & oRow("Path") & "dwg\" & oRow("DrawingName") & ".dwg")
+            VisioFiles.Add(oVisioFile)
         Next
         Return VisioFiles
     End Function
@@ -107,7 +116,11 @@ Module PublicModule_New
         Dim oPages As DataTable = New HyDrawDataManger.LibrariesData(SourceLibraryPath(librarayName) & "\MenuData\" & DataBaseName, String.Empty, Nothing).GetNumberOfUpdates()
         Dim oTable As DataTable = oPages.Clone()
         For Each oRow As DataRow In oPages.Rows
-            If If(IsWholeLibUpdated, ModifiedSymbolDT.Select("DrawingName='" & oRow("DrawingName") & "'").Length > 0, CollArray.Contains(oRow("DrawingName"))) Then oTable.ImportRow(oRow)
+            If IsWholeLibUpdated Then
+                If ModifiedSymbolDT.Select("DrawingName='" & oRow("DrawingName") & "'").Length > 0 Then oTable.ImportRow(oRow)
+            ElseIf Array.IndexOf(CollArray, oRow("DrawingName")) >= 0 Then
+                oTable.ImportRow(oRow)
+            End If
         Next
         Return oTable
     End Function
@@ -163,9 +176,9 @@ Module PublicModule_New
             Dim ParentID As Integer = 0
             If row("ParentID") <> 0 Then ParentID = oLibraryData.GetNodeIdFromMenuData(tempMenuDataTable.Select("NodeID=" & row("ParentID"))(0)("FolderID").ToString)
             Dim SortOrder As Integer = row("SortOrder")
-            Dim SortedQuery = From R As DataRow In tempMenuDataTable.Select("SortOrder<" & SortOrder & " AND ParentID=" & row("ParentID")) Order By R!SortOrder Descending
-            If SortedQuery.Count > 0 Then
-                SortOrder = oLibraryData.GetMenuSortOrder(oLibraryData.GetNodeIdFromMenuData(SortedQuery.First!FolderID.ToString))
+            Dim PrecedingRows() As DataRow = tempMenuDataTable.Select("SortOrder<" & SortOrder & " AND ParentID=" & row("ParentID"), "SortOrder DESC")
+            If PrecedingRows.Length > 0 Then
+                SortOrder = oLibraryData.GetMenuSortOrder(oLibraryData.GetNodeIdFromMenuData(PrecedingRows(0)("FolderID").ToString))
                 oLibraryData.MakeSpaceForMenuBelow(SortOrder, ParentID)
                 SortOrder = SortOrder + 1
             End If
@@ -185,7 +198,9 @@ Module PublicModule_New
             If oLibraryData.GetCountByDrawingName(DrawingName) > 0 Then
                 oLibraryData.UpdatePageDataNew(DrawingName, NodeId, row("Path"), row("IsStackable"), row("ComponentTypeID"), row("ApplicationID"), row("DateCreated"), row("DateModified"), Date.Now, "VEST")
             Else
-                oLibraryData.AddNewSymbolDataNew(DrawingName, NodeId, row("Path"), row("ApplicationID"), row("ComponentTypeID"), row("IsStackable"), row("DateCreated"), row("DateModified"), iDisplayOrder, If(IsDBNull(row("VESTModified")), row("DateModified"), row("VESTModified")), "VEST")
+                Dim VESTModified As Object = row("VESTModified")
+                If IsDBNull(VESTModified) Then VESTModified = row("DateModified")
+                oLibraryData.AddNewSymbolDataNew(DrawingName, NodeId, row("Path"), row("ApplicationID"), row("ComponentTypeID"), row("IsStackable"), row("DateCreated"), row("DateModified"), iDisplayOrder, VESTModified, "VEST")
             End If
             Exit For
         Next

@@ -363,13 +363,17 @@ Partial Public Class UpdateLibrary
                 oNames.Add(oImageData.DrawingName)
             End If
         Next
-        Dim ImageList As New ImageList With {.ImageSize = New Size(imin, imayMax)}
+        Dim ImageList As New ImageList
+        ImageList.ImageSize = New Size(imin, imayMax)
         For i As Integer = 0 To oImages.Count - 1
             Dim bm As New Bitmap(imin, imayMax)
             Dim y As Double = Math.Min(1, Math.Min(imin / oImages(i).Width, imayMax / oImages(i).Height))
             Graphics.FromImage(bm).DrawImage(oImages(i), 0, 0, CInt(oImages(i).Width * y), CInt(oImages(i).Height * y))
             ImageList.Images.Add(bm)
-            LstViewImages.Items.Add(New ListViewItem(oNames(i), i) With {.Tag = oNames(i), .Name = oNames(i)})
+            Dim LstVi As New ListViewItem(oNames(i), i)
+            LstVi.Tag = oNames(i)
+            LstVi.Name = oNames(i)
+            LstViewImages.Items.Add(LstVi)
         Next
         butSelectAll.Enabled = LstViewImages.Items.Count > 0
         LstViewImages.LargeImageList = ImageList
@@ -395,7 +399,11 @@ Partial Public Class UpdateLibrary
         Try
             Dim collNodeTage As New Collection
             GetNodeTages(TVModify.SelectedNode, collNodeTage)
-            ChkExclude.Enabled = ImageDataCollection.Any(Function(o) o.IsUserModify And o.IsUpdated = False And collNodeTage.Contains(o.NodeID))
+            Dim Found As Boolean = False
+            For Each oImageData As ImageData In ImageDataCollection
+                If oImageData.IsUserModify And oImageData.IsUpdated = False And collNodeTage.Contains(oImageData.NodeID) Then Found = True
+            Next
+            ChkExclude.Enabled = Found
         Catch
         End Try
     End Sub
@@ -430,7 +438,7 @@ Partial Public Class UpdateLibrary
         LstViewImages.Clear()
         TVAdd.SelectedNode = Nothing
         TVModify.SelectedNode = Nothing
-        BtnWholeLib.Enabled = If(TabControl1.SelectedIndex = 1, TVModify, TVAdd).Nodes.Count > 0
+        If TabControl1.SelectedIndex = 1 Then BtnWholeLib.Enabled = TVModify.Nodes.Count > 0 Else BtnWholeLib.Enabled = TVAdd.Nodes.Count > 0
     End Sub
 
     ''' <summary>
@@ -457,7 +465,8 @@ Partial Public Class UpdateLibrary
         CompareSelectedItem.Enabled = CompareButton.Enabled
         DetailsOfSelectedSymbol.Enabled = Selected
         UpdateSymbolsToolStripMenuItem.Enabled = Selected
-        Dim strKey As String = If(Selected And LstViewImages.SelectedItems.Count = LstViewImages.Items.Count, "DeselectAll", "SelectAll")
+        Dim strKey As String = "SelectAll"
+        If Selected And LstViewImages.SelectedItems.Count = LstViewImages.Items.Count Then strKey = "DeselectAll"
         butSelectAll.Text = oresmanager.GetString(strKey)
         butSelectAll.ToolTipText = oresmanager.GetString(strKey & "Symbols")
         SelectAllToolStripMenuItem.Text = butSelectAll.Text
@@ -475,9 +484,15 @@ Partial Public Class UpdateLibrary
     ''' Imports the selected symbols after a confirmation, a warning where the user modified one.
     ''' </summary>
     Private Sub BtnUpSelectedSymbols_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnUpSelectedSymbols.Click
-        Dim DrgNamesColl As List(Of String) = LstViewImages.SelectedItems.Cast(Of ListViewItem).Select(Function(o) o.Name).ToList()
-        Dim confirmationstr As String = oresmanager.GetString(If(TabControl1.SelectedIndex = 1, "AreYouSureYouWantToReplaceAllTheSelectedSymbols", "AreYouSureYouWantToAddAllTheSelectedSymbols"))
-        If ImageDataCollection.Any(Function(o) o.IsUserModify And DrgNamesColl.Contains(o.DrawingName)) Then confirmationstr = oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
+        Dim DrgNamesColl As New List(Of String)
+        For Each lstItem As ListViewItem In LstViewImages.SelectedItems
+            DrgNamesColl.Add(lstItem.Name)
+        Next
+        Dim confirmationstr As String = oresmanager.GetString("AreYouSureYouWantToAddAllTheSelectedSymbols")
+        If TabControl1.SelectedIndex = 1 Then confirmationstr = oresmanager.GetString("AreYouSureYouWantToReplaceAllTheSelectedSymbols")
+        For Each oImageData As ImageData In ImageDataCollection
+            If oImageData.IsUserModify And DrgNamesColl.Contains(oImageData.DrawingName) Then confirmationstr = oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
+        Next
         If MsgBox(confirmationstr, MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo, DialogCaption) = MsgBoxResult.Yes Then ImportSymbols(DrgNamesColl)
     End Sub
 
@@ -486,7 +501,11 @@ Partial Public Class UpdateLibrary
     ''' </summary>
     Private Sub BtnWholeLib_Click(sender As Object, e As EventArgs) Handles BtnWholeLib.Click
         IsNewSymbol = TabControl1.SelectedIndex <> 1
-        ImportSymbols(ImageDataCollection.Where(Function(o) o.IsNewSymbols = IsNewSymbol And o.IsUpdated = False).Select(Function(o) o.DrawingName).ToList())
+        Dim DrgNamesColl As New List(Of String)
+        For Each oImageData As ImageData In ImageDataCollection
+            If oImageData.IsNewSymbols = IsNewSymbol And oImageData.IsUpdated = False Then DrgNamesColl.Add(oImageData.DrawingName)
+        Next
+        ImportSymbols(DrgNamesColl)
     End Sub
 
     ''' <summary>
@@ -494,9 +513,21 @@ Partial Public Class UpdateLibrary
     ''' </summary>
     Private Sub UpdateSymbolsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UpdateSymbolsToolStripMenuItem.Click
         Dim Drname As String = LstViewImages.FocusedItem.Name
-        If ImageDataCollection.First(Function(o) o.DrawingName = Drname).IsUserModify AndAlso MsgBox(oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols"), MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo, DialogCaption) <> MsgBoxResult.Yes Then Exit Sub
-        ImportSymbols(New List(Of String) From {Drname})
+        If FindImageData(Drname).IsUserModify AndAlso MsgBox(oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols"), MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo, DialogCaption) <> MsgBoxResult.Yes Then Exit Sub
+        Dim DrgNamesColl As New List(Of String)
+        DrgNamesColl.Add(Drname)
+        ImportSymbols(DrgNamesColl)
     End Sub
+
+    ''' <summary>
+    ''' The first of ImageDataCollection with the drawing name, Nothing where none has it.
+    ''' </summary>
+    Private Function FindImageData(ByVal DrawingName As String) As ImageData
+        For Each oImageData As ImageData In ImageDataCollection
+            If oImageData.DrawingName = DrawingName Then Return oImageData
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>
     ''' Takes the symbols' dwg files and page rows from the source library, writes them with the
@@ -522,7 +553,9 @@ Partial Public Class UpdateLibrary
         For Each DrawingName As String In DrgNamesColl
             LstViewImages.Items.RemoveByKey(DrawingName)
         Next
-        If LstViewImages.Items.Count = 0 Then PopulateTreeView(If(IsNewSymbol, TVAdd, TVModify), IsNewSymbol)
+        If LstViewImages.Items.Count = 0 Then
+            If IsNewSymbol Then PopulateTreeView(TVAdd, True) Else PopulateTreeView(TVModify, False)
+        End If
         LstViewImages_ItemSelectionChanged(Nothing, Nothing)
         butSelectAll.Enabled = LstViewImages.Items.Count > 0
         ShowlastUpdateStatus(oLibraryPath)
@@ -533,7 +566,10 @@ Partial Public Class UpdateLibrary
     ''' imported.
     ''' </summary>
     Private Sub CompareButton_Click(sender As Object, e As EventArgs) Handles CompareButton.Click, CompareSelectedItem.Click
-        Dim imgDataSel As List(Of ImageData) = ImageDataCollection.Where(Function(o) LstViewImages.Items.ContainsKey(o.DrawingName) AndAlso LstViewImages.Items(o.DrawingName).Selected).ToList()
+        Dim imgDataSel As New List(Of ImageData)
+        For Each oImageData As ImageData In ImageDataCollection
+            If LstViewImages.Items.ContainsKey(oImageData.DrawingName) AndAlso LstViewImages.Items(oImageData.DrawingName).Selected Then imgDataSel.Add(oImageData)
+        Next
         If imgDataSel.Count = 0 Then
             MsgBox(oresmanager.GetString("ItemsAreNotSelected"))
             Exit Sub
@@ -550,16 +586,23 @@ Partial Public Class UpdateLibrary
     ''' </summary>
     Private Sub DetailsOfSelectedSymbol_Click(sender As System.Object, e As System.EventArgs) Handles DetailsOfSelectedSymbol.Click
         Dim Symbol As String = LstViewImages.FocusedItem.Name
-        Dim oImageData As ImageData = ImageDataCollection.First(Function(o) o.DrawingName = Symbol)
-        Dim strRoot As String = If(oImageData.IsNewSymbols, strlibarriespath, symbolLibPath)
+        Dim oImageData As ImageData = FindImageData(Symbol)
+        Dim strRoot As String = symbolLibPath
+        Dim strCaption As String = "Destination Symbol Property"
+        If oImageData.IsNewSymbols Then
+            strRoot = strlibarriespath
+            strCaption = "Source Symbol Property"
+        End If
         Dim ObjlibrariesData As New LibrariesData(strRoot & "\" & LibraryName & "\MenuData\" & DataBaseName, String.Empty, Nothing)
         Dim ObjcompData As New ComponentData("", Nothing)
         Dim Path As String = ObjlibrariesData.GetPath(Symbol)
         Dim ModifiedBy As String = ObjlibrariesData.GetModifiedByOfSelectedItem(Symbol)
-        Dim ModifyBy As String = If(ModifiedBy = "NONE", "NONE", If(oImageData.IsUserModify, "USER", "VEST"))
+        Dim ModifyBy As String = "VEST"
+        If oImageData.IsUserModify Then ModifyBy = "USER"
+        If ModifiedBy = "NONE" Then ModifyBy = "NONE"
         Dim SymbolPath As String = strRoot & "\" & vbNewLine & LibraryName & "\Symbols\" & Path & "\" & Path & "dwg\" & vbNewLine & Symbol & ".dwg"
         Dim FileDetails As New LinkLabelDetails(ModifyBy, ObjlibrariesData.GetDateModifiedOfSelectedItem(Symbol), ModifiedBy, Symbol & ".dwg", ObjcompData.GetCompTypeFromCompTypeID(ObjlibrariesData.GetComponentTypeID(Symbol)), SymbolPath,
-                                                ObjlibrariesData.GetVESTModifiedOfSelectedItem(Symbol).ToString(), ObjlibrariesData.GetDateCreatedOfSelectedItem(Symbol), If(oImageData.IsNewSymbols, "Source Symbol Property", "Destination Symbol Property"))
+                                                ObjlibrariesData.GetVESTModifiedOfSelectedItem(Symbol).ToString(), ObjlibrariesData.GetDateCreatedOfSelectedItem(Symbol), strCaption)
         FileDetails.Location = MousePosition
         FileDetails.Show()
         ObjcompData.Dispose()
