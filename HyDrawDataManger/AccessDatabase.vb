@@ -1,10 +1,11 @@
 Imports System.Data.OleDb
 
 ''' <summary>
-''' Runs the data classes' statements on one Access database file, each on a connection of its
-''' own. Values are passed as positional parameters, in the order of the ? markers.
+''' Runs the data classes' statements, and those of the programs that use them, on one Access
+''' database file, each on a connection of its own. Values are passed as positional parameters, in
+''' the order of the ? markers.
 ''' </summary>
-Friend Class AccessDatabase
+Public Class AccessDatabase
     Private ReadOnly mvarConnectionString As String
 
     Public Sub New(ByVal DatabaseFile As String)

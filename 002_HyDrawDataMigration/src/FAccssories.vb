@@ -1,4 +1,3 @@
-Imports System.Data.OleDb
 Imports HyDrawDataManger
 
 ''' <summary>
@@ -25,39 +24,13 @@ Public Class FAccssories
 
     ''' <summary>
     ''' Lists the source's top-level libraries; selecting the first one lists its types and models.
-    ''' LibraryDetails may lack the IsSubSystem column, and then every library is listed.
     ''' </summary>
     Private Sub FAccssories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim AppTable As DataTable
-        Try
-            AppTable = FillTable(SourceDataPath & "\HyDrawData.mdb", "Select LibraryName,ParentLibraryID from LibraryDetails where IsSubSystem=false")
-        Catch
-            AppTable = FillTable(SourceDataPath & "\HyDrawData.mdb", "Select LibraryName,ParentLibraryID from LibraryDetails")
-        End Try
-        For Each oRow As DataRow In AppTable.Rows
+        For Each oRow As DataRow In New AccessDatabase(SourceDataPath & "\HyDrawData.mdb").Table("Select LibraryName,ParentLibraryID from LibraryDetails where IsSubSystem=false").Rows
             If oRow(1).ToString = "" Then CombApp.Items.Add(oRow(0).ToString)
         Next
         If CombApp.Items.Count > 0 Then CombApp.SelectedIndex = 0
         Lblmsg.Visible = DataGridView1.Rows.Count = 0
-    End Sub
-
-    Private Function FillTable(ByVal DataFile As String, ByVal Sql As String) As DataTable
-        Dim dt As New DataTable
-        Using dataAdapter As New OleDbDataAdapter(Sql, "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & DataFile)
-            dataAdapter.Fill(dt)
-        End Using
-        Return dt
-    End Function
-
-    Private Sub Execute(ByVal DataFile As String, ByVal Sql As String, ByVal ParamArray Values() As Object)
-        Using oConn As New OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & DataFile)
-            oConn.Open()
-            Dim ocmd As New OleDbCommand(Sql, oConn)
-            For Each Value As Object In Values
-                ocmd.Parameters.AddWithValue("?", Value)
-            Next
-            ocmd.ExecuteNonQuery()
-        End Using
     End Sub
 
     ''' <summary>
@@ -65,10 +38,14 @@ Public Class FAccssories
     ''' </summary>
     Private Sub CombApp_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CombApp.SelectedIndexChanged
         Dim Query As String = "Select Distinct ComponentType,ComponentTypeID from ComponentTypes where HasSymbol=False"
-        If FindAppID(CombApp.Text) > 0 Then Query &= " and ApplicationID=" & FindAppID(CombApp.Text)
+        Dim Values As New List(Of Object)
+        If FindAppID(CombApp.Text) > 0 Then
+            Query &= " and ApplicationID=?"
+            Values.Add(FindAppID(CombApp.Text))
+        End If
         oCollectionComponentTag = New List(Of Integer)
         CompCheckList.Items.Clear()
-        For Each oRow As DataRow In FillTable(SourceDataPath & "\ComponentData.mdb", Query & " order by ComponentType").Rows
+        For Each oRow As DataRow In New AccessDatabase(SourceDataPath & "\ComponentData.mdb").Table(Query & " order by ComponentType", Values.ToArray()).Rows
             CompCheckList.Items.Add(oRow(0).ToString, True)
             oCollectionComponentTag.Add(CInt(oRow(1)))
         Next
@@ -83,16 +60,18 @@ Public Class FAccssories
     ''' </summary>
     Private Sub ListModels() Handles CompCheckList.SelectedIndexChanged, CompCheckList.DoubleClick
         DataGridView1.Rows.Clear()
-        Dim TypeIDs As New List(Of Integer)
+        Dim TypeIDs As New List(Of Object)
+        Dim Marks As String = ""
         For Each Item As Object In CompCheckList.CheckedItems
             TypeIDs.Add(oCollectionComponentTag(CompCheckList.Items.IndexOf(Item)))
+            Marks &= ",?"
         Next
         If TypeIDs.Count > 0 Then
             Dim InstalledModels As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
-            For Each oRow As DataRow In FillTable(DestinationDataPath & "\ComponentData.mdb", "Select ModelCode from Components").Rows
+            For Each oRow As DataRow In New AccessDatabase(DestinationDataPath & "\ComponentData.mdb").Table("Select ModelCode from Components").Rows
                 InstalledModels.Add(oRow(0).ToString)
             Next
-            For Each oRow As DataRow In FillTable(SourceDataPath & "\ComponentData.mdb", "Select Components.ModelCode,Components.BaseModel,Components.Description,Manufacturer.Manufacturer,Components.ComponentTypeID,Components.ModelCodeID,Components.ApplicationID from Components LEFT JOIN Manufacturer ON Components.ManufacturerID=Manufacturer.ManufacturerID where Components.ComponentTypeID IN (" & String.Join(",", TypeIDs) & ") order by Components.ModelCode").Rows
+            For Each oRow As DataRow In New AccessDatabase(SourceDataPath & "\ComponentData.mdb").Table("Select Components.ModelCode,Components.BaseModel,Components.Description,Manufacturer.Manufacturer,Components.ComponentTypeID,Components.ModelCodeID,Components.ApplicationID from Components LEFT JOIN Manufacturer ON Components.ManufacturerID=Manufacturer.ManufacturerID where Components.ComponentTypeID IN (" & Marks.Substring(1) & ") order by Components.ModelCode", TypeIDs.ToArray()).Rows
                 If Not InstalledModels.Contains(oRow(0).ToString) Then
                     Dim Index As Integer = DataGridView1.Rows.Add(oRow(0).ToString, oRow(1).ToString, oRow(2).ToString, oRow(3).ToString,
                                                                   CompCheckList.Items(oCollectionComponentTag.IndexOf(CInt(oRow(4)))), My.Resources.White1)
@@ -169,10 +148,12 @@ Public Class FAccssories
         Dim AppID As Integer = CInt(SourceRow("ApplicationID"))
         Dim CompType As String = CompCheckList.Items(oCollectionComponentTag.IndexOf(CInt(SourceRow("ComponentTypeID"))))
         If mvarComponentData.IsModelCodeExists(ModelCode) Then Exit Sub
+        Dim Source As New AccessDatabase(SourceDataPath & "\ComponentData.mdb")
+        Dim Destination As New AccessDatabase(DestinationDataPath & "\ComponentData.mdb")
         Dim AccessoryTypes As String() = GetComponentTypeList(AppID, True)
         If AccessoryTypes Is Nothing OrElse Not AccessoryTypes.Contains(CompType, StringComparer.OrdinalIgnoreCase) Then
-            Dim oType As DataRow = FillTable(SourceDataPath & "\ComponentData.mdb", "Select ComponentCode,ComponentTypeGroupID from ComponentTypes where ComponentTypeID=" & CInt(SourceRow("ComponentTypeID"))).Rows(0)
-            Execute(DestinationDataPath & "\ComponentData.mdb", "Insert Into ComponentTypes(ComponentType,ComponentCode,HasSymbol,ApplicationID,ComponentTypeGroupID) Values(?,?,False,?,?)",
+            Dim oType As DataRow = Source.Table("Select ComponentCode,ComponentTypeGroupID from ComponentTypes where ComponentTypeID=?", CInt(SourceRow("ComponentTypeID"))).Rows(0)
+            Destination.Execute("Insert Into ComponentTypes(ComponentType,ComponentCode,HasSymbol,ApplicationID,ComponentTypeGroupID) Values(?,?,False,?,?)",
                     CompType, oType(0), AppID, oType(1))
         End If
         Dim oProp As HyDrawSystem.Properties = mvarComponentData.GetModelPropertiesImport(ModelCode, mvarComponentData.GetCurrentDataUnitType,
@@ -186,9 +167,9 @@ Public Class FAccssories
         PublicModule.ImportAccessories(ModelCode, ModelCodeID)
 
         'Link it to the installed models that have it as an accessory
-        For Each oRow As DataRow In FillTable(SourceDataPath & "\ComponentData.mdb", "Select Components.ModelCode,ComponentAccessories.Qty from Components,ComponentAccessories where Components.ModelCodeID=ComponentAccessories.ModelCodeID and ComponentAccessories.AccessoryModelCodeID=" & CInt(SourceRow("ModelCodeID"))).Rows
+        For Each oRow As DataRow In Source.Table("Select Components.ModelCode,ComponentAccessories.Qty from Components,ComponentAccessories where Components.ModelCodeID=ComponentAccessories.ModelCodeID and ComponentAccessories.AccessoryModelCodeID=?", CInt(SourceRow("ModelCodeID"))).Rows
             If mvarComponentData.IsModelCodeExists(oRow(0).ToString) Then
-                Execute(DestinationDataPath & "\ComponentData.mdb", "Insert Into ComponentAccessories(ModelCodeID,AccessoryModelCodeID,Qty) Values(?,?,?)",
+                Destination.Execute("Insert Into ComponentAccessories(ModelCodeID,AccessoryModelCodeID,Qty) Values(?,?,?)",
                         mvarComponentData.getModelCodeIDbyModelCode(oRow(0).ToString), ModelCodeID, oRow(1))
             End If
         Next

@@ -1,5 +1,5 @@
-Imports System.Data.OleDb
 Imports System.IO
+Imports HyDrawDataManger
 
 ''' <summary>
 ''' The CAD Files tab: the CAD files of the source library's GeometryData.mdb whose file name the
@@ -22,19 +22,11 @@ Public Class FCADFiles
     ''' Lists the source's categories, all checked, and their CAD files.
     ''' </summary>
     Private Sub FCADFiles_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        For Each oRow As DataRow In FillTable(SourceDataPath & "\GeometryData.mdb", "Select CategoryName from Category order by CategoryName").Rows
+        For Each oRow As DataRow In New AccessDatabase(SourceDataPath & "\GeometryData.mdb").Table("Select CategoryName from Category order by CategoryName").Rows
             CompCheckList.Items.Add(oRow(0).ToString, True)
         Next
         ListCADFiles()
     End Sub
-
-    Private Function FillTable(ByVal DataFile As String, ByVal Sql As String) As DataTable
-        Dim dt As New DataTable
-        Using dataAdapter As New OleDbDataAdapter(Sql, "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & DataFile)
-            dataAdapter.Fill(dt)
-        End Using
-        Return dt
-    End Function
 
     ''' <summary>
     ''' Fills the grid with the source CAD files of the checked categories that the installed library
@@ -44,16 +36,18 @@ Public Class FCADFiles
     ''' </summary>
     Private Sub ListCADFiles() Handles CompCheckList.SelectedIndexChanged, CompCheckList.DoubleClick
         DGVCADFiles.Rows.Clear()
-        Dim CategoryIDs As New List(Of Integer)
+        Dim CategoryIDs As New List(Of Object)
+        Dim Marks As String = ""
         For Each Item As Object In CompCheckList.CheckedItems
             CategoryIDs.Add(GetCategoryID(Item.ToString, SourceDataPath))
+            Marks &= ",?"
         Next
         If CategoryIDs.Count > 0 Then
             Dim InstalledFiles As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
-            For Each oRow As DataRow In FillTable(DestinationDataPath & "\GeometryData.mdb", "Select FileName from CADFiles").Rows
+            For Each oRow As DataRow In New AccessDatabase(DestinationDataPath & "\GeometryData.mdb").Table("Select FileName from CADFiles").Rows
                 InstalledFiles.Add(oRow(0).ToString)
             Next
-            For Each oRow As DataRow In FillTable(SourceDataPath & "\GeometryData.mdb", "Select CADFiles.FileName,Category.CategoryName,FolderPath.FolderPath,SubFolders.FolderName from CADFiles,Category,SubFolders,FolderPath where CADFiles.CategoryID=Category.CategoryID and CADFiles.SubFolderID=SubFolders.SubFolderID and SubFolders.FolderID=FolderPath.ID and CADFiles.CategoryID IN (" & String.Join(",", CategoryIDs) & ") order by CADFiles.FileName").Rows
+            For Each oRow As DataRow In New AccessDatabase(SourceDataPath & "\GeometryData.mdb").Table("Select CADFiles.FileName,Category.CategoryName,FolderPath.FolderPath,SubFolders.FolderName from CADFiles,Category,SubFolders,FolderPath where CADFiles.CategoryID=Category.CategoryID and CADFiles.SubFolderID=SubFolders.SubFolderID and SubFolders.FolderID=FolderPath.ID and CADFiles.CategoryID IN (" & Marks.Substring(1) & ") order by CADFiles.FileName", CategoryIDs.ToArray()).Rows
                 If Not InstalledFiles.Contains(oRow(0).ToString) Then
                     DGVCADFiles.Rows.Add(oRow(0).ToString, oRow(1).ToString, oRow(2).ToString, oRow(3).ToString, My.Resources.White1)
                 End If
@@ -122,7 +116,7 @@ Public Class FCADFiles
     ''' that is not a web folder, or an empty string when it has none.
     ''' </summary>
     Private Function InstalledFolderPath() As String
-        For Each oRow As DataRow In FillTable(DestinationDataPath & "\GeometryData.mdb", "Select FolderPath from FolderPath order by ID").Rows
+        For Each oRow As DataRow In New AccessDatabase(DestinationDataPath & "\GeometryData.mdb").Table("Select FolderPath from FolderPath order by ID").Rows
             If Not oRow(0).ToString.StartsWith("http") Then Return oRow(0).ToString
         Next
         Return String.Empty
@@ -146,17 +140,12 @@ Public Class FCADFiles
         mvrGeometry.InsertGeometry(CADFileName, Category, FolderPath, SubFolder, IsWebFolder)
 
         Dim FileID As Integer = mvrGeometry.GetGeometryId(CADFileName)
-        Using oConn As New OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & DestinationDataPath & "\GeometryData.mdb")
-            oConn.Open()
-            For Each oLink As DataRow In FillTable(SourceDataPath & "\GeometryData.mdb", "Select CompID from ComponentCADFile where FileID=" & GetModelCodeIDFromCADFileName(CADFileName)).Rows
-                Dim oModel As DataTable = FillTable(SourceDataPath & "\ComponentData.mdb", "Select ModelCode from Components where ModelCodeID=" & CInt(oLink(0)))
-                If oModel.Rows.Count > 0 AndAlso mvarComponentData.IsModelCodeExists(oModel.Rows(0)(0).ToString) Then
-                    Dim ocmd As New OleDbCommand("Insert into ComponentCADFile(CompID,FileID) Values(?,?)", oConn)
-                    ocmd.Parameters.AddWithValue("?", mvarComponentData.getModelCodeIDbyModelCode(oModel.Rows(0)(0).ToString))
-                    ocmd.Parameters.AddWithValue("?", FileID)
-                    ocmd.ExecuteNonQuery()
-                End If
-            Next
-        End Using
+        Dim Destination As New AccessDatabase(DestinationDataPath & "\GeometryData.mdb")
+        For Each oLink As DataRow In New AccessDatabase(SourceDataPath & "\GeometryData.mdb").Table("Select CompID from ComponentCADFile where FileID=?", GetModelCodeIDFromCADFileName(CADFileName)).Rows
+            Dim oModel As DataTable = New AccessDatabase(SourceDataPath & "\ComponentData.mdb").Table("Select ModelCode from Components where ModelCodeID=?", CInt(oLink(0)))
+            If oModel.Rows.Count > 0 AndAlso mvarComponentData.IsModelCodeExists(oModel.Rows(0)(0).ToString) Then
+                Destination.Execute("Insert into ComponentCADFile(CompID,FileID) Values(?,?)", mvarComponentData.getModelCodeIDbyModelCode(oModel.Rows(0)(0).ToString), FileID)
+            End If
+        Next
     End Sub
 End Class

@@ -748,7 +748,7 @@ Module PublicModule
     End Function
     Public Function GetComponentTypeAcce(ByVal appID As Integer) As DataTable
         ' Component types without a symbol, read from the destination database.
-        Dim sqlcmd As String = "Select ComponentTypeID,ComponentType,HasSymbol From ComponentTypes Where ApplicationId = " & appID & " and HasSymbol = False order by ComponentType"
+        Dim sqlcmd As String = "Select ComponentTypeID,ComponentType,HasSymbol From ComponentTypes Where ApplicationId = " & appID & "and HasSymbol = False order by ComponentType"
         Return FillUsingAdapterAndReturnDataTable(sqlcmd, "ComponentType")
     End Function
     ''' <summary>

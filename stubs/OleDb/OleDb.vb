@@ -219,7 +219,7 @@ Namespace Global.System.Data.OleDb
         Private Const DateFormat As String = "yyyy-MM-dd HH:mm:ss"
 
         ' Jet SQL to SQLite, outside quoted text: ? to @p1, @p2...; #date# to 'yyyy-MM-dd HH:mm:ss';
-        ' True/False to 1/0; in CREATE TABLE, text columns compare without case as Jet does.
+        ' True/False to 1/0; 1and to 1 and; in CREATE TABLE, text columns compare without case as Jet does.
         Private Shared Function Translate(ByVal sql As String, ByRef marks As Integer) As String
             Dim sb As New StringBuilder()
             Dim i As Integer = 0
@@ -259,6 +259,7 @@ Namespace Global.System.Data.OleDb
                         j += 1
                     End While
                     sb.Append(sql, i, j - i)
+                    If String.Compare(sql, j, "and", 0, 3, StringComparison.OrdinalIgnoreCase) = 0 Then sb.Append(" ")
                 Else
                     sb.Append(c)
                 End If
