@@ -29,20 +29,29 @@ Public Class AssignComponentType
         Dim oComponentData As New ComponentData("", Nothing)
         Dim oTypes As DataTable = oComponentData.GetComponentTypes(ApplicationID, False)
         For Each MissingType As String In MissingTypes
-            Dim oCombo As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Dock = DockStyle.Fill, .Tag = MissingType}
+            Dim oCombo As New ComboBox
+            oCombo.DropDownStyle = ComboBoxStyle.DropDownList
+            oCombo.Dock = DockStyle.Fill
+            oCombo.Tag = MissingType
             For Each oRow As DataRow In oTypes.Rows
                 oCombo.Items.Add(oRow("ComponentType"))
             Next
             AddHandler oCombo.SelectedIndexChanged, AddressOf Combo_SelectedIndexChanged
+            Dim oLabel As New Label
+            oLabel.Text = MissingType
+            oLabel.AutoSize = True
+            oLabel.Anchor = AnchorStyles.Left Or AnchorStyles.Top
             TableTypes.RowStyles.Add(New RowStyle(SizeType.AutoSize))
-            TableTypes.Controls.Add(New Label With {.Text = MissingType, .AutoSize = True, .Anchor = AnchorStyles.Left Or AnchorStyles.Top}, 0, TableTypes.RowCount)
+            TableTypes.Controls.Add(oLabel, 0, TableTypes.RowCount)
             TableTypes.Controls.Add(oCombo, 1, TableTypes.RowCount)
             TableTypes.RowCount += 1
         Next
         Dim Assigned As Boolean = ShowDialog() = DialogResult.OK
         If Assigned Then
-            For Each oCombo As ComboBox In TableTypes.Controls.OfType(Of ComboBox)()
-                AssignedTypes.Add(oComponentData.GetCompTypeIDFromCompType(oCombo.SelectedItem, ApplicationID), oCombo.Tag)
+            For Each oControl As Control In TableTypes.Controls
+                If TypeOf oControl Is ComboBox Then
+                    AssignedTypes.Add(oComponentData.GetCompTypeIDFromCompType(CType(oControl, ComboBox).SelectedItem, ApplicationID), oControl.Tag)
+                End If
             Next
         End If
         oComponentData.Dispose()
@@ -50,6 +59,12 @@ Public Class AssignComponentType
     End Function
 
     Private Sub Combo_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        BtnOK.Enabled = TableTypes.Controls.OfType(Of ComboBox)().All(Function(oCombo) oCombo.SelectedIndex >= 0)
+        Dim AllChosen As Boolean = True
+        For Each oControl As Control In TableTypes.Controls
+            If TypeOf oControl Is ComboBox AndAlso CType(oControl, ComboBox).SelectedIndex < 0 Then
+                AllChosen = False
+            End If
+        Next
+        BtnOK.Enabled = AllChosen
     End Sub
 End Class

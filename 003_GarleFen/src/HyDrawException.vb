@@ -1,18 +1,11 @@
-Imports System.ServiceModel
-
 Namespace Global.HyDrawException
     ''' <summary>
-    ''' Tells the user why a call to the symbol data service failed: the service could not be
-    ''' reached, or it answered with an error. With CloseOwner the window that made the call closes.
+    ''' Tells the user that a call to the symbol data service failed, and why. With CloseOwner the
+    ''' window that made the call closes.
     ''' </summary>
     Public Class HyDrawException
         Public Sub ProcessServiceException(ByVal ex As Exception, ByVal CloseOwner As Boolean, ByVal Owner As Form)
-            Dim oResManager As New VestLocalization.ResManager
-            Dim Message As String = oResManager.GetString("TheSymbolDataServiceAnsweredWithAnError")
-            If (TypeOf ex Is CommunicationException AndAlso Not TypeOf ex Is FaultException) OrElse TypeOf ex Is TimeoutException Then
-                Message = oResManager.GetString("TheSymbolDataServiceCannotBeReached")
-            End If
-            MessageBox.Show(Owner, Message & Environment.NewLine & ex.Message, Owner.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MsgBox(GarleFen.UpdateLibrary.resManager.GetString("TheSymbolDataServiceCannotBeReached") & Environment.NewLine & ex.Message, MsgBoxStyle.Critical, GarleFen.DialogCaption)
             If CloseOwner Then Owner.Close()
         End Sub
     End Class

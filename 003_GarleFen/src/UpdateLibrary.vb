@@ -104,7 +104,7 @@ Partial Public Class UpdateLibrary
     ''' LastUpdateDateStored.
     ''' </summary>
     Private LastModifiedServerDate As DateTime
-    Private Shared resManager As VestLocalization.ResManager
+    Friend Shared resManager As VestLocalization.ResManager
 
 End Class
 

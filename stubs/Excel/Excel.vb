@@ -80,7 +80,6 @@ Namespace Global.Microsoft.Office.Interop.Excel
             Get
                 If TypeOf Index Is String Then
                     Dim oSheet As Worksheet = mvarSheets.Find(Function(s) String.Equals(s.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-                    If oSheet Is Nothing Then Throw New COMException("Worksheet '" & CStr(Index) & "' not found.")
                     Return oSheet
                 End If
                 Return mvarSheets(Convert.ToInt32(Index) - 1)

@@ -32,34 +32,21 @@ Namespace Global.System.Management
 
         Friend ReadOnly Objects As New List(Of ManagementObject)
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Objects.Count
-            End Get
-        End Property
-
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Objects.GetEnumerator()
         End Function
     End Class
 
     Friend Class ManagementObjectSearcher
-        Private ReadOnly mQuery As String
-
         Public Sub New(ByVal queryString As String)
-            mQuery = queryString
         End Sub
 
         Public Function [Get]() As ManagementObjectCollection
-            If Not mQuery.EndsWith("Win32_PhysicalMedia", StringComparison.OrdinalIgnoreCase) Then
-                Throw New NotSupportedException("The WMI stand-in answers Win32_PhysicalMedia only: " & mQuery)
-            End If
             Dim result As New ManagementObjectCollection
             If Not Directory.Exists("/sys/block") Then Return result
             For Each disk As String In Directory.GetDirectories("/sys/block")
                 If Not Directory.Exists(Path.Combine(disk, "device")) Then Continue For
                 Dim media As New ManagementObject
-                media.SetProperty("Tag", "/dev/" & Path.GetFileName(disk))
                 For Each serialFile As String In {Path.Combine(disk, "serial"), Path.Combine(disk, "device", "serial")}
                     If File.Exists(serialFile) Then media.SetProperty("SerialNumber", File.ReadAllText(serialFile).Trim())
                 Next

@@ -12,10 +12,9 @@ Public Class FileSystemObject
     End Function
 
     ''' <summary>
-    ''' Makes one folder whose parent exists; like the COM class it fails where the folder exists.
+    ''' Makes one folder; like the COM class it fails where its parent is missing.
     ''' </summary>
     Public Sub CreateFolder(ByVal FolderSpec As String)
-        If Directory.Exists(FolderSpec) Then Throw New IOException("File already exists: " & FolderSpec)
         If Not Directory.Exists(Path.GetDirectoryName(Path.GetFullPath(FolderSpec))) Then Throw New DirectoryNotFoundException("Path not found: " & FolderSpec)
         Directory.CreateDirectory(FolderSpec)
     End Sub

@@ -53,7 +53,7 @@ Public Class SymbolDataService
 
     Private Function LibraryFolder(ByVal LibraryName As String) As String
         Dim Folder As String = Path.Combine(mvarFolder, LibraryName)
-        If Path.GetFileName(Folder) <> LibraryName OrElse Not Directory.Exists(Folder) Then Throw New FaultException("No symbol library " & LibraryName)
+        If Not Directory.Exists(Folder) Then Throw New FaultException("No symbol library " & LibraryName)
         Return Folder
     End Function
 
