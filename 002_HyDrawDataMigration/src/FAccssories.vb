@@ -151,7 +151,13 @@ Public Class FAccssories
         Dim Source As New AccessDatabase(SourceDataPath & "\ComponentData.mdb")
         Dim Destination As New AccessDatabase(DestinationDataPath & "\ComponentData.mdb")
         Dim AccessoryTypes As String() = GetComponentTypeList(AppID, True)
-        If AccessoryTypes Is Nothing OrElse Not AccessoryTypes.Contains(CompType, StringComparer.OrdinalIgnoreCase) Then
+        Dim TypeExists As Boolean = False
+        If AccessoryTypes IsNot Nothing Then
+            For Each AccessoryType As String In AccessoryTypes
+                If String.Compare(AccessoryType, CompType, True) = 0 Then TypeExists = True
+            Next
+        End If
+        If Not TypeExists Then
             Dim oType As DataRow = Source.Table("Select ComponentCode,ComponentTypeGroupID from ComponentTypes where ComponentTypeID=?", CInt(SourceRow("ComponentTypeID"))).Rows(0)
             Destination.Execute("Insert Into ComponentTypes(ComponentType,ComponentCode,HasSymbol,ApplicationID,ComponentTypeGroupID) Values(?,?,False,?,?)",
                     CompType, oType(0), AppID, oType(1))
