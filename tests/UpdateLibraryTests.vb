@@ -16,6 +16,7 @@ Public Class UpdateLibraryTests
     Private ReadOnly LibraryFile, SymbolsPath, ServiceFolder As String
     Private ReadOnly oHost As ServiceModel.ServiceHost
     Private oForm As UpdateLibrary
+    Private ReadOnly StatusThreads As New HashSet(Of Integer)
 
     Private Const Pages As String = "INSERT INTO GN_PAGEDATA VALUES ('V1',1,'Valves',0,1,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',1,'VEST','2020-01-01 10:00:00'), ('V2',1,'Valves',0,1,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',2,'VEST','2020-01-01 10:00:00'), ('P1',2,'Pumps',0,2,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',1,'VEST','2020-01-01 10:00:00')"
     Private Const Menu As String = "INSERT INTO GN_MENUDATA VALUES (1,'Valves',0,0,1,'00000000-0000-0000-0000-000000000001'), (2,'Pumps',0,0,2,'00000000-0000-0000-0000-000000000002')"
@@ -102,6 +103,7 @@ Public Class UpdateLibraryTests
     Private Sub OpenAndCheckForUpdates()
         UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
         oForm = UpdateLibrary.GetInstance()
+        AddHandler oForm.statuslbl.TextChanged, Sub() StatusThreads.Add(Thread.CurrentThread.ManagedThreadId)
         oForm.Show()
         oForm.butCheckUpdates.PerformClick()
         WaitFor(Function() oForm.butCheckUpdates.Enabled)
@@ -141,6 +143,8 @@ Public Class UpdateLibraryTests
         Assert.Equal("VEST", Query(LibraryFile, "SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'V2'"))
         Assert.NotEqual(#1/2/2020 8:00:00 AM#, CDate(Query(LibraryFile, "SELECT Update_Date FROM Last_Update_Info WHERE Item_Name = 'Server_Time_DWG'")))
         Assert.Equal(0, oForm.LstViewImages.Items.Count)
+        ' Under Mono a status label changed from the worker's thread races with the strip's painting.
+        Assert.Equal({Thread.CurrentThread.ManagedThreadId}, StatusThreads)
     End Sub
 
     <Fact>

@@ -20,6 +20,7 @@ Partial Public Class UpdateLibrary
         AssignedComponnentTypesPneum = New Collection
         AssignedComponnentTypesElect = New Collection
         System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
+        backgrndWorker.WorkerReportsProgress = True
         statuslbl.Text = String.Empty
         HyDrawSerialNo = "CAD500-99999"
         GetDiskId(DiskID)

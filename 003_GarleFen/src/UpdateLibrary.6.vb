@@ -271,14 +271,14 @@ Partial Public Class UpdateLibrary
 
             Case 1  'check the number of updates without opening Updatelibrary form
                 CompareButton.Enabled = False
-                statuslbl.Text = resxMgr.GetString("Connecting")
+                backgrndWorker.ReportProgress(0, resxMgr.GetString("Connecting"))
                 Application.DoEvents()
 
                 Dim oHydrawServices As New PublicFunctions
 
                 If oHydrawServices.OpenClient(ExceptionOccurred, ServiceEx) = True Then
 
-                    statuslbl.Text = resxMgr.GetString("CheckingForUpdates")
+                    backgrndWorker.ReportProgress(0, resxMgr.GetString("CheckingForUpdates"))
                     Application.DoEvents()
                     ' Reset after a successful open so the flag only reflects the calls that
                     ' follow.
@@ -317,7 +317,7 @@ Partial Public Class UpdateLibrary
                         oHydrawServices = Nothing
                         Exit Sub
                     Else
-                        statuslbl.Text = NumberOfNewAndModifiedSymbols & " " & resxMgr.GetString("NewModifiedSymbolsDownloadingUpdates")
+                        backgrndWorker.ReportProgress(0, NumberOfNewAndModifiedSymbols & " " & resxMgr.GetString("NewModifiedSymbolsDownloadingUpdates"))
                     End If
 
                     ImageDataCollection = oHydrawServices.FetchImageAndMenudataServices_new(ExceptionOccurred, ServiceEx, ComLibraryName, tempMenuDataTable, NewsymbolDT, ModifiedSymbolDT, modifiedsymbolTable)
@@ -354,12 +354,12 @@ Partial Public Class UpdateLibrary
                 Next
 
                 If Not IsNewSymbol Then
-                    statuslbl.Text = resxMgr.GetString("Connecting")
+                    backgrndWorker.ReportProgress(0, resxMgr.GetString("Connecting"))
                     Application.DoEvents()
                     Dim ohyDrawServices As New PublicFunctions
 
                     If ohyDrawServices.OpenClient(ExceptionOccurred, ServiceEx) = True Then
-                        statuslbl.Text = resxMgr.GetString("DownloadingSymbols")
+                        backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingSymbols"))
                         Application.DoEvents()
                         ExceptionOccurred = False
 
@@ -376,7 +376,7 @@ Partial Public Class UpdateLibrary
                                 End If
                                 imgArray(i) = CollDrgNames(j + i + 1)
                             Next
-                            statuslbl.Text = resxMgr.GetString("DownloadingSymbols") & "  " & resxMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - j
+                            backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingSymbols") & "  " & resxMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - j)
                             j = j + imgArray.Length
 
                             Dim ListTempVisioFilesData As New BindingList(Of VisioFilesData)
@@ -384,7 +384,7 @@ Partial Public Class UpdateLibrary
                             ListTempVisioFilesData = ohyDrawServices.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, ComLibraryName, imgArray,
                                                                 False, ModifiedSymbolDT, IsVisioFile)
                             If ExceptionOccurred Then
-                                statuslbl.Text = String.Empty
+                                backgrndWorker.ReportProgress(0, String.Empty)
                                 Application.DoEvents()
                                 ohyDrawServices.CloseClient()
                                 ohyDrawServices = Nothing
@@ -401,7 +401,7 @@ Partial Public Class UpdateLibrary
                         Loop
 
                         If VisioDataCollection Is Nothing Or ExceptionOccurred Then
-                            statuslbl.Text = String.Empty
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             Application.DoEvents()
                             ohyDrawServices.CloseClient()
                             ohyDrawServices = Nothing
@@ -410,7 +410,7 @@ Partial Public Class UpdateLibrary
 
 
                         'modify the query to get records for selected symbol only 
-                        statuslbl.Text = resxMgr.GetString("DownloadingLibraryData")
+                        backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingLibraryData"))
                         Application.DoEvents()
 
                         ' Mode 2 passes False here, while mode 3 passes True with the whole DrName
@@ -423,7 +423,7 @@ Partial Public Class UpdateLibrary
                         ohyDrawServices = Nothing
 
                         If PageDataTableWithUpdates Is Nothing Or ExceptionOccurred Then
-                            statuslbl.Text = String.Empty
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             Application.DoEvents()
                             Exit Sub
                         End If
@@ -431,13 +431,13 @@ Partial Public Class UpdateLibrary
                     End If
 
                 Else    'new symbol
-                    statuslbl.Text = resxMgr.GetString("Connecting")
+                    backgrndWorker.ReportProgress(0, resxMgr.GetString("Connecting"))
                     Application.DoEvents()
 
                     Dim ohyDrawServices As New PublicFunctions
 
                     If ohyDrawServices.OpenClient(ExceptionOccurred, ServiceEx) = True Then
-                        statuslbl.Text = resxMgr.GetString("DownloadingSymbols")
+                        backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingSymbols"))
                         Application.DoEvents()
                         ExceptionOccurred = False
 
@@ -454,7 +454,7 @@ Partial Public Class UpdateLibrary
                                     imgArray(i) = CollDrgNames(j + i + 1)
                                 End If
                             Next
-                            statuslbl.Text = resxMgr.GetString("DownloadingSymbols") & "  " & resxMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - j
+                            backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingSymbols") & "  " & resxMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - j)
                             j = j + imgArray.Length
 
                             Dim ListTempVisioFilesData As New BindingList(Of VisioFilesData)
@@ -463,7 +463,7 @@ Partial Public Class UpdateLibrary
                                                                  False, IsVisioFile)
 
                             If ExceptionOccurred Then
-                                statuslbl.Text = String.Empty
+                                backgrndWorker.ReportProgress(0, String.Empty)
                                 Application.DoEvents()
                                 ohyDrawServices.CloseClient()
                                 ohyDrawServices = Nothing
@@ -477,7 +477,7 @@ Partial Public Class UpdateLibrary
                         Loop
 
                         If VisioDataCollection Is Nothing Or ExceptionOccurred Then
-                            statuslbl.Text = String.Empty
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             Application.DoEvents()
                             ohyDrawServices.CloseClient()
                             ohyDrawServices = Nothing
@@ -486,7 +486,7 @@ Partial Public Class UpdateLibrary
 
 
                         'modify the query to get records for selected symbol only 
-                        statuslbl.Text = resxMgr.GetString("DownloadingLibraryData")
+                        backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingLibraryData"))
                         Application.DoEvents()
 
                         PageDataTableWithUpdates = ohyDrawServices.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibraryName, DrName, False, DiskID)
@@ -495,7 +495,7 @@ Partial Public Class UpdateLibrary
                         ohyDrawServices = Nothing
 
                         If PageDataTableWithUpdates Is Nothing Or ExceptionOccurred Then
-                            statuslbl.Text = String.Empty
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             Application.DoEvents()
                             Exit Sub
                         End If
@@ -507,7 +507,7 @@ Partial Public Class UpdateLibrary
             Case 3      'whole library
 
                 If Not IsNewSymbol Then
-                    statuslbl.Text = resxMgr.GetString("Connecting")
+                    backgrndWorker.ReportProgress(0, resxMgr.GetString("Connecting"))
                     Application.DoEvents()
 
                     ' Once an earlier run has made DrawingNamesColl and CollDrgNames the same
@@ -522,7 +522,7 @@ Partial Public Class UpdateLibrary
                     Dim ohyDrawServices As New PublicFunctions
 
                     If ohyDrawServices.OpenClient(ExceptionOccurred, ServiceEx) = True Then
-                        statuslbl.Text = resxMgr.GetString("DownloadingSymbols")
+                        backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingSymbols"))
                         Application.DoEvents()
 
                         VisioDataCollection = New BindingList(Of VisioFilesData)
@@ -540,13 +540,13 @@ Partial Public Class UpdateLibrary
 
                             Next
 
-                            statuslbl.Text = resxMgr.GetString("DownloadingSymbols") & "  " & resxMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - j
+                            backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingSymbols") & "  " & resxMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - j)
                             j = j + imgArray.Length
                             Dim ListTempVisioFilesData As New BindingList(Of VisioFilesData)
                             ListTempVisioFilesData = ohyDrawServices.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, ComLibraryName, imgArray,
                                                                 False, ModifiedSymbolDT, IsVisioFile)
                             If ExceptionOccurred Then
-                                statuslbl.Text = String.Empty
+                                backgrndWorker.ReportProgress(0, String.Empty)
                                 Application.DoEvents()
                                 ohyDrawServices.CloseClient()
                                 ohyDrawServices = Nothing
@@ -559,7 +559,7 @@ Partial Public Class UpdateLibrary
                         Loop
 
 
-                        statuslbl.Text = resxMgr.GetString("DownloadingLibraryData")
+                        backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingLibraryData"))
                         Application.DoEvents()
 
                         ' Same call as for selected modified symbols, but with True.
@@ -568,7 +568,7 @@ Partial Public Class UpdateLibrary
                         ohyDrawServices = Nothing
 
                         If PageDataTableWithUpdates Is Nothing Or ExceptionOccurred Then
-                            statuslbl.Text = String.Empty
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             Application.DoEvents()
                             Exit Sub
                         End If
@@ -576,7 +576,7 @@ Partial Public Class UpdateLibrary
                     End If
 
                 Else    'new symbols
-                    statuslbl.Text = resxMgr.GetString("Connecting")
+                    backgrndWorker.ReportProgress(0, resxMgr.GetString("Connecting"))
                     Application.DoEvents()
 
                     DrawingNamesColl.Clear()
@@ -589,7 +589,7 @@ Partial Public Class UpdateLibrary
                     Dim ohyDrawServices As New PublicFunctions
 
                     If ohyDrawServices.OpenClient(ExceptionOccurred, ServiceEx) = True Then
-                        statuslbl.Text = resxMgr.GetString("DownloadingSymbols")
+                        backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingSymbols"))
                         Application.DoEvents()
 
                         VisioDataCollection = New BindingList(Of VisioFilesData)
@@ -602,7 +602,7 @@ Partial Public Class UpdateLibrary
                                     imgArray(i) = DrawingNamesColl(j + i + 1)
                                 End If
                             Next
-                            statuslbl.Text = resxMgr.GetString("DownloadingSymbols") & "  " & resxMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - j
+                            backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingSymbols") & "  " & resxMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - j)
                             j = j + imgArray.Length
 
                             Dim ListTempVisioFilesData As New BindingList(Of VisioFilesData)
@@ -611,7 +611,7 @@ Partial Public Class UpdateLibrary
                                                                 False, IsVisioFile)
 
                             If ExceptionOccurred Then
-                                statuslbl.Text = String.Empty
+                                backgrndWorker.ReportProgress(0, String.Empty)
                                 Application.DoEvents()
                                 ohyDrawServices.CloseClient()
                                 ohyDrawServices = Nothing
@@ -624,7 +624,7 @@ Partial Public Class UpdateLibrary
 
                         Loop
 
-                        statuslbl.Text = resxMgr.GetString("DownloadingLibraryData")
+                        backgrndWorker.ReportProgress(0, resxMgr.GetString("DownloadingLibraryData"))
                         Application.DoEvents()
 
                         PageDataTableWithUpdates = ohyDrawServices.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibraryName, DrName, True, DiskID)
@@ -632,7 +632,7 @@ Partial Public Class UpdateLibrary
                         ohyDrawServices = Nothing
 
                         If PageDataTableWithUpdates Is Nothing Or ExceptionOccurred Then
-                            statuslbl.Text = String.Empty
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             Application.DoEvents()
                             Exit Sub
                         End If
@@ -643,6 +643,14 @@ Partial Public Class UpdateLibrary
 
         End Select
         resxMgr = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Shows the worker's status text from the form's thread: under Mono, a status label changed
+    ''' from the worker's thread races with the painting of its strip.
+    ''' </summary>
+    Private Sub backgrndWorker_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles backgrndWorker.ProgressChanged
+        statuslbl.Text = e.UserState
     End Sub
 
     Private Function RemoveUpdatedRow(TempTable As DataTable) As DataTable
