@@ -104,6 +104,7 @@ Public Class UpdateLibraryTests
         UpdateLibrary.SetResourceManager(New VestLocalization.ResManager)
         oForm = UpdateLibrary.GetInstance()
         AddHandler oForm.statuslbl.TextChanged, Sub() StatusThreads.Add(Thread.CurrentThread.ManagedThreadId)
+        AddHandler oForm.CompareButton.EnabledChanged, Sub() StatusThreads.Add(Thread.CurrentThread.ManagedThreadId)
         oForm.Show()
         oForm.butCheckUpdates.PerformClick()
         WaitFor(Function() oForm.butCheckUpdates.Enabled)
@@ -143,7 +144,7 @@ Public Class UpdateLibraryTests
         Assert.Equal("VEST", Query(LibraryFile, "SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'V2'"))
         Assert.NotEqual(#1/2/2020 8:00:00 AM#, CDate(Query(LibraryFile, "SELECT Update_Date FROM Last_Update_Info WHERE Item_Name = 'Server_Time_DWG'")))
         Assert.Equal(0, oForm.LstViewImages.Items.Count)
-        ' Under Mono a status label changed from the worker's thread races with the strip's painting.
+        ' Under Mono a status label or strip button changed from the worker's thread races with the strip's painting.
         Assert.Equal({Thread.CurrentThread.ManagedThreadId}, StatusThreads)
     End Sub
 
@@ -177,6 +178,7 @@ Public Class UpdateLibraryTests
         oForm.butCheckUpdates.PerformClick()
         WaitFor(Function() oForm.butCheckUpdates.Enabled)
         Assert.Equal({"Cylinders"}, oForm.TVAdd.Nodes.Cast(Of TreeNode)().Select(Function(oNode) oNode.Text))
+        Assert.Equal({Thread.CurrentThread.ManagedThreadId}, StatusThreads)
     End Sub
 
     <Fact>

@@ -270,7 +270,6 @@ Partial Public Class UpdateLibrary
         Select Case ModeForbackgrndWorker
 
             Case 1  'check the number of updates without opening Updatelibrary form
-                CompareButton.Enabled = False
                 backgrndWorker.ReportProgress(0, resxMgr.GetString("Connecting"))
                 Application.DoEvents()
 
