@@ -125,6 +125,36 @@ Public Class MigrationTests
         Assert.Equal("Valve4x2|5", InstalledValue("SELECT group_concat(SymbolName || '|' || ModelCodeID) FROM SymbolComponentLink"))
     End Sub
 
+    ''' <summary>Whether the control draws anything other than its back colour.</summary>
+    Private Function Inked(ByVal oControl As Control) As Boolean
+        Using oImage As New Drawing.Bitmap(oControl.Width, oControl.Height)
+            oControl.DrawToBitmap(oImage, New Drawing.Rectangle(0, 0, oControl.Width, oControl.Height))
+            For x As Integer = 0 To oImage.Width - 1
+                For y As Integer = 0 To oImage.Height - 1
+                    If oImage.GetPixel(x, y).ToArgb() <> oControl.BackColor.ToArgb() Then Return True
+                Next
+            Next
+        End Using
+        Return False
+    End Function
+
+    <Fact>
+    Public Sub TheStartShowsTheSourceAndInstalledLibrariesInTheHeader()
+        Dim Root As String = Path.GetDirectoryName(Source)
+        Directory.CreateDirectory(Path.Combine(Root, "Symbol Library"))
+        Using oForm As New FMigrateData
+            Answering(Sub() oForm.Show(), , Sub(oDialog)
+                                                 CType(oDialog, StartImport).TxtBoxSourceLibraryPath.Text = Root
+                                                 CType(oDialog, StartImport).BtnOK.PerformClick()
+                                             End Sub)
+            Assert.StartsWith(oForm.LblTsbSourceDataPath.Text.TrimEnd("."c), Root)
+            Assert.StartsWith(oForm.LblTsbDestinationDataPath.Text.TrimEnd("."c), Installed)
+            For Each oLabel As Label In {oForm.LblTsbSourceLibrary, oForm.LblTsbSourceDataPath, oForm.LblTsbDestinationLibrary, oForm.LblTsbDestinationDataPath}
+                Assert.True(Inked(oLabel), oLabel.Name)
+            Next
+        End Using
+    End Sub
+
     <Fact>
     Public Sub HelpOpensTheHelpLinkOfTheLibraryManagersConfigurationAndTheProgramStaysOpen()
         Using oForm As New FMigrateData

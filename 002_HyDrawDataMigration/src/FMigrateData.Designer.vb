@@ -397,7 +397,7 @@ Partial Class FMigrateData
         Me.LblTsbDestinationDataPath.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
         Me.LblTsbDestinationDataPath.Location = New System.Drawing.Point(541, 11)
         Me.LblTsbDestinationDataPath.Name = "LblTsbDestinationDataPath"
-        Me.LblTsbDestinationDataPath.Size = New System.Drawing.Size(354, 13)
+        Me.LblTsbDestinationDataPath.Size = New System.Drawing.Size(354, 14)
         Me.LblTsbDestinationDataPath.TabIndex = 61
         Me.LblTsbDestinationDataPath.Text = "Destination"
         '
@@ -437,7 +437,7 @@ Partial Class FMigrateData
         Me.LblTsbSourceLibrary.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LblTsbSourceLibrary.Location = New System.Drawing.Point(13, 10)
         Me.LblTsbSourceLibrary.Name = "LblTsbSourceLibrary"
-        Me.LblTsbSourceLibrary.Size = New System.Drawing.Size(90, 13)
+        Me.LblTsbSourceLibrary.Size = New System.Drawing.Size(90, 14)
         Me.LblTsbSourceLibrary.TabIndex = 56
         Me.LblTsbSourceLibrary.Text = "Source Library    "
         '
@@ -447,7 +447,7 @@ Partial Class FMigrateData
         Me.LblTsbDestinationLibrary.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
         Me.LblTsbDestinationLibrary.Location = New System.Drawing.Point(425, 10)
         Me.LblTsbDestinationLibrary.Name = "LblTsbDestinationLibrary"
-        Me.LblTsbDestinationLibrary.Size = New System.Drawing.Size(94, 13)
+        Me.LblTsbDestinationLibrary.Size = New System.Drawing.Size(94, 14)
         Me.LblTsbDestinationLibrary.TabIndex = 57
         Me.LblTsbDestinationLibrary.Text = "Destination Library"
         '
