@@ -56,9 +56,9 @@ Public Class FMigrateData
 
         LblTsbSourceDataPath.Text = form.TxtBoxSourceLibraryPath.Text
         Dim newLocation As String = PublicModule_New.oUtility.DataPath
-        ' Replace removes every "\Data" in the path, case-sensitively, not only the last one. For
-        ' example, C:\Lib\Data becomes C:\Lib.
-        Dim destination As String = Replace(newLocation, "\Data", String.Empty)
+        ' Replace removes every "\Data" (under Mono "/Data") in the path, case-sensitively, not only
+        ' the last one. For example, C:\Lib\Data becomes C:\Lib.
+        Dim destination As String = Replace(newLocation, Path.DirectorySeparatorChar & "Data", String.Empty)
         LblTsbDestinationDataPath.Text = destination
 
 
