@@ -39,6 +39,21 @@ Public Class UtilityTests
         Assert.True(isAuth)
     End Sub
 
+    <Fact>
+    Public Sub AnUnreadableConfigIsReportedAndLeavesThePathsUnset()
+        Dim ConfigFile As String = NewUtility().ConfigFile
+        File.Move(ConfigFile, ConfigFile & ".kept")
+        Directory.CreateDirectory(ConfigFile)
+        Try
+            Dim oUtility As CUtility = Nothing
+            Assert.Equal({"ReadConfig"}, Answering(Sub() oUtility = New CUtility()))
+            Assert.Null(oUtility.DataPath)
+        Finally
+            Directory.Delete(ConfigFile)
+            File.Move(ConfigFile & ".kept", ConfigFile)
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("", "1")>
     <InlineData("41", "42")>

@@ -1255,6 +1255,8 @@ Optional ByVal separate_bytes As Boolean = True) As String
         If UserSpecifiedPath <> String.Empty Then
             If IsFolderExist(IO.Directory.GetParent(UserSpecifiedPath).FullName) Then
                 frm = New StreamWriter(UserSpecifiedPath)
+            Else
+                Exit Sub
             End If
         Else
             Dim configPath As String
@@ -1297,6 +1299,7 @@ Optional ByVal separate_bytes As Boolean = True) As String
             Reader = Nothing
             ReadSettings = Nothing
         Catch ex As Exception
+            PathConfiguration = New PathConfig
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "ReadConfig")
         End Try
 
