@@ -38,6 +38,20 @@ Public Class MigrationTests
     End Function
 
     <Fact>
+    Public Sub HelpWithoutTheLibraryManagerBesideTheProgramLeavesTheProgramOpen()
+        Dim Manager As String = Path.Combine(Path.GetDirectoryName(GetType(FMigrateData).Assembly.Location), "HyDraw Library Manager 2021.exe")
+        File.Move(Manager, Manager & ".away")
+        Try
+            Using oForm As New FMigrateData
+                oForm.TsbhelpToolStripMenuItem.PerformClick()
+                Assert.False(oForm.IsDisposed)
+            End Using
+        Finally
+            File.Move(Manager & ".away", Manager)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TheComponentsTabImportsTheSelectedModelsWithTheirPropertiesAndSymbols()
         Run(InstalledComponents, "INSERT INTO Components (ModelCode, ComponentTypeID, ApplicationID) VALUES ('F-1', 8, 1)")
         Using oForm As New FModelData

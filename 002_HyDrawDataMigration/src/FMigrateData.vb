@@ -506,10 +506,12 @@ Public Class FMigrateData
     End Sub
 
     Private Sub TsbhelpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TsbhelpToolStripMenuItem.Click
-        ' The result is ignored. If reading fails, strOnlineHelp keeps its earlier value, which is
-        ' Nothing the first time, and ShellExecute is still called.
+        ' The result is ignored. If reading fails, strOnlineHelp keeps its earlier value; while it
+        ' is Nothing, ShellExecute would open nothing and is not called.
         GetWebsiteLinkFromConfigurationFile()
-        Dim result = ShellExecute(Nothing, "open", strOnlineHelp, "", "", SW_SHOWNORMAL)
+        If Not strOnlineHelp Is Nothing Then
+            Dim result = ShellExecute(Nothing, "open", strOnlineHelp, "", "", SW_SHOWNORMAL)
+        End If
     End Sub
 
     Private Function GetWebsiteLinkFromConfigurationFile() As Boolean
@@ -519,14 +521,13 @@ Public Class FMigrateData
         ' running file has another name, nothing is replaced and this program's own config path is
         ' used.
         executablepath = executablepath.Replace("HyDrawDataMigration.exe", "HyDraw Library Manager 2021.exe")
-        ' The configuration is opened before the file check; the result is used only when the
-        ' .config file exists next to the executable.
-        Dim config As Configuration = ConfigurationManager.OpenExeConfiguration(executablepath)
         configFile = executablepath + ".config"
         If Not File.Exists(configFile) Then
             Return False
         Else
             Try
+                ' Throws when the executable is missing next to this program.
+                Dim config As Configuration = ConfigurationManager.OpenExeConfiguration(executablepath)
                 ' Settings.Item gives Nothing for a missing key, and .Value then throws; the catch
                 ' returns False, but keys read before the missing one keep their new values.
                 strOnlineHelp = config.AppSettings.Settings.Item("HelpLink").Value
