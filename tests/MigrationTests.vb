@@ -38,6 +38,17 @@ Public Class MigrationTests
     End Function
 
     <Fact>
+    Public Sub AModelIsImportedWithTheInstalledLibrarysIDOfItsTypeName()
+        Run(InstalledComponents, "INSERT INTO ComponentTypes VALUES (3, 'Valve', 'V', 1, 1, 0)")
+        Using oForm As New FModelData
+            oForm.Show()
+            Application.DoEvents()
+            Answering(Sub() oForm.BtnOk.PerformClick())
+        End Using
+        Assert.Equal("Valve", InstalledValue("SELECT t.ComponentType FROM Components c, ComponentTypes t WHERE c.ComponentTypeID = t.ComponentTypeID AND c.ModelCode = 'V-100'"))
+    End Sub
+
+    <Fact>
     Public Sub HelpWithoutTheLibraryManagerBesideTheProgramLeavesTheProgramOpen()
         Dim Manager As String = Path.Combine(Path.GetDirectoryName(GetType(FMigrateData).Assembly.Location), "HyDraw Library Manager 2021.exe")
         File.Move(Manager, Manager & ".away")

@@ -662,8 +662,8 @@ Public Class FModelData
 
                         compType = DataGridView1.Rows(Index).Cells(4).Value
                         ' The type ID is resolved by name in the source library.
-                        ' CheckAndInsertComponentType then copies it into the destination before
-                        ' any component row refers to it.
+                        ' CheckAndInsertComponentType then copies it into the destination, or takes
+                        ' the destination's ID for the name, before any component row refers to it.
                         CompTypeID1 = PublicModule.GetCompTypeIDFromCompType(compType, currentapp, SourceDataPath)
                         CheckAndInsertComponentType(CompTypeID1, compType)
 
@@ -681,8 +681,8 @@ Public Class FModelData
 
                         Dim oProp As HyDrawSystem.Properties
 
-                        ' Properties are read from the source library with the source ModelCodeID
-                        ' and type ID. This must run before ModelCodeID is replaced further down.
+                        ' Properties are read from the source library with the source ModelCodeID.
+                        ' This must run before ModelCodeID is replaced further down.
                         oProp = ComponentData.GetModelPropertiesImport(ModelCodeV415, ComponentData.GetCurrentDataUnitType,
                 CInt(ModelCodeID), CInt(CompTypeID1), strLib)
                         ComponentData = New HyDrawDataManger.ComponentData("", Nothing)
@@ -811,9 +811,10 @@ Public Class FModelData
     End Function
     ''' <summary>
     ''' Makes the destination hold the source type under the same ComponentTypeID, so IDs resolved
-    ''' from the source are valid in the destination.
+    ''' from the source are valid in the destination. Where the destination already holds the type
+    ''' name under another ID, ComponentTypeID is set to that ID.
     ''' </summary>
-    Private Sub CheckAndInsertComponentType(ByVal ComponentTypeID As Integer,
+    Private Sub CheckAndInsertComponentType(ByRef ComponentTypeID As Integer,
                                             ByVal ComponentType As String)
         Try
             Try
@@ -849,6 +850,7 @@ Public Class FModelData
                 End If
                 If Not CompTypeDest Then
 
+                    ComponentTypeID = dtsournew.Rows(0)("ComponentTypeID")
                     Try
                         ' Source row fields are taken by position: 1 ComponentType, 2
                         ' ComponentCode, 3 HasSymbol, 4 ApplicationID, 5 ComponentTypeGroupID. If
