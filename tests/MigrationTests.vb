@@ -49,6 +49,23 @@ Public Class MigrationTests
     End Sub
 
     <Fact>
+    Public Sub ADocumentWithoutASubFolderIsNotMarkedAsImported()
+        Run(SourceComponents, "INSERT INTO DocumentSubFolders VALUES (2, '', 1)", "INSERT INTO Document VALUES (3, 'root.pdf', 1, 2)")
+        Using oForm As New FDocuments
+            oForm.Show()
+            Application.DoEvents()
+            Assert.Equal(3, oForm.DGVCategory.Rows.Count)
+            For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
+                oRow.Selected = True
+            Next
+            Answering(Sub() oForm.BtnOK.PerformClick())
+            For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
+                Assert.Equal(CStr(oRow.Cells(0).Value) <> "root.pdf", oRow.Cells(3).ToolTipText = "Successful Import")
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HelpWithoutTheLibraryManagerBesideTheProgramLeavesTheProgramOpen()
         Dim Manager As String = Path.Combine(Path.GetDirectoryName(GetType(FMigrateData).Assembly.Location), "HyDraw Library Manager 2021.exe")
         File.Move(Manager, Manager & ".away")

@@ -534,12 +534,15 @@ Public Class FDocuments
 
                         If mvrComponent.isDocumentExists(ModelCode) = False Then
                             ' Insert exceptions are caught here, so they never reach the outer
-                            ' handler and the row is still marked with a green tick.
+                            ' handler: the row is marked as failed and the next row is imported.
                             Try
                                 PublicModule.mvarComponentData.InsertDocumentsCopy(ModelCode, Description, FolderName, rootfolder, IsWebFolder)
 
                             Catch ex As Exception
-
+                                Me.DGVCategory.Rows(CurrentRow).Cells(3).Value = My.Resources.yellow
+                                Me.DGVCategory.Rows(CurrentRow).Cells(3).ToolTipText = PublicModule_New.oresmanager.GetString("ErrorInImportViewLogFile")
+                                PublicModule.log(PublicModule_New.oresmanager.GetString("ExceptionInImportDocuments") + ex.Message.ToString)
+                                Continue For
                             End Try
 
                         Else
@@ -551,12 +554,11 @@ Public Class FDocuments
                         LblCount.Text = Cnt
                         System.Windows.Forms.Application.DoEvents()
                         System.Windows.Forms.Application.DoEvents()
-                    End If
 
-                    ' This runs for every selected row, including rows skipped because their sub
-                    ' folder cell is empty.
-                    Me.DGVCategory.Rows(CurrentRow).Cells(3).Value = My.Resources.GreenTick
-                    Me.DGVCategory.Rows(CurrentRow).Cells(3).ToolTipText = PublicModule_New.oresmanager.GetString("SuccessfulImport")
+                        ' Rows skipped because their sub folder cell is empty keep their status.
+                        Me.DGVCategory.Rows(CurrentRow).Cells(3).Value = My.Resources.GreenTick
+                        Me.DGVCategory.Rows(CurrentRow).Cells(3).ToolTipText = PublicModule_New.oresmanager.GetString("SuccessfulImport")
+                    End If
 
                 Next
                 lblStaus.Visible = False
