@@ -37,6 +37,32 @@ Public Class MigrationTests
         Return Query(InstalledComponents, Sql)
     End Function
 
+    Private Declare Function readlink Lib "libc" (ByVal Link As String, ByVal Target As Byte(), ByVal Size As Integer) As Integer
+
+    ''' <summary>How many files of this process are open on the database.</summary>
+    Private Function OpenHandles(ByVal DatabaseFile As String) As Integer
+        Dim Target(4095) As Byte
+        Dim Count As Integer = 0
+        For Each Link As String In Directory.GetFileSystemEntries("/proc/self/fd")
+            Dim Length As Integer = readlink(Link, Target, Target.Length)
+            If Length > 0 AndAlso Text.Encoding.UTF8.GetString(Target, 0, Length) = DatabaseFile Then Count += 1
+        Next
+        Return Count
+    End Function
+
+    <Fact>
+    Public Sub TheConnectionsTabAndTheModelLookupCloseTheSourceDatabases()
+        Run(Path.Combine(Source, "HyDrawData.mdb"), "INSERT INTO ConnectionLineType VALUES (1, 'Hose')", "INSERT INTO PipeNTubeMaterial VALUES (1, 'Rubber')")
+        Using oForm As New FConnections
+            oForm.Show()
+            Assert.Equal(0, OpenHandles(Path.Combine(Source, "HyDrawData.mdb")))
+        End Using
+        Using oForm As New FModelData
+            oForm.getModelCodeIDbyModelCode("V-100")
+            Assert.Equal(0, OpenHandles(SourceComponents))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AModelIsImportedWithTheInstalledLibrarysIDOfItsTypeName()
         Run(InstalledComponents, "INSERT INTO ComponentTypes VALUES (3, 'Valve', 'V', 1, 1, 0)")

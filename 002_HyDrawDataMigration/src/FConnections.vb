@@ -81,7 +81,7 @@ Public Class FConnections
             Dim sqlMaterial = "Select" & " " & "MaterialID, Material From PipeNTubeMaterial where Material Like " & "'" & TxtConnectionTypeSearch.Text.Trim().Replace("'", "''") & "%" & "'"
             oMaterials = FillUsingAdapterAndReturnDataTable(sqlMaterial, "MaterialLike", SourceDataPath)
 
-            If oMaterials.Rows.Count > 0 Then
+            If Not oMaterials Is Nothing AndAlso oMaterials.Rows.Count > 0 Then
                 CompCheckList.Items.Clear()
                 oCollectionMaterialTag = New List(Of Integer)
                 ' When the prefix search matches nothing, the previous list and its parallel tags
@@ -110,6 +110,8 @@ Public Class FConnections
         Catch
             Return Nothing
 
+        Finally
+            oConn.Close()
         End Try
     End Function
     Private Function listAll(ByVal path As String) As DataTable

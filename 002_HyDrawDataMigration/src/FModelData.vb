@@ -809,6 +809,7 @@ Public Class FModelData
         res = CInt(ocmd1.ExecuteScalar())
         Return res
     End Function
+        sourceConn.Close()
     ''' <summary>
     ''' Makes the destination hold the source type under the same ComponentTypeID, so IDs resolved
     ''' from the source are valid in the destination. Where the destination already holds the type
