@@ -136,6 +136,7 @@ Public Class FDocuments
         Using dataAdapter As New OleDbDataAdapter(sql, oConn)
             dataAdapter.Fill(dataTable)
         End Using
+        oConn.Close()
         Return dataTable
     End Function
     ''' <summary>
@@ -489,82 +490,83 @@ Public Class FDocuments
         Dim CurrentRow As Integer = Me.DGVCategory.SelectedRows(0).Index
         Try
             Dim Connectionstring1 As String = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" + oUtility.DataPath & "\ComponentData.mdb"
-            Dim Conn1 As New OleDbConnection(Connectionstring1)
-            Dim Command As New OleDbCommand
-            Command.Connection = Conn1
+            Using Conn1 As New OleDbConnection(Connectionstring1)
+                Dim Command As New OleDbCommand
+                Command.Connection = Conn1
 
-            PublicModule.DialogCaption = PublicModule_New.oresmanager.GetString("HyDrawImportLibrary")
-            If MsgBox(PublicModule_New.oresmanager.GetString("AreYouSureYouWantToImportTheDocuments"), MsgBoxStyle.YesNo, PublicModule.DialogCaption) = MsgBoxResult.Yes Then
-                Conn1.Open()
-                lblStaus.Visible = True
-                ' The loop runs on the UI thread, and DoEvents lets the status labels repaint. It
-                ' also processes pending input while the import runs.
-                System.Windows.Forms.Application.DoEvents()
-                System.Windows.Forms.Application.DoEvents()
-                Dim rootfolder As String
-                Dim ModelCode As String
-                Dim FolderName As String
-                Dim Cnt As Integer = 0
-                Dim Description As String
-                Dim IsWebFolder As Boolean
-                Dim All As Boolean = False
+                PublicModule.DialogCaption = PublicModule_New.oresmanager.GetString("HyDrawImportLibrary")
+                If MsgBox(PublicModule_New.oresmanager.GetString("AreYouSureYouWantToImportTheDocuments"), MsgBoxStyle.YesNo, PublicModule.DialogCaption) = MsgBoxResult.Yes Then
+                    Conn1.Open()
+                    lblStaus.Visible = True
+                    ' The loop runs on the UI thread, and DoEvents lets the status labels repaint. It
+                    ' also processes pending input while the import runs.
+                    System.Windows.Forms.Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
+                    Dim rootfolder As String
+                    Dim ModelCode As String
+                    Dim FolderName As String
+                    Dim Cnt As Integer = 0
+                    Dim Description As String
+                    Dim IsWebFolder As Boolean
+                    Dim All As Boolean = False
 
-                For i As Integer = 0 To Me.DGVCategory.SelectedRows.Count - 1
+                    For i As Integer = 0 To Me.DGVCategory.SelectedRows.Count - 1
 
-                    CurrentRow = Me.DGVCategory.SelectedRows(i).Index
-                    Dim modelCodeid As Integer = PublicModule.GetModelCodeIDFromDocumentFileName(Me.DGVCategory.Rows(CurrentRow).Cells(0).Value())
+                        CurrentRow = Me.DGVCategory.SelectedRows(i).Index
+                        Dim modelCodeid As Integer = PublicModule.GetModelCodeIDFromDocumentFileName(Me.DGVCategory.Rows(CurrentRow).Cells(0).Value())
 
 
-                    If Not String.IsNullOrEmpty(Me.DGVCategory.Rows(CurrentRow).Cells(2).Value()) Then
+                        If Not String.IsNullOrEmpty(Me.DGVCategory.Rows(CurrentRow).Cells(2).Value()) Then
 
-                        ModelCode = Me.DGVCategory.Rows(CurrentRow).Cells(0).Value() 'FileName
-                        Description = Me.GetDescription(ModelCode, PublicModule.SourceDataPath)
-                        FolderName = Me.DGVCategory.Rows(CurrentRow).Cells(2).Value 'Folder Name
-                        rootfolder = Me.DGVCategory.Rows(CurrentRow).Cells(1).Value
+                            ModelCode = Me.DGVCategory.Rows(CurrentRow).Cells(0).Value() 'FileName
+                            Description = Me.GetDescription(ModelCode, PublicModule.SourceDataPath)
+                            FolderName = Me.DGVCategory.Rows(CurrentRow).Cells(2).Value 'Folder Name
+                            rootfolder = Me.DGVCategory.Rows(CurrentRow).Cells(1).Value
 
-                        ' The description is added to the destination before the document is
-                        ' inserted or updated.
-                        Me.CheckAndInsertDocumentDescription(Description)
-                        ' A root that starts with "http" is stored as a web folder.
-                        If rootfolder.StartsWith("http") Then
-                            IsWebFolder = True
-                        Else
-                            IsWebFolder = False
+                            ' The description is added to the destination before the document is
+                            ' inserted or updated.
+                            Me.CheckAndInsertDocumentDescription(Description)
+                            ' A root that starts with "http" is stored as a web folder.
+                            If rootfolder.StartsWith("http") Then
+                                IsWebFolder = True
+                            Else
+                                IsWebFolder = False
+                            End If
+
+                            If mvrComponent.isDocumentExists(ModelCode) = False Then
+                                ' Insert exceptions are caught here, so they never reach the outer
+                                ' handler: the row is marked as failed and the next row is imported.
+                                Try
+                                    PublicModule.mvarComponentData.InsertDocumentsCopy(ModelCode, Description, FolderName, rootfolder, IsWebFolder)
+
+                                Catch ex As Exception
+                                    Me.DGVCategory.Rows(CurrentRow).Cells(3).Value = My.Resources.yellow
+                                    Me.DGVCategory.Rows(CurrentRow).Cells(3).ToolTipText = PublicModule_New.oresmanager.GetString("ErrorInImportViewLogFile")
+                                    PublicModule.log(PublicModule_New.oresmanager.GetString("ExceptionInImportDocuments") + ex.Message.ToString)
+                                    Continue For
+                                End Try
+
+                            Else
+                                'update
+                                PublicModule.mvarComponentData.UpdateDocument(ModelCode, ModelCode, Description, FolderName, rootfolder, IsWebFolder)
+
+                            End If
+                            Cnt = Cnt + 1
+                            LblCount.Text = Cnt
+                            System.Windows.Forms.Application.DoEvents()
+                            System.Windows.Forms.Application.DoEvents()
+
+                            ' Rows skipped because their sub folder cell is empty keep their status.
+                            Me.DGVCategory.Rows(CurrentRow).Cells(3).Value = My.Resources.GreenTick
+                            Me.DGVCategory.Rows(CurrentRow).Cells(3).ToolTipText = PublicModule_New.oresmanager.GetString("SuccessfulImport")
                         End If
 
-                        If mvrComponent.isDocumentExists(ModelCode) = False Then
-                            ' Insert exceptions are caught here, so they never reach the outer
-                            ' handler: the row is marked as failed and the next row is imported.
-                            Try
-                                PublicModule.mvarComponentData.InsertDocumentsCopy(ModelCode, Description, FolderName, rootfolder, IsWebFolder)
-
-                            Catch ex As Exception
-                                Me.DGVCategory.Rows(CurrentRow).Cells(3).Value = My.Resources.yellow
-                                Me.DGVCategory.Rows(CurrentRow).Cells(3).ToolTipText = PublicModule_New.oresmanager.GetString("ErrorInImportViewLogFile")
-                                PublicModule.log(PublicModule_New.oresmanager.GetString("ExceptionInImportDocuments") + ex.Message.ToString)
-                                Continue For
-                            End Try
-
-                        Else
-                            'update
-                            PublicModule.mvarComponentData.UpdateDocument(ModelCode, ModelCode, Description, FolderName, rootfolder, IsWebFolder)
-
-                        End If
-                        Cnt = Cnt + 1
-                        LblCount.Text = Cnt
-                        System.Windows.Forms.Application.DoEvents()
-                        System.Windows.Forms.Application.DoEvents()
-
-                        ' Rows skipped because their sub folder cell is empty keep their status.
-                        Me.DGVCategory.Rows(CurrentRow).Cells(3).Value = My.Resources.GreenTick
-                        Me.DGVCategory.Rows(CurrentRow).Cells(3).ToolTipText = PublicModule_New.oresmanager.GetString("SuccessfulImport")
-                    End If
-
-                Next
-                lblStaus.Visible = False
-                System.Windows.Forms.Application.DoEvents()
-                System.Windows.Forms.Application.DoEvents()
-            End If
+                    Next
+                    lblStaus.Visible = False
+                    System.Windows.Forms.Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
+                End If
+            End Using
         Catch ex As Exception
             LblCount.Visible = False
             lblStaus.Visible = False

@@ -74,6 +74,7 @@ Public Class FModelData
                     End Using
                 End Try
             End Using
+            oConn.Close()
 
             ' Only libraries with an empty ParentLibraryID go into the combo box.
             For i As Integer = 0 To AppTable.Rows.Count - 1
@@ -125,6 +126,7 @@ Public Class FModelData
                         oCollectionComponentIDValue.Add(tbl.Rows(i)(1), tbl.Rows(i)(0).ToString)
                     End If
                 Next
+                oConn.Close()
 
             Else
                 ' Closes the connection FetchComponentTable left open.
@@ -689,65 +691,65 @@ Public Class FModelData
 
                         Dim strLib1 As String
                         strLib1 = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & oUtility.DataPath & "\ComponentData.mdb"
-                        Dim importConn As New OleDbConnection(strLib1)
-                        Dim ocmd1 As New OleDbCommand
-                        ocmd1.Connection = importConn
-                        importConn.Open()
+                        Using importConn As New OleDbConnection(strLib1)
+                            Dim ocmd1 As New OleDbCommand
+                            ocmd1.Connection = importConn
+                            importConn.Open()
 
-                        If ComponentData.IsModelCodeExists(Modelcodefromgrid) Then
-                            ModelCodeID = ComponentData.getModelCodeIDbyModelCode(Modelcodefromgrid)
-                            ocmd1.CommandText = "UPDATE Components SET ModelCode=?,Description=?" &
-                        ",ManufacturerID=" & ManufacturerIDInGrid & ",ComponentTypeID=" & CompTypeID1 &
-                        ",BaseModel=?,ApplicationID=" & currentapp &
-                        " WHERE ModelCodeID=" & ModelCodeID
-                            ' OLE DB binds ? markers by position, not by name. These three must
-                            ' stay in the order ModelCode, Description, BaseModel that the UPDATE
-                            ' text uses. The numeric IDs are concatenated into the text, not
-                            ' bound.
-                            ocmd1.Parameters.AddWithValue("@ModelCode", If(Modelcodefromgrid, ""))
-                            ocmd1.Parameters.AddWithValue("@Description", If(DescInGrid, ""))
-                            ocmd1.Parameters.AddWithValue("@BaseModel", If(modelfamily, ""))
-                            ocmd1.ExecuteNonQuery()
-                        Else
-                            ocmd1.CommandText = "INSERT INTO Components(ModelCode,Description,ManufacturerID,ComponentTypeID,BaseModel,ApplicationID) VALUES(?,?," & ManufacturerIDInGrid & "," & CompTypeID1 &
-                        ",?," & currentapp & ")"
-                            ' Same positional binding as the UPDATE: ModelCode, Description,
-                            ' BaseModel, in the order of the ? markers.
-                            ocmd1.Parameters.AddWithValue("@ModelCode", If(Modelcodefromgrid, ""))
-                            ocmd1.Parameters.AddWithValue("@Description", If(DescInGrid, ""))
-                            ocmd1.Parameters.AddWithValue("@BaseModel", If(modelfamily, ""))
-                            ocmd1.ExecuteNonQuery()
-                        End If
-
-                        ocmd1.Parameters.Clear()
-                        ' The ID is read back from the table just written, because an INSERT
-                        ' assigns a new one. If several rows share the model code, the last row
-                        ' read wins. From here on ModelCodeID is the written row's ID, not the
-                        ' source ID used for GetModelPropertiesImport.
-                        ocmd1.CommandText = "Select ModelCodeID from Components Where ModelCode =?"
-                        ocmd1.Parameters.AddWithValue("@ModelCode", If(Modelcodefromgrid, ""))
-                        Dim reader1 As OleDbDataReader = ocmd1.ExecuteReader()
-                        While reader1.Read()
-                            ModelCodeID = reader1.Item(0)
-                        End While
-
-                        For PropCount As Integer = 0 To oProp.Count - 1
-
-                            Dim strIName As String = oProp(PropCount).InternalName
-
-                            ' These values were written as Components columns above, so they are
-                            ' skipped here. Blank values are not written either.
-                            If strIName.ToUpper() = "MODELCODE" Or strIName.ToUpper() = "BASEMODEL" _
-                            Or strIName.ToUpper() = "DESCRIPTIONS" Or strIName.ToUpper() = "MANUFACTURER" Then Continue For
-                            If oProp(PropCount).Value.Trim <> "" Then
-                                ComponentData.UpdatePropertyValueImport(oProp(PropCount).InternalName, ModelCodeID, oProp(PropCount).Value)
+                            If ComponentData.IsModelCodeExists(Modelcodefromgrid) Then
+                                ModelCodeID = ComponentData.getModelCodeIDbyModelCode(Modelcodefromgrid)
+                                ocmd1.CommandText = "UPDATE Components SET ModelCode=?,Description=?" &
+                            ",ManufacturerID=" & ManufacturerIDInGrid & ",ComponentTypeID=" & CompTypeID1 &
+                            ",BaseModel=?,ApplicationID=" & currentapp &
+                            " WHERE ModelCodeID=" & ModelCodeID
+                                ' OLE DB binds ? markers by position, not by name. These three must
+                                ' stay in the order ModelCode, Description, BaseModel that the UPDATE
+                                ' text uses. The numeric IDs are concatenated into the text, not
+                                ' bound.
+                                ocmd1.Parameters.AddWithValue("@ModelCode", If(Modelcodefromgrid, ""))
+                                ocmd1.Parameters.AddWithValue("@Description", If(DescInGrid, ""))
+                                ocmd1.Parameters.AddWithValue("@BaseModel", If(modelfamily, ""))
+                                ocmd1.ExecuteNonQuery()
+                            Else
+                                ocmd1.CommandText = "INSERT INTO Components(ModelCode,Description,ManufacturerID,ComponentTypeID,BaseModel,ApplicationID) VALUES(?,?," & ManufacturerIDInGrid & "," & CompTypeID1 &
+                            ",?," & currentapp & ")"
+                                ' Same positional binding as the UPDATE: ModelCode, Description,
+                                ' BaseModel, in the order of the ? markers.
+                                ocmd1.Parameters.AddWithValue("@ModelCode", If(Modelcodefromgrid, ""))
+                                ocmd1.Parameters.AddWithValue("@Description", If(DescInGrid, ""))
+                                ocmd1.Parameters.AddWithValue("@BaseModel", If(modelfamily, ""))
+                                ocmd1.ExecuteNonQuery()
                             End If
 
+                            ocmd1.Parameters.Clear()
+                            ' The ID is read back from the table just written, because an INSERT
+                            ' assigns a new one. If several rows share the model code, the last row
+                            ' read wins. From here on ModelCodeID is the written row's ID, not the
+                            ' source ID used for GetModelPropertiesImport.
+                            ocmd1.CommandText = "Select ModelCodeID from Components Where ModelCode =?"
+                            ocmd1.Parameters.AddWithValue("@ModelCode", If(Modelcodefromgrid, ""))
+                            Dim reader1 As OleDbDataReader = ocmd1.ExecuteReader()
+                            While reader1.Read()
+                                ModelCodeID = reader1.Item(0)
+                            End While
 
-                        Next
-                        ComponentData = Nothing
-                        oProp = Nothing
-                        importConn.Close()
+                            For PropCount As Integer = 0 To oProp.Count - 1
+
+                                Dim strIName As String = oProp(PropCount).InternalName
+
+                                ' These values were written as Components columns above, so they are
+                                ' skipped here. Blank values are not written either.
+                                If strIName.ToUpper() = "MODELCODE" Or strIName.ToUpper() = "BASEMODEL" _
+                                Or strIName.ToUpper() = "DESCRIPTIONS" Or strIName.ToUpper() = "MANUFACTURER" Then Continue For
+                                If oProp(PropCount).Value.Trim <> "" Then
+                                    ComponentData.UpdatePropertyValueImport(oProp(PropCount).InternalName, ModelCodeID, oProp(PropCount).Value)
+                                End If
+
+
+                            Next
+                            ComponentData = Nothing
+                            oProp = Nothing
+                        End Using
                         Dim LibraryID As Integer
                         ' LibraryID is looked up by the combo text. The imports below take the
                         ' source model code and the destination ModelCodeID.
@@ -807,9 +809,9 @@ Public Class FModelData
         ocmd1.Parameters.AddWithValue("@ModelCode", If(modelCode, ""))
         Dim res As Integer
         res = CInt(ocmd1.ExecuteScalar())
+        sourceConn.Close()
         Return res
     End Function
-        sourceConn.Close()
     ''' <summary>
     ''' Makes the destination hold the source type under the same ComponentTypeID, so IDs resolved
     ''' from the source are valid in the destination. Where the destination already holds the type
@@ -848,10 +850,10 @@ Public Class FModelData
                 ' The destination match is by name among types with HasSymbol=True, not by ID.
                 If dtsournew.Rows.Count > 0 Then
                     CompTypeDest = True
+                    ComponentTypeID = dtsournew.Rows(0)("ComponentTypeID")
                 End If
                 If Not CompTypeDest Then
 
-                    ComponentTypeID = dtsournew.Rows(0)("ComponentTypeID")
                     Try
                         ' Source row fields are taken by position: 1 ComponentType, 2
                         ' ComponentCode, 3 HasSymbol, 4 ApplicationID, 5 ComponentTypeGroupID. If
