@@ -425,7 +425,7 @@ Public Class FMigrateData
             BtnBrowseMain.Visible = False
 
             oresmanager = New VestLocalization.ResManager
-            Me.Text = oresmanager.GetString("HydrawImportLibraryCadFiles")
+            Me.Text = oresmanager.GetString("HyDrawImportLibrary") & " - " & TsbExternalPort.Text
 
             MenuStrip2.Visible = True
             Me.mainActiveWindow = Me.ChildForm
@@ -465,7 +465,7 @@ Public Class FMigrateData
             BtnBrowseMain.Visible = False
 
             oresmanager = New VestLocalization.ResManager
-            Me.Text = oresmanager.GetString("HydrawImportLibraryCadFiles")
+            Me.Text = oresmanager.GetString("HyDrawImportLibrary") & " - " & TsbConnection.Text
 
             MenuStrip2.Visible = True
             Me.mainActiveWindow = Me.ChildForm
