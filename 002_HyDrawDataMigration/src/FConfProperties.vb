@@ -114,7 +114,9 @@ Public Class FConfProperties
             oConn.Close()
             Return dt
         Catch exOleDb As OleDbException
-            Return Nothing
+            Throw
+        Finally
+            oConn.Close()
         End Try
     End Function
 

@@ -30,13 +30,16 @@ Public Class FUpdatePortName
         connectionString = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & strRootFolder & "\HyDrawData.mdb"
         oConn = New OleDb.OleDbConnection(connectionString)
         oConn.Open()
-        Dim strString As String = "select * from LibraryDetails"
-        Using oAdapt As New OleDbDataAdapter(strString, oConn)
-            ' Fill appends to the shared oTable, so calling populateData again would list each
-            ' library twice.
-            oAdapt.Fill(oTable)
-        End Using
-        oConn.Close()
+        Try
+            Dim strString As String = "select * from LibraryDetails"
+            Using oAdapt As New OleDbDataAdapter(strString, oConn)
+                ' Fill appends to the shared oTable, so calling populateData again would list each
+                ' library twice.
+                oAdapt.Fill(oTable)
+            End Using
+        Finally
+            oConn.Close()
+        End Try
 
         For i As Integer = 0 To oTable.Rows.Count - 1
             ' Column 1 is used as the library name, and only names that isLibraryExist accepts are
