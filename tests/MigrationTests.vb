@@ -37,6 +37,74 @@ Public Class MigrationTests
         Return Query(InstalledComponents, Sql)
     End Function
 
+    Private Declare Function readlink Lib "libc" (ByVal Link As String, ByVal Target As Byte(), ByVal Size As Integer) As Integer
+
+    ''' <summary>How many files of this process are open on the database.</summary>
+    Private Function OpenHandles(ByVal DatabaseFile As String) As Integer
+        Dim Target(4095) As Byte
+        Dim Count As Integer = 0
+        For Each Link As String In Directory.GetFileSystemEntries("/proc/self/fd")
+            Dim Length As Integer = readlink(Link, Target, Target.Length)
+            If Length > 0 AndAlso Text.Encoding.UTF8.GetString(Target, 0, Length) = DatabaseFile Then Count += 1
+        Next
+        Return Count
+    End Function
+
+    <Fact>
+    Public Sub TheConnectionsTabAndTheModelLookupCloseTheSourceDatabases()
+        Run(Path.Combine(Source, "HyDrawData.mdb"), "INSERT INTO ConnectionLineType VALUES (1, 'Hose')", "INSERT INTO PipeNTubeMaterial VALUES (1, 'Rubber')")
+        Using oForm As New FConnections
+            oForm.Show()
+            Assert.Equal(0, OpenHandles(Path.Combine(Source, "HyDrawData.mdb")))
+        End Using
+        Using oForm As New FModelData
+            oForm.getModelCodeIDbyModelCode("V-100")
+            Assert.Equal(0, OpenHandles(SourceComponents))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AModelIsImportedWithTheInstalledLibrarysIDOfItsTypeName()
+        Run(InstalledComponents, "INSERT INTO ComponentTypes VALUES (3, 'Valve', 'V', 1, 1, 0)")
+        Using oForm As New FModelData
+            oForm.Show()
+            Application.DoEvents()
+            Answering(Sub() oForm.BtnOk.PerformClick())
+        End Using
+        Assert.Equal("Valve", InstalledValue("SELECT t.ComponentType FROM Components c, ComponentTypes t WHERE c.ComponentTypeID = t.ComponentTypeID AND c.ModelCode = 'V-100'"))
+    End Sub
+
+    <Fact>
+    Public Sub ADocumentWithoutASubFolderIsNotMarkedAsImported()
+        Run(SourceComponents, "INSERT INTO DocumentSubFolders VALUES (2, '', 1)", "INSERT INTO Document VALUES (3, 'root.pdf', 1, 2)")
+        Using oForm As New FDocuments
+            oForm.Show()
+            Application.DoEvents()
+            Assert.Equal(3, oForm.DGVCategory.Rows.Count)
+            For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
+                oRow.Selected = True
+            Next
+            Answering(Sub() oForm.BtnOK.PerformClick())
+            For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
+                Assert.Equal(CStr(oRow.Cells(0).Value) <> "root.pdf", oRow.Cells(3).ToolTipText = "Successful Import")
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HelpWithoutTheLibraryManagerBesideTheProgramLeavesTheProgramOpen()
+        Dim Manager As String = Path.Combine(Path.GetDirectoryName(GetType(FMigrateData).Assembly.Location), "HyDraw Library Manager 2021.exe")
+        File.Move(Manager, Manager & ".away")
+        Try
+            Using oForm As New FMigrateData
+                oForm.TsbhelpToolStripMenuItem.PerformClick()
+                Assert.False(oForm.IsDisposed)
+            End Using
+        Finally
+            File.Move(Manager & ".away", Manager)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TheComponentsTabImportsTheSelectedModelsWithTheirPropertiesAndSymbols()
         Run(InstalledComponents, "INSERT INTO Components (ModelCode, ComponentTypeID, ApplicationID) VALUES ('F-1', 8, 1)")
