@@ -177,26 +177,34 @@ Public Class ImportFromExcelTests
     Public Sub AnImportForASymbolKeepsOnlyModelsOfItsComponentType()
         Dim oForm = ToModelGrid(Workbook({"Type", "Model Code", "Model Family", "Description", "Manufacturer"},
                                          {"Valve", "PV-101", "PV", "Valve 101", "Acme"},
-                                         {"Pump", "PV-100", "PV", "Pump 100", "Acme"}), True, True, False, "Pump")
+                                         {"Pump", "PV-100", "PV", "Pump 100", "Acme"},
+                                         {"", "PV-102", "PV", "Pump 102", "Acme"},
+                                         {"Pump", "PV-103", "PV", "Pump 103", "Acme"}), True, True, False, "Pump")
         Find(Of CheckBox)(oForm, "ChkDataContainsCompType").Checked = True
         Find(Of TextBox)(oForm, "TxtCompType").Tag = 0 : Find(Of TextBox)(oForm, "TxtCompType").Text = "Type"
         Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         Dim Grid As DataGridView = Find(Of DataGridView)(oForm, "dgvModelList")
-        Assert.Equal(1, Grid.Rows.Count)
+        Assert.Equal(2, Grid.Rows.Count)
         Assert.Equal("PV-100", Grid.Rows(0).Cells("ModelCode").Value)
+        Assert.Equal("PV-103", Grid.Rows(1).Cells("ModelCode").Value)
         oForm.Close()
     End Sub
 
     <Fact>
     Public Sub WithoutHeadersEachPropertyComesFromItsOwnColumn()
-        Dim oForm = ToModelGrid(Workbook({"PV-100", "PV", "Pump 100", "Acme"}), False, True, False)
+        Dim oForm = ToModelGrid(Workbook({"PV-100", "PV", "Pump 100", "Acme", 210}), False, True, False)
         Dim Mapping As DataGridView = Find(Of DataGridView)(oForm, "DataGridViewMapProp")
         For Each Row As DataGridViewRow In Mapping.Rows
-            Dim DisplayName As String = {"Model Code", "Model Family", "Description", "Manufacturer"}(Row.Index)
+            Dim DisplayName As String = {"Model Code", "Model Family", "Description", "Manufacturer", "Flow"}(Row.Index)
             Row.Cells(1).Value = DisplayName : Row.Cells(1).Tag = New HyDrawDataManger.ComponentData(DataPath, Nothing).GetPropertyInternalName(DisplayName)
         Next
+        ' Flow, which this library lacks (a mapping saved with another library), fails the grid's fill.
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Assert.True(Find(Of SplitContainer)(oForm, "SplitContainerDown").Panel2Collapsed)
+        Mapping.Rows(4).Cells(1).Value = "Pressure" : Mapping.Rows(4).Cells(1).Tag = "Pressure"
         Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         Assert.Equal("Pump 100", Find(Of DataGridView)(oForm, "dgvModelList").Rows(0).Cells("Description").Value)
+        Assert.Equal("210", Find(Of DataGridView)(oForm, "dgvModelList").Rows(0).Cells("Pressure").Value)
         oForm.Close()
     End Sub
 End Class

@@ -744,8 +744,9 @@ Partial Public Class ImportfromExcel
                                 NewRowIndex = dgvModelList.Rows.Add()
                             Else
                                 ' Case-insensitive comparison with the symbol's component type.
-                                ' Rows of any other type are skipped before a grid row is created.
-                                If Not SymbolComponentType.ToUpper = oExcelTable.Rows(iCount).Item(ComptypefromExcelindex).ToUpper Then
+                                ' Rows of any other type, or with none, are skipped before a grid
+                                ' row is created.
+                                If Not SymbolComponentType.ToUpper = oExcelTable.Rows(iCount).Item(ComptypefromExcelindex).ToString.ToUpper Then
                                     Continue For
                                 Else
                                     NewRowIndex = dgvModelList.Rows.Add()
@@ -831,7 +832,7 @@ Partial Public Class ImportfromExcel
         Catch ex As Exception
 
             MsgBox(resManager.GetString("FollowingErrorOccurredWhilePopulatingTheModelData") + System.Environment.NewLine + ex.Message, MsgBoxStyle.OkOnly, MsgCaption)
-
+            Return False
         End Try
         Return True
     End Function
