@@ -115,6 +115,29 @@ Public Class ImportFromExcelTests
     End Sub
 
     <Fact>
+    Public Sub AnImportMarksAndHidesTheRowItImportedOnce()
+        Dim oForm = ToModelGrid(Workbook({"Model Code", "Model Family", "Description", "Manufacturer"},
+                                         {"PV-100", "PV", "Pump 100", "Acme"},
+                                         {"PV-300", "PV", "Pump 300", "Acme"}), True, True, False)
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Dim Grid As DataGridView = Find(Of DataGridView)(oForm, "dgvModelList")
+        Grid.Sort(Grid.Columns("ModelCode"), ComponentModel.ListSortDirection.Descending)
+        Find(Of CheckBox)(oForm, "ChkRemoveImportedItems").Checked = True
+        Grid.Rows(0).Cells("Component Type").Value = "Pump"
+        Grid.ClearSelection() : Grid.Rows(0).Selected = True
+        ' Import clicked again while the import marks its row.
+        Dim Clicked As Boolean = False
+        AddHandler Grid.CellValueChanged, Sub()
+                                              If Not Clicked Then Clicked = True : Find(Of Button)(oForm, "BtnImport").PerformClick()
+                                          End Sub
+        Assert.Single(Answering(Sub() Find(Of Button)(oForm, "BtnImport").PerformClick()))
+        Assert.Equal("PV-300", Grid.Rows(0).Cells("ModelCode").Value)
+        Assert.Equal({False, True}, {Grid.Rows(0).Visible, Grid.Rows(1).Visible})
+        Assert.Equal({1, 0}, {Grid.Rows(0).Cells(0).Tag, Grid.Rows(1).Cells(0).Tag})
+        oForm.Close()
+    End Sub
+
+    <Fact>
     Public Sub WronglyTypedValuesAreLoggedAndLeftOut()
         Dim oForm = ToModelGrid(Workbook({"Model Code", "Model Family", "Description", "Manufacturer", "Pressure", "Sealed", "Price"},
                                          {"PV-100", "PV", "Pump 100", "Acme", "high", "maybe", "cheap"},

@@ -135,19 +135,22 @@ Partial Public Class ImportfromExcel
         If Confirm = MsgBoxResult.Yes Then
 
             ' These buttons stay disabled during the loop because DoEvents below processes clicks
-            ' while the import runs on the UI thread.
+            ' while the import runs on the UI thread. Import and the grid too, so the loop is not
+            ' started again and its selected rows do not change under it.
             BtnErrorLog.Enabled = False
             BtnImportCancel.Enabled = False
             BtnImportBack.Enabled = False
             BtnAssignCompType.Enabled = False
+            BtnImport.Enabled = False
+            dgvModelList.Enabled = False
             ProgressBarImport.Visible = True
 
 
             For iRowIndex = 0 To dgvModelList.SelectedRows.Count - 1
                 dgvRowIndex = dgvModelList.SelectedRows(iRowIndex).Index
-                ' The row's Tag is used below as a row index when marking the result, so the mark
-                ' lands on this row only while Tag equals the row's position in the grid.
-                iModelCodeID = dgvModelList.Rows(dgvRowIndex).Tag
+                ' The result is marked below on this row by its position now; the row's Tag keeps
+                ' its position when the grid was filled, which sorting the grid changes.
+                iModelCodeID = dgvRowIndex
 
                 ' Passed by reference as ProcessCancelled; it comes back True when the user
                 ' cancels a warning or required fields are missing, and such rows get no failure
@@ -310,6 +313,8 @@ Partial Public Class ImportfromExcel
             BtnImportCancel.Text = resManager.GetString("Close")
             BtnImportBack.Enabled = True
             BtnAssignCompType.Enabled = True
+            BtnImport.Enabled = True
+            dgvModelList.Enabled = True
         End If
     End Sub
 
