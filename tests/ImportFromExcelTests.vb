@@ -65,15 +65,23 @@ Public Class ImportFromExcelTests
     End Function
 
     ''' <summary>
-    ''' Opens the wizard on the workbook and takes it through the file, columns and mapping pages to
-    ''' the model grid, with all columns chosen.
+    ''' Opens the wizard on the workbook's sheet, on the file page.
     ''' </summary>
-    Private Function ToModelGrid(ByVal FileName As String, ByVal HasHeaders As Boolean, ByVal AddNew As Boolean, ByVal ByPartNumber As Boolean, Optional ByVal SymbolType As String = Nothing) As ImportfromExcel
+    Private Function OnFilePage(ByVal FileName As String, Optional ByVal SymbolType As String = Nothing) As ImportfromExcel
         Dim oForm As New ImportfromExcel(1, SymbolType, SymbolType IsNot Nothing, True)
         oForm.Show()
         Find(Of TextBox)(oForm, "TxtFilePath").Text = FileName
         GetType(ImportfromExcel).GetMethod("PopulateSheetsList", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oForm, Nothing)
         Find(Of ComboBox)(oForm, "CmbSheets").SelectedIndex = 0
+        Return oForm
+    End Function
+
+    ''' <summary>
+    ''' Opens the wizard on the workbook and takes it through the file, columns and mapping pages to
+    ''' the model grid, with all columns chosen.
+    ''' </summary>
+    Private Function ToModelGrid(ByVal FileName As String, ByVal HasHeaders As Boolean, ByVal AddNew As Boolean, ByVal ByPartNumber As Boolean, Optional ByVal SymbolType As String = Nothing) As ImportfromExcel
+        Dim oForm = OnFilePage(FileName, SymbolType)
         Find(Of CheckBox)(oForm, "chkAddNewModels").Checked = AddNew
         Find(Of CheckBox)(oForm, "chkUpdateExistingModels").Checked = SymbolType Is Nothing
         Find(Of RadioButton)(oForm, "rbtnPartNumber").Checked = ByPartNumber
@@ -134,6 +142,15 @@ Public Class ImportFromExcelTests
         Assert.Equal("PV-300", Grid.Rows(0).Cells("ModelCode").Value)
         Assert.Equal({False, True}, {Grid.Rows(0).Visible, Grid.Rows(1).Visible})
         Assert.Equal({1, 0}, {Grid.Rows(0).Cells(0).Tag, Grid.Rows(1).Cells(0).Tag})
+        oForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ASheetThatCannotBeReadLeavesTheFilePageWorking()
+        ' One used cell: the range's value is that cell, not an array.
+        Dim oForm = OnFilePage(Workbook({"Model Code"}))
+        Assert.Single(Answering(Sub() Find(Of Button)(oForm, "BtnPanelFileNext").PerformClick()))
+        Assert.True(Find(Of Button)(oForm, "BtnPanelFileCancel").Enabled)
         oForm.Close()
     End Sub
 

@@ -198,7 +198,18 @@ Partial Public Class ImportfromExcel
         Application.DoEvents()
         BtnPanelFileCancel.Enabled = False
 
-        Call ReadDataFromExcelFile()
+        ' A sheet that cannot be read leaves the wizard on the file page with its workbook closed.
+        Try
+            Call ReadDataFromExcelFile()
+        Catch ex As Exception
+            If oXLSWorkBook IsNot Nothing Then oXLSWorkBook.Close()
+            oXLSWorkBook = Nothing
+            MsgBox(resManager.GetString("FollowingErrorOccurredWhileOpeningTheFile") + System.Environment.NewLine + ex.Message, MsgBoxStyle.Critical, Me.Text)
+            ProgressBar2.Value = 0
+            ProgressBar2.Visible = False
+            BtnPanelFileCancel.Enabled = True
+            Exit Sub
+        End Try
 
         ' An empty table means every used row was blank. The wizard stays on the file page with
         ' Cancel enabled again.
