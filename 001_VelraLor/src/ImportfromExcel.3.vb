@@ -392,7 +392,8 @@ Partial Public Class ImportfromExcel
         Dim myCultureInfo As CultureInfo = New CultureInfo("en-US")
         Try 'to open excel 
             ' A failure to start Excel or to open the workbook leaves the sheet list as it was.
-            oXLSApplication = CreateObject("Excel.Application")
+            ' One Excel serves every file browsed to; Dispose quits it.
+            If oXLSApplication Is Nothing Then oXLSApplication = CreateObject("Excel.Application")
         Catch ex As Exception
             MsgBox(resManager.GetString("FollowingErrorOccurredWhileOpeningExcel") + System.Environment.NewLine + ex.Message, MsgBoxStyle.Critical, Me.Text)
             Exit Sub
@@ -418,6 +419,8 @@ Partial Public Class ImportfromExcel
         For i = 0 To oWb.Worksheets.Count - 1
             CmbSheets.Items.Add(oWb.Worksheets(i + 1).name)
         Next
+        ' Only the names are read here; Next opens the workbook again to read the sheet.
+        oWb.Close()
 
     End Sub
 

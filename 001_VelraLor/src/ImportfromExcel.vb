@@ -22,6 +22,11 @@ Partial Public Class ImportfromExcel
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        ' Quits the Excel that PopulateSheetsList started, so that no hidden Excel is left running.
+        If disposing AndAlso oXLSApplication IsNot Nothing Then
+            oXLSApplication.Quit()
+            oXLSApplication = Nothing
+        End If
         ' Called on every path, so the base form releases its window handle even when Dispose
         ' comes from finalization.
         MyBase.Dispose(disposing)
@@ -108,8 +113,8 @@ Partial Public Class ImportfromExcel
 
     Private strArrayColumnHeaders As String()
     ''' <summary>
-    ''' These are Excel COM objects in a separate process. The Dispose override above does not
-    ''' release them, and any live references can keep that Excel process running.
+    ''' These are Excel COM objects in a separate process. Each workbook is closed once read, and
+    ''' the Dispose override above quits the application.
     ''' </summary>
     Private oXLSApplication As Microsoft.Office.Interop.Excel.Application
     Private oXLSWorkBook As Microsoft.Office.Interop.Excel.Workbook

@@ -1,9 +1,10 @@
 ' Stand-in for Excel (CreateObject("Excel.Application") and its interop assembly
 ' Microsoft.Office.Interop.Excel), which is not on this machine. It reads real .xlsx and .xls
 ' workbooks through the ExcelDataReader package and serves only what the Import from Excel dialog
-' (001_VelraLor) calls: Workbooks.Open, Worksheets (Count, by 1-based index or by name), Close,
-' Worksheet.Name and UsedRange, Range.Rows/Columns.Count, Range.Column and Range.Value (a 1-based
-' Object(,) for more than one cell, the value for one; numbers as Double, empty cells as Nothing).
+' (001_VelraLor) calls: Application.Quit, Workbooks.Open, Worksheets (Count, by 1-based index or
+' by name), Close, Worksheet.Name and UsedRange, Range.Rows/Columns.Count, Range.Column and
+' Range.Value (a 1-based Object(,) for more than one cell, the value for one; numbers as Double,
+' empty cells as Nothing).
 Imports System.Collections.Generic
 Imports System.IO
 Imports System.Runtime.InteropServices
@@ -14,9 +15,25 @@ Namespace Global.Microsoft.Office.Interop.Excel
     <ProgId("Excel.Application")>
     Public Class Application
         Public ReadOnly Property Workbooks As New Workbooks
+
+        ''' <summary>
+        ''' Closes the workbooks that are still open.
+        ''' </summary>
+        Public Sub Quit()
+            Workbooks.CloseAll()
+        End Sub
     End Class
 
     Public Class Workbooks
+        Private ReadOnly mvarOpened As New List(Of Workbook)
+
+        Friend Sub CloseAll()
+            For Each oWorkbook As Workbook In mvarOpened
+                oWorkbook.Close()
+            Next
+            mvarOpened.Clear()
+        End Sub
+
         ''' <summary>
         ''' Reads every sheet of the workbook; the file is not kept open.
         ''' </summary>
@@ -37,6 +54,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
                     Loop While oReader.NextResult()
                 End Using
             End Using
+            mvarOpened.Add(oWorkbook)
             Return oWorkbook
         End Function
 
