@@ -30,7 +30,8 @@ Partial Public Class ImportfromExcel
         If Me.BtnImportCancel.Text = resManager.GetString("Close") Then
             Me.DialogResult = DialogResult.OK
         End If
-
+        ' Ends the error log button's blink, as viewing the log does.
+        Logviewd = True
     End Sub
     Private Sub ImportfromExcel_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Height = 428

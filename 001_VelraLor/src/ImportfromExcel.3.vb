@@ -332,7 +332,8 @@ Partial Public Class ImportfromExcel
                 BackgroundWorker1.CancelAsync()
 
                 If BackgroundWorker1.IsBusy <> True Then
-                    ' Start the asynchronous operation.
+                    ' Start the asynchronous operation; closing the dialog stopped an earlier one.
+                    Logviewd = False
                     BackgroundWorker1.RunWorkerAsync()
                 End If
             End If

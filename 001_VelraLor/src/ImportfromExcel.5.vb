@@ -603,26 +603,31 @@ Partial Public Class ImportfromExcel
     End Sub
 
     ''' <summary>
-    ''' Blinks the error log button every 0.8 seconds until BtnErrorLog_Click sets Logviewd; the
-    ''' loop does not check CancellationPending.
+    ''' Blinks the error log button every 0.8 seconds until BtnErrorLog_Click or FormClosed sets
+    ''' Logviewd; the loop does not check CancellationPending. The colour is changed on the form's
+    ''' thread, in ProgressChanged.
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
         Dim start As TimeSpan = Now().TimeOfDay
-        Do While Logviewd = False
+        Do While Threading.Volatile.Read(Logviewd) = False
             If Now().TimeOfDay.TotalSeconds - start.TotalSeconds > 0.8 Then
-                If BtnErrorLog.BackColor = System.Drawing.SystemColors.Highlight Then
-                    BtnErrorLog.BackColor = Me.BackColor
-                Else
-                    BtnErrorLog.BackColor = System.Drawing.SystemColors.Highlight
-                End If
+                BackgroundWorker1.ReportProgress(0)
 
                 start = Now().TimeOfDay
 
             End If
-
+            Threading.Thread.Sleep(50)
         Loop
 
+    End Sub
+
+    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
+        If BtnErrorLog.BackColor = System.Drawing.SystemColors.Highlight Then
+            BtnErrorLog.BackColor = Me.BackColor
+        Else
+            BtnErrorLog.BackColor = System.Drawing.SystemColors.Highlight
+        End If
     End Sub
 
     ''' <summary>

@@ -872,6 +872,7 @@ Partial Public Class ImportfromExcel
         ' 
         ' BackgroundWorker1
         ' 
+        BackgroundWorker1.WorkerReportsProgress = True
         BackgroundWorker1.WorkerSupportsCancellation = True
         ' 
         ' ImportfromExcel
