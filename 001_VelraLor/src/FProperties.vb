@@ -52,12 +52,12 @@ Public Class FProperties
 
     Private Sub BtnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnOK.Click
         Try
-            ' With no selection this throws; the error is ignored, both results keep their
-            ' previous values and the dialog still closes.
+            ' With no selection, or when the internal name cannot be read, this throws; the dialog
+            ' still closes, but with no value, so the caller keeps its mapping.
             strselectedvalue = Me.ComboBox1.SelectedItem.ToString()
             strInternalName = Me.oComponentData.GetPropertyInternalName(strselectedvalue)
         Catch oExc As Exception
-
+            strselectedvalue = Nothing
         End Try
         Me.Close()
     End Sub

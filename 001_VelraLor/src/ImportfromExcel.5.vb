@@ -344,9 +344,6 @@ Partial Public Class ImportfromExcel
                 iModelCodeID = mvarComponentData.getModelCodeIDbyPartNumber(valModelcodeORPartNumber)
             End If
             iCompTypeID = mvarComponentData.GetCompTypeIDFromCompType(ComponentType, StrApplicationID)
-            ' The component type is changed before properties are gathered, so a row cancelled
-            ' below still keeps its new type.
-            mvarComponentData.UpdateComponentCompType(iModelCodeID, iCompTypeID)
 
             OLstPropertiesNotLinked = New Properties
             ' Columns 0 and 1 are not read as properties; column 0 holds the row's status mark.
@@ -401,6 +398,9 @@ Partial Public Class ImportfromExcel
 
             Dim ComponentDataLink As String = String.Empty
             If mvarComponentData.UpdateComponentData(OLstProperty, iModelCodeID, ComponentDataLink, CurrentUnitInDatabase) Then
+                ' The model takes the row's component type only once its properties are updated,
+                ' so a row cancelled or failed keeps its type.
+                mvarComponentData.UpdateComponentCompType(iModelCodeID, iCompTypeID)
                 Return True
             Else
                 Return False
