@@ -65,15 +65,23 @@ Public Class ImportFromExcelTests
     End Function
 
     ''' <summary>
-    ''' Opens the wizard on the workbook and takes it through the file, columns and mapping pages to
-    ''' the model grid, with all columns chosen.
+    ''' Opens the wizard on the workbook's sheet, on the file page.
     ''' </summary>
-    Private Function ToModelGrid(ByVal FileName As String, ByVal HasHeaders As Boolean, ByVal AddNew As Boolean, ByVal ByPartNumber As Boolean, Optional ByVal SymbolType As String = Nothing) As ImportfromExcel
+    Private Function OnFilePage(ByVal FileName As String, Optional ByVal SymbolType As String = Nothing) As ImportfromExcel
         Dim oForm As New ImportfromExcel(1, SymbolType, SymbolType IsNot Nothing, True)
         oForm.Show()
         Find(Of TextBox)(oForm, "TxtFilePath").Text = FileName
         GetType(ImportfromExcel).GetMethod("PopulateSheetsList", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oForm, Nothing)
         Find(Of ComboBox)(oForm, "CmbSheets").SelectedIndex = 0
+        Return oForm
+    End Function
+
+    ''' <summary>
+    ''' Opens the wizard on the workbook and takes it through the file, columns and mapping pages to
+    ''' the model grid, with all columns chosen.
+    ''' </summary>
+    Private Function ToModelGrid(ByVal FileName As String, ByVal HasHeaders As Boolean, ByVal AddNew As Boolean, ByVal ByPartNumber As Boolean, Optional ByVal SymbolType As String = Nothing) As ImportfromExcel
+        Dim oForm = OnFilePage(FileName, SymbolType)
         Find(Of CheckBox)(oForm, "chkAddNewModels").Checked = AddNew
         Find(Of CheckBox)(oForm, "chkUpdateExistingModels").Checked = SymbolType Is Nothing
         Find(Of RadioButton)(oForm, "rbtnPartNumber").Checked = ByPartNumber
@@ -112,6 +120,38 @@ Public Class ImportFromExcelTests
         Assert.All(Find(Of DataGridView)(oForm, "dgvModelList").Rows.Cast(Of DataGridViewRow), Sub(Row) Assert.Equal(1, Row.Cells(0).Tag))
         oForm.Close()
         Assert.Equal(DialogResult.OK, oForm.DialogResult)
+    End Sub
+
+    <Fact>
+    Public Sub AnImportMarksAndHidesTheRowItImportedOnce()
+        Dim oForm = ToModelGrid(Workbook({"Model Code", "Model Family", "Description", "Manufacturer"},
+                                         {"PV-100", "PV", "Pump 100", "Acme"},
+                                         {"PV-300", "PV", "Pump 300", "Acme"}), True, True, False)
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Dim Grid As DataGridView = Find(Of DataGridView)(oForm, "dgvModelList")
+        Grid.Sort(Grid.Columns("ModelCode"), ComponentModel.ListSortDirection.Descending)
+        Find(Of CheckBox)(oForm, "ChkRemoveImportedItems").Checked = True
+        Grid.Rows(0).Cells("Component Type").Value = "Pump"
+        Grid.ClearSelection() : Grid.Rows(0).Selected = True
+        ' Import clicked again while the import marks its row.
+        Dim Clicked As Boolean = False
+        AddHandler Grid.CellValueChanged, Sub()
+                                              If Not Clicked Then Clicked = True : Find(Of Button)(oForm, "BtnImport").PerformClick()
+                                          End Sub
+        Assert.Single(Answering(Sub() Find(Of Button)(oForm, "BtnImport").PerformClick()))
+        Assert.Equal("PV-300", Grid.Rows(0).Cells("ModelCode").Value)
+        Assert.Equal({False, True}, {Grid.Rows(0).Visible, Grid.Rows(1).Visible})
+        Assert.Equal({1, 0}, {Grid.Rows(0).Cells(0).Tag, Grid.Rows(1).Cells(0).Tag})
+        oForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ASheetThatCannotBeReadLeavesTheFilePageWorking()
+        ' One used cell: the range's value is that cell, not an array.
+        Dim oForm = OnFilePage(Workbook({"Model Code"}))
+        Assert.Single(Answering(Sub() Find(Of Button)(oForm, "BtnPanelFileNext").PerformClick()))
+        Assert.True(Find(Of Button)(oForm, "BtnPanelFileCancel").Enabled)
+        oForm.Close()
     End Sub
 
     <Fact>
@@ -177,26 +217,34 @@ Public Class ImportFromExcelTests
     Public Sub AnImportForASymbolKeepsOnlyModelsOfItsComponentType()
         Dim oForm = ToModelGrid(Workbook({"Type", "Model Code", "Model Family", "Description", "Manufacturer"},
                                          {"Valve", "PV-101", "PV", "Valve 101", "Acme"},
-                                         {"Pump", "PV-100", "PV", "Pump 100", "Acme"}), True, True, False, "Pump")
+                                         {"Pump", "PV-100", "PV", "Pump 100", "Acme"},
+                                         {"", "PV-102", "PV", "Pump 102", "Acme"},
+                                         {"Pump", "PV-103", "PV", "Pump 103", "Acme"}), True, True, False, "Pump")
         Find(Of CheckBox)(oForm, "ChkDataContainsCompType").Checked = True
         Find(Of TextBox)(oForm, "TxtCompType").Tag = 0 : Find(Of TextBox)(oForm, "TxtCompType").Text = "Type"
         Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         Dim Grid As DataGridView = Find(Of DataGridView)(oForm, "dgvModelList")
-        Assert.Equal(1, Grid.Rows.Count)
+        Assert.Equal(2, Grid.Rows.Count)
         Assert.Equal("PV-100", Grid.Rows(0).Cells("ModelCode").Value)
+        Assert.Equal("PV-103", Grid.Rows(1).Cells("ModelCode").Value)
         oForm.Close()
     End Sub
 
     <Fact>
     Public Sub WithoutHeadersEachPropertyComesFromItsOwnColumn()
-        Dim oForm = ToModelGrid(Workbook({"PV-100", "PV", "Pump 100", "Acme"}), False, True, False)
+        Dim oForm = ToModelGrid(Workbook({"PV-100", "PV", "Pump 100", "Acme", 210}), False, True, False)
         Dim Mapping As DataGridView = Find(Of DataGridView)(oForm, "DataGridViewMapProp")
         For Each Row As DataGridViewRow In Mapping.Rows
-            Dim DisplayName As String = {"Model Code", "Model Family", "Description", "Manufacturer"}(Row.Index)
+            Dim DisplayName As String = {"Model Code", "Model Family", "Description", "Manufacturer", "Flow"}(Row.Index)
             Row.Cells(1).Value = DisplayName : Row.Cells(1).Tag = New HyDrawDataManger.ComponentData(DataPath, Nothing).GetPropertyInternalName(DisplayName)
         Next
+        ' Flow, which this library lacks (a mapping saved with another library), fails the grid's fill.
+        Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
+        Assert.True(Find(Of SplitContainer)(oForm, "SplitContainerDown").Panel2Collapsed)
+        Mapping.Rows(4).Cells(1).Value = "Pressure" : Mapping.Rows(4).Cells(1).Tag = "Pressure"
         Answering(Sub() Find(Of Button)(oForm, "BtnAssignPropNext").PerformClick())
         Assert.Equal("Pump 100", Find(Of DataGridView)(oForm, "dgvModelList").Rows(0).Cells("Description").Value)
+        Assert.Equal("210", Find(Of DataGridView)(oForm, "dgvModelList").Rows(0).Cells("Pressure").Value)
         oForm.Close()
     End Sub
 End Class

@@ -198,7 +198,18 @@ Partial Public Class ImportfromExcel
         Application.DoEvents()
         BtnPanelFileCancel.Enabled = False
 
-        Call ReadDataFromExcelFile()
+        ' A sheet that cannot be read leaves the wizard on the file page with its workbook closed.
+        Try
+            Call ReadDataFromExcelFile()
+        Catch ex As Exception
+            If oXLSWorkBook IsNot Nothing Then oXLSWorkBook.Close()
+            oXLSWorkBook = Nothing
+            MsgBox(resManager.GetString("FollowingErrorOccurredWhileOpeningTheFile") + System.Environment.NewLine + ex.Message, MsgBoxStyle.Critical, Me.Text)
+            ProgressBar2.Value = 0
+            ProgressBar2.Visible = False
+            BtnPanelFileCancel.Enabled = True
+            Exit Sub
+        End Try
 
         ' An empty table means every used row was blank. The wizard stays on the file page with
         ' Cancel enabled again.
@@ -321,7 +332,8 @@ Partial Public Class ImportfromExcel
                 BackgroundWorker1.CancelAsync()
 
                 If BackgroundWorker1.IsBusy <> True Then
-                    ' Start the asynchronous operation.
+                    ' Start the asynchronous operation; closing the dialog stopped an earlier one.
+                    Logviewd = False
                     BackgroundWorker1.RunWorkerAsync()
                 End If
             End If
@@ -381,7 +393,8 @@ Partial Public Class ImportfromExcel
         Dim myCultureInfo As CultureInfo = New CultureInfo("en-US")
         Try 'to open excel 
             ' A failure to start Excel or to open the workbook leaves the sheet list as it was.
-            oXLSApplication = CreateObject("Excel.Application")
+            ' One Excel serves every file browsed to; Dispose quits it.
+            If oXLSApplication Is Nothing Then oXLSApplication = CreateObject("Excel.Application")
         Catch ex As Exception
             MsgBox(resManager.GetString("FollowingErrorOccurredWhileOpeningExcel") + System.Environment.NewLine + ex.Message, MsgBoxStyle.Critical, Me.Text)
             Exit Sub
@@ -407,6 +420,8 @@ Partial Public Class ImportfromExcel
         For i = 0 To oWb.Worksheets.Count - 1
             CmbSheets.Items.Add(oWb.Worksheets(i + 1).name)
         Next
+        ' Only the names are read here; Next opens the workbook again to read the sheet.
+        oWb.Close()
 
     End Sub
 
@@ -744,8 +759,9 @@ Partial Public Class ImportfromExcel
                                 NewRowIndex = dgvModelList.Rows.Add()
                             Else
                                 ' Case-insensitive comparison with the symbol's component type.
-                                ' Rows of any other type are skipped before a grid row is created.
-                                If Not SymbolComponentType.ToUpper = oExcelTable.Rows(iCount).Item(ComptypefromExcelindex).ToUpper Then
+                                ' Rows of any other type, or with none, are skipped before a grid
+                                ' row is created.
+                                If Not SymbolComponentType.ToUpper = oExcelTable.Rows(iCount).Item(ComptypefromExcelindex).ToString.ToUpper Then
                                     Continue For
                                 Else
                                     NewRowIndex = dgvModelList.Rows.Add()
@@ -831,7 +847,7 @@ Partial Public Class ImportfromExcel
         Catch ex As Exception
 
             MsgBox(resManager.GetString("FollowingErrorOccurredWhilePopulatingTheModelData") + System.Environment.NewLine + ex.Message, MsgBoxStyle.OkOnly, MsgCaption)
-
+            Return False
         End Try
         Return True
     End Function

@@ -135,19 +135,22 @@ Partial Public Class ImportfromExcel
         If Confirm = MsgBoxResult.Yes Then
 
             ' These buttons stay disabled during the loop because DoEvents below processes clicks
-            ' while the import runs on the UI thread.
+            ' while the import runs on the UI thread. Import and the grid too, so the loop is not
+            ' started again and its selected rows do not change under it.
             BtnErrorLog.Enabled = False
             BtnImportCancel.Enabled = False
             BtnImportBack.Enabled = False
             BtnAssignCompType.Enabled = False
+            BtnImport.Enabled = False
+            dgvModelList.Enabled = False
             ProgressBarImport.Visible = True
 
 
             For iRowIndex = 0 To dgvModelList.SelectedRows.Count - 1
                 dgvRowIndex = dgvModelList.SelectedRows(iRowIndex).Index
-                ' The row's Tag is used below as a row index when marking the result, so the mark
-                ' lands on this row only while Tag equals the row's position in the grid.
-                iModelCodeID = dgvModelList.Rows(dgvRowIndex).Tag
+                ' The result is marked below on this row by its position now; the row's Tag keeps
+                ' its position when the grid was filled, which sorting the grid changes.
+                iModelCodeID = dgvRowIndex
 
                 ' Passed by reference as ProcessCancelled; it comes back True when the user
                 ' cancels a warning or required fields are missing, and such rows get no failure
@@ -310,6 +313,8 @@ Partial Public Class ImportfromExcel
             BtnImportCancel.Text = resManager.GetString("Close")
             BtnImportBack.Enabled = True
             BtnAssignCompType.Enabled = True
+            BtnImport.Enabled = True
+            dgvModelList.Enabled = True
         End If
     End Sub
 
@@ -339,9 +344,6 @@ Partial Public Class ImportfromExcel
                 iModelCodeID = mvarComponentData.getModelCodeIDbyPartNumber(valModelcodeORPartNumber)
             End If
             iCompTypeID = mvarComponentData.GetCompTypeIDFromCompType(ComponentType, StrApplicationID)
-            ' The component type is changed before properties are gathered, so a row cancelled
-            ' below still keeps its new type.
-            mvarComponentData.UpdateComponentCompType(iModelCodeID, iCompTypeID)
 
             OLstPropertiesNotLinked = New Properties
             ' Columns 0 and 1 are not read as properties; column 0 holds the row's status mark.
@@ -396,6 +398,9 @@ Partial Public Class ImportfromExcel
 
             Dim ComponentDataLink As String = String.Empty
             If mvarComponentData.UpdateComponentData(OLstProperty, iModelCodeID, ComponentDataLink, CurrentUnitInDatabase) Then
+                ' The model takes the row's component type only once its properties are updated,
+                ' so a row cancelled or failed keeps its type.
+                mvarComponentData.UpdateComponentCompType(iModelCodeID, iCompTypeID)
                 Return True
             Else
                 Return False
@@ -598,26 +603,31 @@ Partial Public Class ImportfromExcel
     End Sub
 
     ''' <summary>
-    ''' Blinks the error log button every 0.8 seconds until BtnErrorLog_Click sets Logviewd; the
-    ''' loop does not check CancellationPending.
+    ''' Blinks the error log button every 0.8 seconds until BtnErrorLog_Click or FormClosed sets
+    ''' Logviewd; the loop does not check CancellationPending. The colour is changed on the form's
+    ''' thread, in ProgressChanged.
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
         Dim start As TimeSpan = Now().TimeOfDay
-        Do While Logviewd = False
+        Do While Threading.Volatile.Read(Logviewd) = False
             If Now().TimeOfDay.TotalSeconds - start.TotalSeconds > 0.8 Then
-                If BtnErrorLog.BackColor = System.Drawing.SystemColors.Highlight Then
-                    BtnErrorLog.BackColor = Me.BackColor
-                Else
-                    BtnErrorLog.BackColor = System.Drawing.SystemColors.Highlight
-                End If
+                BackgroundWorker1.ReportProgress(0)
 
                 start = Now().TimeOfDay
 
             End If
-
+            Threading.Thread.Sleep(50)
         Loop
 
+    End Sub
+
+    Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
+        If BtnErrorLog.BackColor = System.Drawing.SystemColors.Highlight Then
+            BtnErrorLog.BackColor = Me.BackColor
+        Else
+            BtnErrorLog.BackColor = System.Drawing.SystemColors.Highlight
+        End If
     End Sub
 
     ''' <summary>
