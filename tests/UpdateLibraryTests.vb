@@ -220,4 +220,17 @@ Public Class UpdateLibraryTests
             Assert.Equal({"B", "E"}, oModified.Rows.Cast(Of DataRow)().Select(Function(oRow) oRow(0)))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AReplaceWhileTheServiceIsDownTellsSoAndLeavesTheSymbol()
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
+        oForm.LstViewImages.Items("V2").Selected = True
+        RightClick(oForm.LstViewImages, "V2")
+        oHost.Close()
+        Assert.Single(Answering(Sub() oForm.UpdateSymbolsToolStripMenuItem.PerformClick()))
+        Assert.Equal("V2 Gray", File.ReadAllText(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg")))
+        Assert.NotNull(oForm.LstViewImages.Items("V2"))
+    End Sub
 End Class

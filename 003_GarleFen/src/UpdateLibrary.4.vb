@@ -447,7 +447,14 @@ Partial Public Class UpdateLibrary
             Catch ex As Exception
             End Try
             ' vcoll(0) needs the service to return at least one entry. The Try above leaves vcoll
-            ' empty if the fetch throws.
+            ' empty if the fetch throws; then the service's error is shown, nothing is replaced and
+            ' the symbol stays for a later update.
+            If vcoll.Count = 0 Then
+                If ExceptionOccurred Then GetException(ServiceEx)
+                CollForRemoveFromListViewImages.Remove(list(0))
+                PubFuns.CloseClient()
+                Exit Sub
+            End If
             VisioDataCollection.Add(vcoll(0))
 
             Try
