@@ -221,6 +221,28 @@ Public Class UpdateLibraryTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Closing while the worker adds the new symbols: the worker ends while the close warning waits,
+    ''' and after No its symbols are still added.
+    ''' </summary>
+    <Fact>
+    Public Sub AnUpdateEndingWhileTheCloseWarningWaitsIsSavedAfterNo()
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
+        oForm.LstViewImages.Items("V2").Selected = True
+        RightClick(oForm.LstViewImages, "V2")
+        oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
+        oForm.TabControl1.SelectedIndex = 0
+        Dim WorkDone As New ManualResetEvent(False)
+        AddHandler CType(GetType(UpdateLibrary).GetProperty("backgrndWorker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm), ComponentModel.BackgroundWorker).DoWork, Sub() WorkDone.Set()
+        oForm.BtnWholeLib.PerformClick()
+        WorkDone.WaitOne()
+        Answering(Sub() oForm.Close(), DialogResult.No, Assigning(New Dictionary(Of String, String) From {{"Cylinder", "Actuator"}}, New Dictionary(Of String, String())))
+        Assert.True(oForm.ComLibrary.Enabled)
+        Assert.Equal(2L, Query(LibraryFile, "SELECT COUNT(*) FROM GN_PAGEDATA WHERE DrawingName IN ('C1', 'C2')"))
+    End Sub
+
     <Fact>
     Public Sub AReplaceWhileTheServiceIsDownTellsSoAndLeavesTheSymbol()
         OpenAndCheckForUpdates()

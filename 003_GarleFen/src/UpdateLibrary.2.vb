@@ -54,20 +54,6 @@ Partial Public Class UpdateLibrary
 #Region "Form Cosing Event"
 
     Private Sub UpdateLibrary_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-#Region "Finalize Backgroundworker"
-        '========================================================================================================================================================   
-        '    Purpose         --> Tobackgrndworker dispose
-        '   ================================================================================================================================================================
-        isFormClosed = True
-        ' Only a running worker is stopped. WorkerSupportsCancellation must be set before
-        ' CancelAsync, which otherwise throws InvalidOperationException. CancelAsync only requests
-        ' a stop; DoWork has to check CancellationPending for it to end.
-        If backgrndWorker.IsBusy Then
-            backgrndWorker.WorkerSupportsCancellation = True
-            backgrndWorker.CancelAsync()
-            backgrndWorker.Dispose()
-        End If
-#End Region
         '==========================================================================================================================================================
         '       Purpose         --> To diposed update library form instances
         '=======================================================================================================================================================
@@ -84,11 +70,25 @@ Partial Public Class UpdateLibrary
                 Dim msg As String = resManager.GetString("ThereAre") & " " & imageCount & " " & resManager.GetString("UpdatesRemainingYouMayLoseTheseUpdatesIfYouCloseTheProgram")
                 msg = msg + Environment.NewLine + resManager.GetString("AreYouSureYouWantToCloseTheProgram")
 
-                ' Answering No cancels the close and returns before myInstance is released, so the
-                ' form and its instance stay usable, its workers' results no longer ignored.
-                If MsgBox(msg, vbYesNo, Me.Text) = MsgBoxResult.No Then e.Cancel = True : isFormClosed = False : Exit Sub
+                ' Answering No cancels the close and returns before the worker is stopped and
+                ' myInstance released, so the form, its instance and a running worker's results stay.
+                If MsgBox(msg, vbYesNo, Me.Text) = MsgBoxResult.No Then e.Cancel = True : Exit Sub
             End If
         End If
+#Region "Finalize Backgroundworker"
+        '========================================================================================================================================================   
+        '    Purpose         --> Tobackgrndworker dispose
+        '   ================================================================================================================================================================
+        isFormClosed = True
+        ' Only a running worker is stopped. WorkerSupportsCancellation must be set before
+        ' CancelAsync, which otherwise throws InvalidOperationException. CancelAsync only requests
+        ' a stop; DoWork has to check CancellationPending for it to end.
+        If backgrndWorker.IsBusy Then
+            backgrndWorker.WorkerSupportsCancellation = True
+            backgrndWorker.CancelAsync()
+            backgrndWorker.Dispose()
+        End If
+#End Region
         ' Clearing the reference makes later checks of myInstance see Nothing.
         If myInstance IsNot Nothing Then
             myInstance.Dispose()
