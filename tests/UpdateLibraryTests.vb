@@ -255,4 +255,18 @@ Public Class UpdateLibraryTests
         Assert.Equal("V2 Gray", File.ReadAllText(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg")))
         Assert.NotNull(oForm.LstViewImages.Items("V2"))
     End Sub
+
+    <Fact>
+    Public Sub ASymbolFileThatCannotBeSavedIsToldAndNotRecorded()
+        Dim Dwg As String = Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg")
+        File.Delete(Dwg)
+        Directory.CreateDirectory(Dwg)
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        Assert.Single(Answering(Sub()
+                                    oForm.BtnWholeLib.PerformClick()
+                                    WaitFor(Function() oForm.ComLibrary.Enabled)
+                                End Sub))
+        Assert.Equal(#1/1/2020 10:00:00 AM#, CDate(Query(LibraryFile, "SELECT DateModified FROM GN_PAGEDATA WHERE DrawingName = 'V2'")))
+    End Sub
 End Class

@@ -611,12 +611,13 @@ Partial Public Class UpdateLibrary
             End If
 
             ' The menu and page tables are updated only after the files are saved, and an
-            ' exception from any step before this skips them.
+            ' exception from any step before this skips them and is shown.
             UpdateMenuDataTable()
             UpdatePageDataTable(LocalPAGEDATA)
             ShowlastUpdateStatus()
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, DialogCaption)
         End Try
 
     End Sub

@@ -196,8 +196,8 @@ Partial Public Class UpdateLibrary
     End Function
 
     ''' <summary>
-    ''' Writes the bytes to filePath and replaces any existing file. Failures are logged rather than
-    ''' raised, so callers continue with the next item.
+    ''' Writes the bytes to filePath and replaces any existing file. Failures are logged and raised,
+    ''' so the update stops before the library's database records a symbol whose file is not saved.
     ''' </summary>
     Private Sub SaveFiles(ByVal filePath As String, ByVal imgOrVisio() As Byte)
         Try
@@ -215,6 +215,7 @@ Partial Public Class UpdateLibrary
             Application.DoEvents()
         Catch ex As Exception
             log("File is not saved")
+            Throw
         End Try
     End Sub
 
