@@ -269,4 +269,20 @@ Public Class UpdateLibraryTests
                                 End Sub))
         Assert.Equal(#1/1/2020 10:00:00 AM#, CDate(Query(LibraryFile, "SELECT DateModified FROM GN_PAGEDATA WHERE DrawingName = 'V2'")))
     End Sub
+
+    <Fact>
+    Public Sub ExcludingEveryModifiedSymbolOfAFolderTakesItOffTheModifyTree()
+        Run(LibraryFile, "UPDATE GN_PAGEDATA SET ModifiedBy = 'User' WHERE DrawingName = 'V2'")
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        Dim oNode As TreeNode = oForm.TVModify.Nodes(0)
+        For Each Handler As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm.TVModify, {New MouseEventArgs(MouseButtons.Left, 1, oNode.Bounds.X + 5, oNode.Bounds.Y + 5, 0)})
+        Next
+        Answering(Sub() oForm.ChkExclude.Checked = False)
+        Assert.Equal({"V2"}, oForm.LstViewImages.Items.Cast(Of ListViewItem)().Select(Function(oItem) oItem.Name))
+        oForm.ChkExclude.Checked = True
+        WaitFor(Function() oForm.butCheckUpdates.Enabled)
+        Assert.Empty(oForm.TVModify.Nodes)
+    End Sub
 End Class
