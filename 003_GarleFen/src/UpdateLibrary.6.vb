@@ -299,7 +299,8 @@ Partial Public Class UpdateLibrary
                     ' For example, 3 new and 2 modified rows give 5, which the status text shows.
                     NumberOfNewAndModifiedSymbols = NewsymbolDT.Rows.Count + ModifiedSymbolDT.Rows.Count
 
-                    CheckForUserModifiedSymbol()
+                    ' It reads the modify tree and sets ChkExclude, so it runs on the form's thread.
+                    Me.Invoke(New MethodInvoker(AddressOf CheckForUserModifiedSymbol))
 
                     ' The exception check comes after the counting, so the counts above are
                     ' computed even when a call failed.
