@@ -498,9 +498,9 @@ Partial Public Class UpdateLibrary
 
     ''' <summary>
     ''' ExistColumn becomes True only when a column named ModifiedBy is immediately followed by
-    ''' VESTModified. Otherwise AlterLocalTable is called.
+    ''' VESTModified. Otherwise AlterLocalTable is called and CheckTable becomes the altered table.
     ''' </summary>
-    Private Function ExistColumnsOrNot(ByVal CheckTable As DataTable) As Boolean
+    Private Function ExistColumnsOrNot(ByRef CheckTable As DataTable) As Boolean
 
         Dim ExistColumn As Boolean = False
         For j As Integer = 0 To CheckTable.Columns.Count - 2
@@ -518,6 +518,7 @@ Partial Public Class UpdateLibrary
         If ExistColumn = False Then
             CheckTable = oLibraryData.AlterLocalTable()
         End If
+        Return ExistColumn
     End Function
 
     ''' <summary>
