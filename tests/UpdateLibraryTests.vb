@@ -270,19 +270,29 @@ Public Class UpdateLibraryTests
         Assert.Equal(#1/1/2020 10:00:00 AM#, CDate(Query(LibraryFile, "SELECT DateModified FROM GN_PAGEDATA WHERE DrawingName = 'V2'")))
     End Sub
 
+    ''' <summary>
+    ''' Valves holds the folders A, with VA that the user modified, and B, with VB; the service changed both.
+    ''' </summary>
     <Fact>
     Public Sub ExcludingEveryModifiedSymbolOfAFolderTakesItOffTheModifyTree()
-        Run(LibraryFile, "UPDATE GN_PAGEDATA SET ModifiedBy = 'User' WHERE DrawingName = 'V2'")
+        Dim Folders As String = "INSERT INTO GN_MENUDATA VALUES (5,'A',1,0,1,'00000000-0000-0000-0000-000000000005'), (6,'B',1,0,2,'00000000-0000-0000-0000-000000000006')"
+        Dim Symbols As String = "INSERT INTO GN_PAGEDATA VALUES ('VA',5,'Valves',0,1,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',3,'User','2020-01-01 10:00:00'), ('VB',6,'Valves',0,1,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',4,'VEST','2020-01-01 10:00:00')"
+        Run(LibraryFile, Folders, Symbols)
+        Run(Path.Combine(ServiceFolder, "Hydraulic Symbols", "MenuData", "HydraulicGenericData.mdb"), Folders, Symbols, "UPDATE GN_PAGEDATA SET DateModified='2024-05-01 12:00:00', VESTModified='2024-05-01 12:00:00', ModifiedBy='VEST' WHERE DrawingName IN ('VA','VB')")
+        For Each Name As String In {"VA", "VB"}
+            SaveSymbol(Path.Combine(ServiceFolder, "Hydraulic Symbols", "Symbols"), "Valves", Name, Color.Green)
+        Next
         OpenAndCheckForUpdates()
         oForm.TabControl1.SelectedIndex = 1
-        Dim oNode As TreeNode = oForm.TVModify.Nodes(0)
+        oForm.TVModify.ExpandAll()
+        Dim oNode As TreeNode = oForm.TVModify.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(o) o.Text = "A")
         For Each Handler As String In {"OnMouseDown", "OnMouseUp"}
             GetType(Control).GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm.TVModify, {New MouseEventArgs(MouseButtons.Left, 1, oNode.Bounds.X + 5, oNode.Bounds.Y + 5, 0)})
         Next
         Answering(Sub() oForm.ChkExclude.Checked = False)
-        Assert.Equal({"V2"}, oForm.LstViewImages.Items.Cast(Of ListViewItem)().Select(Function(oItem) oItem.Name))
+        Assert.Equal({"VA"}, oForm.LstViewImages.Items.Cast(Of ListViewItem)().Select(Function(oItem) oItem.Name))
         oForm.ChkExclude.Checked = True
         WaitFor(Function() oForm.butCheckUpdates.Enabled)
-        Assert.Empty(oForm.TVModify.Nodes)
+        Assert.Equal({"B"}, oForm.TVModify.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(o) o.Text))
     End Sub
 End Class

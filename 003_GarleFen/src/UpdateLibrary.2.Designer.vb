@@ -356,13 +356,15 @@ Partial Class UpdateLibrary
             Try
                 node = node.Parent
                 If Not IsNothing(StrToBeDeletedNode) Then
-                    TVModify.Nodes.Remove(StrToBeDeletedNode)
+                    ' Removed from its parent's nodes: under Mono the tree's own Nodes.Remove takes top nodes only.
+                    StrToBeDeletedNode.Remove()
                 End If
-                Call DeleteNode(node)
+                ' The parent goes too only when no other folder is left under it.
+                If Not IsNothing(node) AndAlso node.Nodes.Count = 0 Then Call DeleteNode(node)
             Catch excep As Exception
                 Try
                     If Not IsNothing(StrToBeDeletedNode) Then
-                        TVModify.Nodes.Remove(StrToBeDeletedNode)
+                        StrToBeDeletedNode.Remove()
                         Exit Sub
                     End If
                 Catch
