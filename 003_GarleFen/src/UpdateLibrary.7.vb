@@ -19,6 +19,7 @@ TVAdd.DrawNode
             Rect.X = Rect.X - 4
             Dim myBrush As SolidBrush = New SolidBrush(Color.LightSkyBlue)
             e.Graphics.FillRectangle(myBrush, Rect)
+            myBrush.Dispose()
             Rect.X += 4
         End If
         ' Nodes with children also get an expand or collapse glyph. Leaf nodes get only the folder
@@ -39,6 +40,7 @@ TVAdd.DrawNode
                 Dim g As Graphics = Graphics.FromImage(imgFolderNode)
                 Dim hdc As IntPtr = g.GetHdc
                 g.ReleaseHdc()
+                g.Dispose()
                 e.Graphics.DrawImage(imgFolderNode, FolderLocation)
 
                 ' A selected node shows an open folder, any other a closed one.
@@ -53,6 +55,7 @@ TVAdd.DrawNode
                 g = Graphics.FromImage(imgNode)
                 hdc = g.GetHdc
                 g.ReleaseHdc()
+                g.Dispose()
                 e.Graphics.DrawImage(imgNode, ImageLocation)
                 Dim nodeFont As Font = e.Node.NodeFont
                 If nodeFont Is Nothing Then nodeFont = TVAdd.Font
@@ -90,6 +93,7 @@ TVModify.DrawNode
             Rect.X = Rect.X - 4
             Dim myBrush As SolidBrush = New SolidBrush(Color.LightSkyBlue)
             e.Graphics.FillRectangle(myBrush, Rect)
+            myBrush.Dispose()
             Rect.X += 4
         End If
         If e.Node.Nodes.Count > 0 Then
@@ -107,6 +111,7 @@ TVModify.DrawNode
                 Dim g As Graphics = Graphics.FromImage(imgFolderNode)
                 Dim hdc As IntPtr = g.GetHdc
                 g.ReleaseHdc()
+                g.Dispose()
                 e.Graphics.DrawImage(imgFolderNode, FolderLocation)
 
                 Dim ImageLocation As Point = New Point(Rect.Location.X - 23, Rect.Location.Y + 2)
@@ -120,6 +125,7 @@ TVModify.DrawNode
                 g = Graphics.FromImage(imgNode)
                 hdc = g.GetHdc
                 g.ReleaseHdc()
+                g.Dispose()
                 e.Graphics.DrawImage(imgNode, ImageLocation)
                 Dim nodeFont As Font = e.Node.NodeFont
                 If nodeFont Is Nothing Then nodeFont = TVAdd.Font
