@@ -403,7 +403,7 @@ Partial Class UpdateLibrary
             CheckForUserModifiedSymbol()
 
 
-            Dim AnswerMsg As Object = MsgBox(resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModifications"), (MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton3), DialogCaption)
+            Dim AnswerMsg As Object = MsgBox(resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModifications"), (MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2), DialogCaption)
             If IncludeCount = 0 Then
 
                 If AnswerMsg = MsgBoxResult.Yes Then
@@ -528,6 +528,7 @@ Partial Class UpdateLibrary
                                 FileDetails.Location = MousePosition
                                 FileDetails.ShowDialog()
                                 FileDetails = Nothing
+                                ObjcompData.Dispose()
                                 Exit Sub
                             Else
                                 Dim FileDetails As New LinkLabelDetails(ModifyBy, DateModified, modified_By, DrawingName, CompType, SymbolPath, VestDateModified, DateCreated)
@@ -535,6 +536,7 @@ Partial Class UpdateLibrary
                                 FileDetails.Location = MousePosition
                                 FileDetails.ShowDialog()
                                 FileDetails = Nothing
+                                ObjcompData.Dispose()
                                 Exit Sub
                             End If
 
@@ -555,6 +557,7 @@ Partial Class UpdateLibrary
                             FileDetails.Location = MousePosition
                             FileDetails.ShowDialog()
                             FileDetails = Nothing
+                            ObjcompData.Dispose()
                             Exit Sub
 
                         End If
@@ -576,6 +579,7 @@ Partial Class UpdateLibrary
                             FileDetails = Nothing
                             objPublicFunctions.CloseClient()
                             objPublicFunctions = Nothing
+                            ObjcompData.Dispose()
                             Exit Sub
 
                         End If

@@ -468,7 +468,7 @@ Partial Public Class UpdateLibrary
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, DialogCaption)
         Finally
             ' oCNodeData is released here, so PopulateChildNode works only during this call.
             oTreeNode = Nothing
@@ -519,7 +519,7 @@ Partial Public Class UpdateLibrary
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, DialogCaption)
         Finally
             oTreeNode = Nothing
             oCNodeData = Nothing

@@ -214,8 +214,8 @@ Partial Public Class UpdateLibrary
     End Sub
 
     ''' <summary>
-    ''' Crops the image to the box found by GetNonWhitePixel. On an all-white image every side is 0,
-    ''' which gives a zero-sized rectangle.
+    ''' Crops the image to the box found by GetNonWhitePixel, its last row and column included. On an
+    ''' all-white image every side is 0, which gives the top-left pixel.
     ''' </summary>
     Private Function RemoveWhiteSpaceFromImage(myImage As Image) As Bitmap
         Dim myBitMap As Bitmap
@@ -228,7 +228,7 @@ Partial Public Class UpdateLibrary
         left = GetNonWhitePixel(myBitMap, 2)
         bottom = GetNonWhitePixel(myBitMap, 3)
         right = GetNonWhitePixel(myBitMap, 4)
-        rect = New Rectangle(left, top, right - left, bottom - top)
+        rect = New Rectangle(left, top, right - left + 1, bottom - top + 1)
         Return myBitMap.Clone(rect, myBitMap.PixelFormat)
 
     End Function
@@ -364,7 +364,7 @@ Partial Public Class UpdateLibrary
                     Dim msgStyle As Object
                     Dim collIgnoredDrgNames As List(Of String)
                     confirmationstr = resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
-                    msgStyle = MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo
+                    msgStyle = MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo
                     confirmation = MsgBox(confirmationstr, msgStyle, DialogCaption)
                     collIgnoredDrgNames = New List(Of String)
                     If confirmation = MsgBoxResult.Yes Then
@@ -516,7 +516,7 @@ Partial Public Class UpdateLibrary
             Dim conf As String
             Dim msgStyle As Object
             conf = resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
-            msgStyle = MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo
+            msgStyle = MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo
             Res = MsgBox(conf, msgStyle, DialogCaption)
             Dim IgnoredDrgNames As List(Of String)
             IgnoredDrgNames = New List(Of String)
