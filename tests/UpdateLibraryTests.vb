@@ -220,4 +220,79 @@ Public Class UpdateLibraryTests
             Assert.Equal({"B", "E"}, oModified.Rows.Cast(Of DataRow)().Select(Function(oRow) oRow(0)))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Closing while the worker adds the new symbols: the worker ends while the close warning waits,
+    ''' and after No its symbols are still added.
+    ''' </summary>
+    <Fact>
+    Public Sub AnUpdateEndingWhileTheCloseWarningWaitsIsSavedAfterNo()
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
+        oForm.LstViewImages.Items("V2").Selected = True
+        RightClick(oForm.LstViewImages, "V2")
+        oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
+        oForm.TabControl1.SelectedIndex = 0
+        Dim WorkDone As New ManualResetEvent(False)
+        AddHandler CType(GetType(UpdateLibrary).GetProperty("backgrndWorker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm), ComponentModel.BackgroundWorker).DoWork, Sub() WorkDone.Set()
+        oForm.BtnWholeLib.PerformClick()
+        WorkDone.WaitOne()
+        Answering(Sub() oForm.Close(), DialogResult.No, Assigning(New Dictionary(Of String, String) From {{"Cylinder", "Actuator"}}, New Dictionary(Of String, String())))
+        Assert.True(oForm.ComLibrary.Enabled)
+        Assert.Equal(2L, Query(LibraryFile, "SELECT COUNT(*) FROM GN_PAGEDATA WHERE DrawingName IN ('C1', 'C2')"))
+    End Sub
+
+    <Fact>
+    Public Sub AReplaceWhileTheServiceIsDownTellsSoAndLeavesTheSymbol()
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
+        oForm.LstViewImages.Items("V2").Selected = True
+        RightClick(oForm.LstViewImages, "V2")
+        oHost.Close()
+        Assert.Single(Answering(Sub() oForm.UpdateSymbolsToolStripMenuItem.PerformClick()))
+        Assert.Equal("V2 Gray", File.ReadAllText(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg")))
+        Assert.NotNull(oForm.LstViewImages.Items("V2"))
+    End Sub
+
+    <Fact>
+    Public Sub ASymbolFileThatCannotBeSavedIsToldAndNotRecorded()
+        Dim Dwg As String = Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg")
+        File.Delete(Dwg)
+        Directory.CreateDirectory(Dwg)
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        Assert.Single(Answering(Sub()
+                                    oForm.BtnWholeLib.PerformClick()
+                                    WaitFor(Function() oForm.ComLibrary.Enabled)
+                                End Sub))
+        Assert.Equal(#1/1/2020 10:00:00 AM#, CDate(Query(LibraryFile, "SELECT DateModified FROM GN_PAGEDATA WHERE DrawingName = 'V2'")))
+    End Sub
+
+    ''' <summary>
+    ''' Valves holds the folders A, with VA that the user modified, and B, with VB; the service changed both.
+    ''' </summary>
+    <Fact>
+    Public Sub ExcludingEveryModifiedSymbolOfAFolderTakesItOffTheModifyTree()
+        Dim Folders As String = "INSERT INTO GN_MENUDATA VALUES (5,'A',1,0,1,'00000000-0000-0000-0000-000000000005'), (6,'B',1,0,2,'00000000-0000-0000-0000-000000000006')"
+        Dim Symbols As String = "INSERT INTO GN_PAGEDATA VALUES ('VA',5,'Valves',0,1,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',3,'User','2020-01-01 10:00:00'), ('VB',6,'Valves',0,1,1,'2020-01-01 10:00:00','2020-01-01 10:00:00',4,'VEST','2020-01-01 10:00:00')"
+        Run(LibraryFile, Folders, Symbols)
+        Run(Path.Combine(ServiceFolder, "Hydraulic Symbols", "MenuData", "HydraulicGenericData.mdb"), Folders, Symbols, "UPDATE GN_PAGEDATA SET DateModified='2024-05-01 12:00:00', VESTModified='2024-05-01 12:00:00', ModifiedBy='VEST' WHERE DrawingName IN ('VA','VB')")
+        For Each Name As String In {"VA", "VB"}
+            SaveSymbol(Path.Combine(ServiceFolder, "Hydraulic Symbols", "Symbols"), "Valves", Name, Color.Green)
+        Next
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        oForm.TVModify.ExpandAll()
+        Dim oNode As TreeNode = oForm.TVModify.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(o) o.Text = "A")
+        For Each Handler As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm.TVModify, {New MouseEventArgs(MouseButtons.Left, 1, oNode.Bounds.X + 5, oNode.Bounds.Y + 5, 0)})
+        Next
+        Answering(Sub() oForm.ChkExclude.Checked = False)
+        Assert.Equal({"VA"}, oForm.LstViewImages.Items.Cast(Of ListViewItem)().Select(Function(oItem) oItem.Name))
+        oForm.ChkExclude.Checked = True
+        WaitFor(Function() oForm.butCheckUpdates.Enabled)
+        Assert.Equal({"B"}, oForm.TVModify.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(o) o.Text))
+    End Sub
 End Class

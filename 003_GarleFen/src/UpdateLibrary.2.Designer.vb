@@ -356,13 +356,15 @@ Partial Class UpdateLibrary
             Try
                 node = node.Parent
                 If Not IsNothing(StrToBeDeletedNode) Then
-                    TVModify.Nodes.Remove(StrToBeDeletedNode)
+                    ' Removed from its parent's nodes: under Mono the tree's own Nodes.Remove takes top nodes only.
+                    StrToBeDeletedNode.Remove()
                 End If
-                Call DeleteNode(node)
+                ' The parent goes too only when no other folder is left under it.
+                If Not IsNothing(node) AndAlso node.Nodes.Count = 0 Then Call DeleteNode(node)
             Catch excep As Exception
                 Try
                     If Not IsNothing(StrToBeDeletedNode) Then
-                        TVModify.Nodes.Remove(StrToBeDeletedNode)
+                        StrToBeDeletedNode.Remove()
                         Exit Sub
                     End If
                 Catch
@@ -401,7 +403,7 @@ Partial Class UpdateLibrary
             CheckForUserModifiedSymbol()
 
 
-            Dim AnswerMsg As Object = MsgBox(resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModifications"), (MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton3), DialogCaption)
+            Dim AnswerMsg As Object = MsgBox(resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModifications"), (MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2), DialogCaption)
             If IncludeCount = 0 Then
 
                 If AnswerMsg = MsgBoxResult.Yes Then
@@ -526,6 +528,7 @@ Partial Class UpdateLibrary
                                 FileDetails.Location = MousePosition
                                 FileDetails.ShowDialog()
                                 FileDetails = Nothing
+                                ObjcompData.Dispose()
                                 Exit Sub
                             Else
                                 Dim FileDetails As New LinkLabelDetails(ModifyBy, DateModified, modified_By, DrawingName, CompType, SymbolPath, VestDateModified, DateCreated)
@@ -533,6 +536,7 @@ Partial Class UpdateLibrary
                                 FileDetails.Location = MousePosition
                                 FileDetails.ShowDialog()
                                 FileDetails = Nothing
+                                ObjcompData.Dispose()
                                 Exit Sub
                             End If
 
@@ -553,6 +557,7 @@ Partial Class UpdateLibrary
                             FileDetails.Location = MousePosition
                             FileDetails.ShowDialog()
                             FileDetails = Nothing
+                            ObjcompData.Dispose()
                             Exit Sub
 
                         End If
@@ -574,6 +579,7 @@ Partial Class UpdateLibrary
                             FileDetails = Nothing
                             objPublicFunctions.CloseClient()
                             objPublicFunctions = Nothing
+                            ObjcompData.Dispose()
                             Exit Sub
 
                         End If

@@ -214,8 +214,8 @@ Partial Public Class UpdateLibrary
     End Sub
 
     ''' <summary>
-    ''' Crops the image to the box found by GetNonWhitePixel. On an all-white image every side is 0,
-    ''' which gives a zero-sized rectangle.
+    ''' Crops the image to the box found by GetNonWhitePixel, its last row and column included. On an
+    ''' all-white image every side is 0, which gives the top-left pixel.
     ''' </summary>
     Private Function RemoveWhiteSpaceFromImage(myImage As Image) As Bitmap
         Dim myBitMap As Bitmap
@@ -228,7 +228,7 @@ Partial Public Class UpdateLibrary
         left = GetNonWhitePixel(myBitMap, 2)
         bottom = GetNonWhitePixel(myBitMap, 3)
         right = GetNonWhitePixel(myBitMap, 4)
-        rect = New Rectangle(left, top, right - left, bottom - top)
+        rect = New Rectangle(left, top, right - left + 1, bottom - top + 1)
         Return myBitMap.Clone(rect, myBitMap.PixelFormat)
 
     End Function
@@ -364,7 +364,7 @@ Partial Public Class UpdateLibrary
                     Dim msgStyle As Object
                     Dim collIgnoredDrgNames As List(Of String)
                     confirmationstr = resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
-                    msgStyle = MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo
+                    msgStyle = MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo
                     confirmation = MsgBox(confirmationstr, msgStyle, DialogCaption)
                     collIgnoredDrgNames = New List(Of String)
                     If confirmation = MsgBoxResult.Yes Then
@@ -447,7 +447,14 @@ Partial Public Class UpdateLibrary
             Catch ex As Exception
             End Try
             ' vcoll(0) needs the service to return at least one entry. The Try above leaves vcoll
-            ' empty if the fetch throws.
+            ' empty if the fetch throws; then the service's error is shown, nothing is replaced and
+            ' the symbol stays for a later update.
+            If vcoll.Count = 0 Then
+                If ExceptionOccurred Then GetException(ServiceEx)
+                CollForRemoveFromListViewImages.Remove(list(0))
+                PubFuns.CloseClient()
+                Exit Sub
+            End If
             VisioDataCollection.Add(vcoll(0))
 
             Try
@@ -509,7 +516,7 @@ Partial Public Class UpdateLibrary
             Dim conf As String
             Dim msgStyle As Object
             conf = resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
-            msgStyle = MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo
+            msgStyle = MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo
             Res = MsgBox(conf, msgStyle, DialogCaption)
             Dim IgnoredDrgNames As List(Of String)
             IgnoredDrgNames = New List(Of String)
@@ -604,12 +611,13 @@ Partial Public Class UpdateLibrary
             End If
 
             ' The menu and page tables are updated only after the files are saved, and an
-            ' exception from any step before this skips them.
+            ' exception from any step before this skips them and is shown.
             UpdateMenuDataTable()
             UpdatePageDataTable(LocalPAGEDATA)
             ShowlastUpdateStatus()
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, DialogCaption)
         End Try
 
     End Sub

@@ -196,8 +196,8 @@ Partial Public Class UpdateLibrary
     End Function
 
     ''' <summary>
-    ''' Writes the bytes to filePath and replaces any existing file. Failures are logged rather than
-    ''' raised, so callers continue with the next item.
+    ''' Writes the bytes to filePath and replaces any existing file. Failures are logged and raised,
+    ''' so the update stops before the library's database records a symbol whose file is not saved.
     ''' </summary>
     Private Sub SaveFiles(ByVal filePath As String, ByVal imgOrVisio() As Byte)
         Try
@@ -215,6 +215,7 @@ Partial Public Class UpdateLibrary
             Application.DoEvents()
         Catch ex As Exception
             log("File is not saved")
+            Throw
         End Try
     End Sub
 
@@ -497,9 +498,9 @@ Partial Public Class UpdateLibrary
 
     ''' <summary>
     ''' ExistColumn becomes True only when a column named ModifiedBy is immediately followed by
-    ''' VESTModified. Otherwise AlterLocalTable is called.
+    ''' VESTModified. Otherwise AlterLocalTable is called and CheckTable becomes the altered table.
     ''' </summary>
-    Private Function ExistColumnsOrNot(ByVal CheckTable As DataTable) As Boolean
+    Private Function ExistColumnsOrNot(ByRef CheckTable As DataTable) As Boolean
 
         Dim ExistColumn As Boolean = False
         For j As Integer = 0 To CheckTable.Columns.Count - 2
@@ -517,6 +518,7 @@ Partial Public Class UpdateLibrary
         If ExistColumn = False Then
             CheckTable = oLibraryData.AlterLocalTable()
         End If
+        Return ExistColumn
     End Function
 
     ''' <summary>
