@@ -9,8 +9,9 @@ Public Class MyX509Validator
         If certificate Is Nothing Then
             Throw New ArgumentNullException("certificate")
         End If
-        'This code is just an example. It teaches you
-        'how to implement a custom certificate validation.
+        ' The certificate must chain to a trusted root, unrevoked and within its validity period,
+        ' before its subject name is checked.
+        X509CertificateValidator.ChainTrust.Validate(certificate)
         If certificate.SubjectName.Name <> "CN=HyDrawDataServiceCertificate" Then
             Throw New SecurityTokenValidationException("Certificate was not issued by thrusted issuer")
         End If
