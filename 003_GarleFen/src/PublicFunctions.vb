@@ -9,8 +9,8 @@ Imports VestLocalization
 ''' </summary>
 Public Class PublicFunctions
     Dim msgboxCaption As String
-    Dim userName As String = "HyDrawUser"
-    Dim passWord As String = "<service-password>"
+    Dim userName As String = My.Settings.HyDrawDataServiceUserName
+    Dim passWord As String = My.Settings.HyDrawDataServicePassword
     Private client As HyDrawDataService.HyDrawDataServiceClient
     Dim oResManager As New ResManager
 

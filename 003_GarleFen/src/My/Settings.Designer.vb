@@ -53,6 +53,24 @@ Namespace My
             End Get
         End Property
         
+        '''<summary>The user name of the symbol data service's account.</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("HyDrawUser")>  _
+        Public ReadOnly Property HyDrawDataServiceUserName() As String
+            Get
+                Return CType(Me("HyDrawDataServiceUserName"),String)
+            End Get
+        End Property
+        
+        '''<summary>The password of the symbol data service's account.</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("<service-password>")>  _
+        Public ReadOnly Property HyDrawDataServicePassword() As String
+            Get
+                Return CType(Me("HyDrawDataServicePassword"),String)
+            End Get
+        End Property
+        
         '''<summary>Whether the Visio symbols, not the DWG symbols, are updated.</summary>
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
