@@ -202,16 +202,18 @@ Module PublicModule
             Dim oDeflate As DeflateStream = New DeflateStream(MS, CompressionMode.Compress, True)
             oDeflate.Write(imgOrVisio, 0, imgOrVisio.Length)
             oDeflate.Close()
-            Dim fs As Stream
             ' FileMode.Create overwrites an existing file or makes a new one, so both branches in
             ' the callers use the same call.
-            fs = New FileStream(filePath, FileMode.Create)
-            fs.Write(imgOrVisio, 0, imgOrVisio.GetLength(0))
-            fs.Close()
+            Using fs As Stream = New FileStream(filePath, FileMode.Create)
+                fs.Write(imgOrVisio, 0, imgOrVisio.GetLength(0))
+            End Using
             Application.DoEvents()
             Application.DoEvents()
             Application.DoEvents()
         Catch ex As Exception
+            ' A file that cannot be written, locked or on a full disk, ends the swap here, before
+            ' the database is brought in line with files that were not saved.
+            Throw
         End Try
     End Sub
 
