@@ -111,6 +111,37 @@ Public Class UpdateLibraryTests
     End Sub
 
     <Fact>
+    Public Sub AReplaceThatFailsLeavesTheSymbolAsItWas()
+        OpenAndCheckForUpdates()
+        oForm.TabControl1.SelectedIndex = 1
+        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
+        oForm.LstViewImages.Items("V2").Selected = True
+        RightClick(oForm.LstViewImages, "V2")
+        ' Its drawing open elsewhere: the error reaches the user and the database row stays.
+        Using New FileStream(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg"), FileMode.Open, FileAccess.Read, FileShare.Read)
+            Assert.Throws(Of IOException)(Sub() oForm.UpdateSymbolsToolStripMenuItem.PerformClick())
+        End Using
+        Assert.Equal(#1/1/2020 10:00:00 AM#, CDate(Query(LibraryFile, "SELECT DateModified FROM GN_PAGEDATA WHERE DrawingName = 'V2'")))
+
+        ' The service gone: Compare's Replace says so, and the symbol stays in the list.
+        oHost.Close()
+        Dim Failure As Exception = Nothing
+        Dim Shown As List(Of String) = Answering(Sub() oForm.CompareSelectedSymbol.PerformClick(), ,
+            Sub(oCompare) oCompare.BeginInvoke(
+                Sub()
+                    Try
+                        CType(oCompare, Compare).ButtonReplace.PerformClick()
+                    Catch ex As Exception
+                        Failure = ex
+                    End Try
+                    oCompare.Close()
+                End Sub))
+        Assert.Null(Failure)
+        Assert.Equal(2, Shown.Count)
+        Assert.NotNull(oForm.LstViewImages.Items("V2"))
+    End Sub
+
+    <Fact>
     Public Sub UpdatesAreFoundThenTwoSymbolsAddedAndOneReplaced()
         OpenAndCheckForUpdates()
         Assert.Equal({"Cylinders"}, oForm.TVAdd.Nodes.Cast(Of TreeNode)().Select(Function(oNode) oNode.Text))

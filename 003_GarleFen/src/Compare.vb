@@ -210,6 +210,15 @@ Public Class Compare
                     ReplaceDrgNamesColl.Add(oCollection(SelCount).DrawingName)
                     ' The server fetch and save run before the picture is marked.
                     GetDrawingNameForPictureboxSymbol(ReplaceDrgNamesColl)
+                    ' A failed service call replaced nothing: the user is told, and the name leaves
+                    ' the names to remove from the list again.
+                    If ExceptionOccurred = True Then
+                        Dim ObjHydException As New HyDrawException.HyDrawException
+                        ObjHydException.ProcessServiceException(ServiceEx, False, Me)
+                        CollForRemoveFromListViewImages.Remove(oCollection(SelCount).DrawingName)
+                        If CollForRemoveFromListViewImages.Count = 0 Then RepCount = 0
+                        Exit Sub
+                    End If
 
                     Dim im As Image = My.Resources.tick
                     Dim iMedium As Image = My.Resources.tick_medium
@@ -250,6 +259,13 @@ Public Class Compare
                     CollForRemoveFromListViewImages.Add(oCollection(SelCount).DrawingName)
                     ReplaceDrgNamesColl.Add(oCollection(SelCount).DrawingName)
                     GetDrawingNameForPictureboxSymbol(ReplaceDrgNamesColl)
+                    If ExceptionOccurred = True Then
+                        Dim ObjHydException As New HyDrawException.HyDrawException
+                        ObjHydException.ProcessServiceException(ServiceEx, False, Me)
+                        CollForRemoveFromListViewImages.Remove(oCollection(SelCount).DrawingName)
+                        If CollForRemoveFromListViewImages.Count = 0 Then RepCount = 0
+                        Exit Sub
+                    End If
                     Dim im As Image = My.Resources.tick
                     Dim iMedium As Image = My.Resources.tick_medium
                     Dim iSmall As Image = My.Resources.tick_small
@@ -301,6 +317,12 @@ Public Class Compare
                 VisioFilesDataCol = New ComponentModel.BindingList(Of HyDrawDataService.VisioFilesData)(oPublicFunctions.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, LibraryName, arDrawingNames, False, ModifiedSymbolDT, False))
             Catch ex As Exception
             End Try
+            ' A failed fetch leaves the list empty; the caller tells the user.
+            If ExceptionOccurred = True Then
+                oPublicFunctions.CloseClient()
+                oPublicFunctions = Nothing
+                Exit Sub
+            End If
             ' The service must return at least one entry for that name, since index 0 is read.
             VisioDataCollection.Add(VisioFilesDataCol(0))
             Try
