@@ -469,6 +469,7 @@ Public Class Compare
                                 oLinkLabelDetails1.Location = MousePosition
                                 oLinkLabelDetails1.ShowDialog()
                                 oLinkLabelDetails1 = Nothing
+                                oPublicFunctions.CloseClient()
                                 Exit Sub
                             End If
                         Else
@@ -487,6 +488,7 @@ Public Class Compare
                                 oLinkLabelDetails1.Location = MousePosition
                                 oLinkLabelDetails1.ShowDialog()
                                 oLinkLabelDetails1 = Nothing
+                                oPublicFunctions.CloseClient()
                                 Exit Sub
                             End If
                         End If
