@@ -170,10 +170,10 @@ Public Class Compare
             Dim bytestr(CInt(fs.Length - 1)) As Byte
             fs.Read(bytestr, 0, CInt(fs.Length))
             fs.Close()
+            ' Left open for the Image, as the server image's stream above.
             Dim bGifStream As New System.IO.MemoryStream(bytestr)
             Dim oImage As Image = Image.FromStream(bGifStream)
             PictureBox2.Image = oImage
-            bGifStream.Close()
         End If
 
     End Sub
