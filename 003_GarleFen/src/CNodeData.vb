@@ -71,19 +71,22 @@ Friend Class CNodeData
 
         ' With several matching rows the last row's values win. With none, the ByRef outputs keep
         ' their incoming values and the function returns False.
-        For intCount As Integer = 0 To lrsDrawings.Rows.Count - 1
-            strPath = CStr(lrsDrawings.Rows(intCount)("Path"))
-            strSymbolType = objHyDrawGenData.GetApplicationName(CInt(lrsDrawings.Rows(intCount)("ApplicationID")))
-            strCompType = objComponentData.GetCompTypeFromCompTypeID(CInt(lrsDrawings.Rows(intCount)("ComponentTypeID")))
-            blnReturn = True
-        Next
-        lrsDrawings = Nothing
-        objLibrariesData.Dispose()
-        objLibrariesData = Nothing
-        objHyDrawGenData.Dispose()
-        objHyDrawGenData = Nothing
-        objComponentData.Dispose()
-        objComponentData = Nothing
+        Try
+            For intCount As Integer = 0 To lrsDrawings.Rows.Count - 1
+                strPath = CStr(lrsDrawings.Rows(intCount)("Path"))
+                strSymbolType = objHyDrawGenData.GetApplicationName(CInt(lrsDrawings.Rows(intCount)("ApplicationID")))
+                strCompType = objComponentData.GetCompTypeFromCompTypeID(CInt(lrsDrawings.Rows(intCount)("ComponentTypeID")))
+                blnReturn = True
+            Next
+        Finally
+            lrsDrawings = Nothing
+            objLibrariesData.Dispose()
+            objLibrariesData = Nothing
+            objHyDrawGenData.Dispose()
+            objHyDrawGenData = Nothing
+            objComponentData.Dispose()
+            objComponentData = Nothing
+        End Try
 
         GetSymbolDetailsByDrawingName = blnReturn
     End Function
