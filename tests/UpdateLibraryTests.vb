@@ -119,8 +119,9 @@ Public Class UpdateLibraryTests
         RightClick(oForm.LstViewImages, "V2")
         ' Its drawing open elsewhere: the error reaches the user and the database row stays.
         Using New FileStream(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg"), FileMode.Open, FileAccess.Read, FileShare.Read)
-            Assert.Throws(Of IOException)(Sub() oForm.UpdateSymbolsToolStripMenuItem.PerformClick())
+            Assert.Equal(1, Answering(Sub() oForm.UpdateSymbolsToolStripMenuItem.PerformClick()).Count)
         End Using
+        Assert.NotNull(oForm.LstViewImages.Items("V2"))
         Assert.Equal(#1/1/2020 10:00:00 AM#, CDate(Query(LibraryFile, "SELECT DateModified FROM GN_PAGEDATA WHERE DrawingName = 'V2'")))
 
         ' The service gone: Compare's Replace says so, and the symbol stays in the list.

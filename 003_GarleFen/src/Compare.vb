@@ -195,7 +195,7 @@ Public Class Compare
                 If ImageDataCollection(i).IsUserModify = True Then
                     Dim strDelMessage As String = resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
 
-                    Dim style = MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton3
+                    Dim style = MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2
                     Dim response = MsgBox(strDelMessage, style, DialogCaption)
 
                     ' Any answer other than Yes returns before any list, counter or picture is
@@ -210,11 +210,11 @@ Public Class Compare
                     ReplaceDrgNamesColl.Add(oCollection(SelCount).DrawingName)
                     ' The server fetch and save run before the picture is marked.
                     GetDrawingNameForPictureboxSymbol(ReplaceDrgNamesColl)
-                    ' A failed service call replaced nothing: the user is told, and the name leaves
-                    ' the names to remove from the list again.
+                    ' A failed service call or save replaced nothing: the user is told, and the name
+                    ' leaves the names to remove from the list again.
                     If ExceptionOccurred = True Then
                         Dim ObjHydException As New HyDrawException.HyDrawException
-                        ObjHydException.ProcessServiceException(ServiceEx, False, Me)
+                        If ServiceEx IsNot Nothing Then ObjHydException.ProcessServiceException(ServiceEx, False, Me)
                         CollForRemoveFromListViewImages.Remove(oCollection(SelCount).DrawingName)
                         If CollForRemoveFromListViewImages.Count = 0 Then RepCount = 0
                         Exit Sub
@@ -261,7 +261,7 @@ Public Class Compare
                     GetDrawingNameForPictureboxSymbol(ReplaceDrgNamesColl)
                     If ExceptionOccurred = True Then
                         Dim ObjHydException As New HyDrawException.HyDrawException
-                        ObjHydException.ProcessServiceException(ServiceEx, False, Me)
+                        If ServiceEx IsNot Nothing Then ObjHydException.ProcessServiceException(ServiceEx, False, Me)
                         CollForRemoveFromListViewImages.Remove(oCollection(SelCount).DrawingName)
                         If CollForRemoveFromListViewImages.Count = 0 Then RepCount = 0
                         Exit Sub
@@ -331,7 +331,14 @@ Public Class Compare
 
             End Try
             PageDataTableWithUpdates = oPublicFunctions.FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, LibraryName, arDrawingNames, False, "", ModifiedSymbolDT)
-            SaveFilesAndUpdateDatabaseModule(DrgNamesColl)
+            Try
+                SaveFilesAndUpdateDatabaseModule(DrgNamesColl)
+            Catch ex As Exception
+                ' A symbol file that cannot be written is told here; the caller leaves the symbol.
+                MsgBox(ex.Message, MsgBoxStyle.Critical, DialogCaption)
+                ExceptionOccurred = True
+                ServiceEx = Nothing
+            End Try
 
             If ExceptionOccurred = True Then
                 oPublicFunctions.CloseClient()

@@ -468,7 +468,15 @@ Partial Public Class UpdateLibrary
             Else
                 PageDataTableWithUpdates = PubFuns.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibrary.Text, list, False, DiskID)
             End If
-            SaveFilesAndUpdateDatabaseModule(DrgNamesColl)
+            Try
+                SaveFilesAndUpdateDatabaseModule(DrgNamesColl)
+            Catch ex As Exception
+                ' A symbol file that cannot be written is told, and the symbol stays in the list.
+                MsgBox(ex.Message, MsgBoxStyle.Critical, DialogCaption)
+                CollForRemoveFromListViewImages.Remove(list(0))
+                PubFuns.CloseClient()
+                Exit Sub
+            End Try
             If RepCount <> 0 Then
                 Dim SelText As String
 
