@@ -636,7 +636,7 @@ Module PublicModule
 
             Command.Connection = oConnNew
             oConnNew.Open()
-            Dim modelcodeID As String
+            Dim modelcodeID As String = Nothing
             ' An existing destination model is overwritten with the source fields. A model code
             ' missing from the destination is not inserted here, only looked up below.
             If mvarComponentData.IsModelCodeExists(SourceModelCode) Then
@@ -659,7 +659,8 @@ Module PublicModule
             End While
             ' Dictionary.Add throws ArgumentException on a repeated key. Two source rows that
             ' resolve to the same destination ModelCodeID therefore fail here. A model that the
-            ' destination lacks is left out, so no symbol is linked to it.
+            ' destination lacks is left out, so no symbol is linked to it: modelcodeID starts
+            ' each row as Nothing.
             If modelcodeID IsNot Nothing Then DesModelCodeIDList.Add(modelcodeID, modelData.Rows(index).Item(1))
             mvarComponentData = Nothing
             oConnNew.Close()
@@ -799,14 +800,17 @@ Module PublicModule
                 oradapter.Fill(ch_Availability)
             End Using
             oCmd.Connection = oConn
-            ' For a symbol that is already linked, each pass rewrites every row with that
-            ' SymbolName. With several pairs, all rows end up holding the last pair's values.
+            ' For a symbol that is already linked, each pass rewrites the row that links the
+            ' pair's model, and adds one where there is none, so every pair ends up linked.
             If ch_Availability.Rows.Count > 0 Then
                 For Each keyPair As KeyValuePair(Of Integer, Integer) In DesModelCodeIDList
-                    oCmd.CommandText = "Update SymbolComponentLink Set ModelCodeID=" & keyPair.Key & " , LibraryID=" & keyPair.Value & " where SymbolName=?"
+                    oCmd.CommandText = "Update SymbolComponentLink Set ModelCodeID=" & keyPair.Key & " , LibraryID=" & keyPair.Value & " where SymbolName=? and ModelCodeID=" & keyPair.Key
                     oCmd.Parameters.Clear()
                     oCmd.Parameters.AddWithValue("?", If(SymbolName, String.Empty))
-                    oCmd.ExecuteNonQuery()
+                    If oCmd.ExecuteNonQuery() = 0 Then
+                        oCmd.CommandText = "INSERT INTO SymbolComponentLink (SymbolName,ModelCodeID,LibraryID)  VALUES(?," & keyPair.Key & "," & keyPair.Value & ")"
+                        oCmd.ExecuteNonQuery()
+                    End If
                 Next
 
             Else
