@@ -150,4 +150,16 @@ Public Class SymbolsTabTests
         Assert.Equal("dwg of Tank", File.ReadAllText(Path.Combine(Installed, "Symbols", "Tanks", "Tanksdwg", "Tank.dwg")))
         Assert.Equal("Tank|Tanks", Query(Path.Combine(Installed, "MenuData", "My Symbols.mdb"), "SELECT DrawingName || '|' || NodeName FROM GN_PAGEDATA p, GN_MENUDATA m WHERE p.NodeID = m.NodeID"))
     End Sub
+
+    <Fact>
+    Public Sub ImportedSymbolsGetEveryModelLinkOfTheSourceThatTheInstalledLibraryHoldsAndAFailureIsShown()
+        Dim InstalledComponents As String = Path.Combine(Installed, "ComponentData.mdb")
+        Run(Path.Combine(PublicModule.SourceDataPath, "ComponentData.mdb"), "INSERT INTO Components VALUES (2, 'V-200', 'Valve', 0, 7, 'V200', 1), (3, 'V-300', 'Valve', 0, 7, 'V300', 1), (4, 'V-400', 'Valve', NULL, 7, 'V400', 1)",
+            "INSERT INTO SymbolComponentLink VALUES ('Valve4x2', 2, 1), ('Pump1', 1, 1), ('Pump1', 3, 1), ('Valve2x2', 4, 1)")
+        Run(InstalledComponents, "INSERT INTO Components VALUES (3, 'V-300', 'Valve', 0, 7, 'V300', 1)", "INSERT INTO SymbolComponentLink VALUES ('Pump1', 1, 1)")
+        Assert.Empty(Answering(Sub() PublicModule.ImportmodelDataLinkedtoSymbols(New Collection From {"Valve4x2", "Pump1"}, "Hydraulic Symbols")))
+        Assert.Equal("Pump1|1,Pump1|3,Valve4x2|1", Query(InstalledComponents, "SELECT group_concat(Link) FROM (SELECT SymbolName || '|' || ModelCodeID AS Link FROM SymbolComponentLink ORDER BY Link)"))
+        Assert.Single(Answering(Sub() PublicModule.ImportmodelDataLinkedtoSymbols(New Collection From {"Valve2x2"}, "Hydraulic Symbols")))
+    End Sub
+
 End Class

@@ -683,6 +683,8 @@ Module PublicModule
                 End If
             Next
         Catch ex As Exception
+            log(oresmanager.GetString("ExceptionInImportComponents") + ex.Message.ToString)
+            MsgBox(oresmanager.GetString("ErrorInImportViewLogFile"), , DialogCaption)
         Finally
             oConn.Close()
         End Try
