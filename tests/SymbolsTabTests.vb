@@ -162,4 +162,23 @@ Public Class SymbolsTabTests
         Assert.Single(Answering(Sub() PublicModule.ImportmodelDataLinkedtoSymbols(New Collection From {"Valve2x2"}, "Hydraulic Symbols")))
     End Sub
 
+    <Fact>
+    Public Sub CompareLeavesTheLinksOfAUserModifiedSymbolWhenTheReplaceIsDeclined()
+        Run(Path.Combine(Installed, "ComponentData.mdb"), "INSERT INTO SymbolComponentLink VALUES ('Pump2', 1, 1)")
+        PublicModule_New.DesModelCodeIDList = New Dictionary(Of Integer, Integer) From {{7, 1}}
+        Using oForm As UpdateLibrary = NewForm()
+            oForm.TabControl1.SelectedIndex = 1
+            Click(oForm.TVModify.Nodes(0))
+            Answering(Sub() oForm.ChkExclude.Checked = False)
+            oForm.LstViewImages.Items("Pump1").Selected = False
+            ' The replace asks its question from a dialog of its own, which the timer answers once this tick is over.
+            Answering(Sub() oForm.CompareButton.PerformClick(), DialogResult.No, Sub(oCompare) oCompare.BeginInvoke(Sub()
+                                                                                                                      CType(oCompare, Compare).ButtonReplace.PerformClick()
+                                                                                                                      CType(oCompare, Compare).Button1.PerformClick()
+                                                                                                                  End Sub))
+            Assert.Equal("Pump1,Pump2", Listed(oForm))
+        End Using
+        Assert.Equal("Jane", InstalledValue("SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'Pump2'"))
+        Assert.Equal("Pump2|1", Query(Path.Combine(Installed, "ComponentData.mdb"), "SELECT group_concat(SymbolName || '|' || ModelCodeID) FROM SymbolComponentLink"))
+    End Sub
 End Class

@@ -168,10 +168,11 @@ Public Class Compare
 
     ''' <summary>
     ''' The library number passed on is 1 for hydraulic, 2 for pneumatic and 3 for electrical. Names
-    ''' are compared without regard to case.
+    ''' are compared without regard to case. A symbol whose replace was declined keeps its links.
     ''' </summary>
     Private Sub ButtonReplace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonReplace.Click
         ReplaceItemsAndUpdate()
+        If Not oCollection(SelCount).IsUpdated Then Exit Sub
         For xCnt As Integer = 0 To ImageDataCollection.Count - 1
             If ImageDataCollection.Item(xCnt).DrawingName = oCollection(SelCount).DrawingName Then
 
