@@ -150,15 +150,14 @@ Public Class Compare
             'Populating Destination Symbol in Second PictureBox
             Dim fs As New FileStream(SourceDrgPath, FileMode.Open, FileAccess.Read)
             ' The whole file is read into memory and the file closed before decoding, so the gif
-            ' on disk is not held open by the picture box.
+            ' on disk is not held open by the picture box. The memory stream stays open, as the
+            ' one above, for as long as the image is shown.
             Dim bytData(fs.Length() - 1) As Byte
             fs.Read(bytData, 0, fs.Length())
             fs.Close()
             Dim stream As New MemoryStream(bytData)
             Dim image As Image = Image.FromStream(stream)
             PictureBox2.Image = image
-
-            stream.Close()
         Else
             PictureBox2.Image = Nothing
         End If
