@@ -207,7 +207,7 @@ Public Class Compare
             If ImageDataCollection.Item(xCnt).DrawingName = oCollection(SelCount).DrawingName Then
                 If ImageDataCollection.Item(xCnt).IsUserModify Then
                     Dim message As String = oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
-                    Dim style = MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton3
+                    Dim style = MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2
                     Dim Symbolmsg As Object = MsgBox(message, style, DialogCaption)
                     If Symbolmsg = MsgBoxResult.Yes Then
                         EnableRep = EnableRep + 1

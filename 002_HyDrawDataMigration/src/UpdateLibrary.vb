@@ -414,7 +414,7 @@ Partial Public Class UpdateLibrary
     ''' </summary>
     Private Sub ChkExclude_CheckedChanged(sender As Object, e As EventArgs) Handles ChkExclude.CheckedChanged
         If ChkExclude.Checked = False Then
-            If MsgBox(oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModifications"), MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton3, DialogCaption) = MsgBoxResult.Yes Then
+            If MsgBox(oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModifications"), MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, DialogCaption) = MsgBoxResult.Yes Then
                 CntForExclude = 1
                 CntSel = 0
                 PopulateImages(TVModify.SelectedNode, False)
@@ -493,7 +493,7 @@ Partial Public Class UpdateLibrary
         For Each oImageData As ImageData In ImageDataCollection
             If oImageData.IsUserModify And DrgNamesColl.Contains(oImageData.DrawingName) Then confirmationstr = oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
         Next
-        If MsgBox(confirmationstr, MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo, DialogCaption) = MsgBoxResult.Yes Then ImportSymbols(DrgNamesColl)
+        If MsgBox(confirmationstr, MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo, DialogCaption) = MsgBoxResult.Yes Then ImportSymbols(DrgNamesColl)
     End Sub
 
     ''' <summary>
@@ -513,7 +513,7 @@ Partial Public Class UpdateLibrary
     ''' </summary>
     Private Sub UpdateSymbolsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UpdateSymbolsToolStripMenuItem.Click
         Dim Drname As String = LstViewImages.FocusedItem.Name
-        If FindImageData(Drname).IsUserModify AndAlso MsgBox(oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols"), MsgBoxStyle.DefaultButton3 Or MsgBoxStyle.YesNo, DialogCaption) <> MsgBoxResult.Yes Then Exit Sub
+        If FindImageData(Drname).IsUserModify AndAlso MsgBox(oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols"), MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo, DialogCaption) <> MsgBoxResult.Yes Then Exit Sub
         Dim DrgNamesColl As New List(Of String)
         DrgNamesColl.Add(Drname)
         ImportSymbols(DrgNamesColl)
