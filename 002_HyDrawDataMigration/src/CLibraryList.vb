@@ -69,19 +69,20 @@ Friend Class CLibraryList
         Dim dt As DataTable
         dt = New DataTable
         Dim strconnection As String = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & path & "\HyDrawData.mdb"
-        Dim con As OleDbConnection = New OleDbConnection(strconnection)
-        con.Open()
-        Using da As OleDbDataAdapter = New OleDbDataAdapter(sSql, con)
-            Try
-                da.Fill(dt)
-            Catch ex As Exception
-                sSql = "Select * from LibraryDetails order by LibraryName"
-                Using da1 As OleDbDataAdapter = New OleDbDataAdapter(sSql, con)
-                    da1.Fill(dt)
-                End Using
-            End Try
+        Using con As OleDbConnection = New OleDbConnection(strconnection)
+            con.Open()
+            Using da As OleDbDataAdapter = New OleDbDataAdapter(sSql, con)
+                Try
+                    da.Fill(dt)
+                Catch ex As Exception
+                    sSql = "Select * from LibraryDetails order by LibraryName"
+                    Using da1 As OleDbDataAdapter = New OleDbDataAdapter(sSql, con)
+                        da1.Fill(dt)
+                    End Using
+                End Try
+            End Using
+            con.Close()
         End Using
-        con.Close()
 
         Return dt
     End Function

@@ -737,7 +737,7 @@ Module PublicModule
         End Try
         If Not oCompTypeTable Is Nothing Then
             If oCompTypeTable.Rows.Count > 0 Then
-                Dim oStrArray(oCompTypeTable.Rows.Count) As String
+                Dim oStrArray(oCompTypeTable.Rows.Count - 1) As String
                 For idx As Integer = 0 To oCompTypeTable.Rows.Count - 1
                     oStrArray(idx) = oCompTypeTable.Rows(idx)(1)
                 Next

@@ -15,8 +15,9 @@ Partial Public Class UpdateLibrary
         If e.Node.IsSelected Then
             r.Width += 5
             r.X -= 4
-            Dim b As New SolidBrush(Color.LightSkyBlue)
-            e.Graphics.FillRectangle(b, r)
+            Using b As New SolidBrush(Color.LightSkyBlue)
+                e.Graphics.FillRectangle(b, r)
+            End Using
             r.X += 4
         End If
 
@@ -38,6 +39,7 @@ Partial Public Class UpdateLibrary
                 gra = Graphics.FromImage(im)
                 Dim hdc As IntPtr = gra.GetHdc()
                 gra.ReleaseHdc()
+                gra.Dispose()
 
                 e.Graphics.DrawImage(im, pt) 'Draw icon
                 Dim pt1 As New Point(r.Location.X - 23, r.Location.Y + 2)
@@ -47,6 +49,7 @@ Partial Public Class UpdateLibrary
                 gra = Graphics.FromImage(im2)
                 hdc = gra.GetHdc()
                 gra.ReleaseHdc()
+                gra.Dispose()
 
                 e.Graphics.DrawImage(im2, pt1)
 
@@ -99,8 +102,9 @@ Partial Public Class UpdateLibrary
         If e.Node.IsSelected Then
             r.Width += 5
             r.X -= 4
-            Dim b As New SolidBrush(Color.LightSkyBlue)
-            e.Graphics.FillRectangle(b, r)
+            Using b As New SolidBrush(Color.LightSkyBlue)
+                e.Graphics.FillRectangle(b, r)
+            End Using
             r.X += 4
         End If
 
@@ -119,6 +123,7 @@ Partial Public Class UpdateLibrary
                 gra = Graphics.FromImage(im)
                 Dim hdc As IntPtr = gra.GetHdc()
                 gra.ReleaseHdc()
+                gra.Dispose()
 
                 e.Graphics.DrawImage(im, pt) 'Draw icon
                 Dim pt1 As New Point(r.Location.X - 23, r.Location.Y + 2)
@@ -128,6 +133,7 @@ Partial Public Class UpdateLibrary
                 gra = Graphics.FromImage(im2)
                 hdc = gra.GetHdc()
                 gra.ReleaseHdc()
+                gra.Dispose()
 
                 e.Graphics.DrawImage(im2, pt1)
 
