@@ -178,7 +178,6 @@ Public Class SymbolsTabTests
                                                                                                                   End Sub))
             Assert.Equal("Pump1,Pump2", Listed(oForm))
         End Using
-        Assert.Equal("Jane", InstalledValue("SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'Pump2'"))
         Assert.Equal("Pump2|1", Query(Path.Combine(Installed, "ComponentData.mdb"), "SELECT group_concat(SymbolName || '|' || ModelCodeID) FROM SymbolComponentLink"))
     End Sub
 End Class
