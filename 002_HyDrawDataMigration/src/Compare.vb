@@ -150,15 +150,14 @@ Public Class Compare
             'Populating Destination Symbol in Second PictureBox
             Dim fs As New FileStream(SourceDrgPath, FileMode.Open, FileAccess.Read)
             ' The whole file is read into memory and the file closed before decoding, so the gif
-            ' on disk is not held open by the picture box.
+            ' on disk is not held open by the picture box. The memory stream stays open, as the
+            ' one above, for as long as the image is shown.
             Dim bytData(fs.Length() - 1) As Byte
             fs.Read(bytData, 0, fs.Length())
             fs.Close()
             Dim stream As New MemoryStream(bytData)
             Dim image As Image = Image.FromStream(stream)
             PictureBox2.Image = image
-
-            stream.Close()
         Else
             PictureBox2.Image = Nothing
         End If
@@ -168,10 +167,11 @@ Public Class Compare
 
     ''' <summary>
     ''' The library number passed on is 1 for hydraulic, 2 for pneumatic and 3 for electrical. Names
-    ''' are compared without regard to case.
+    ''' are compared without regard to case. A symbol whose replace was declined keeps its links.
     ''' </summary>
     Private Sub ButtonReplace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonReplace.Click
         ReplaceItemsAndUpdate()
+        If Not oCollection(SelCount).IsUpdated Then Exit Sub
         For xCnt As Integer = 0 To ImageDataCollection.Count - 1
             If ImageDataCollection.Item(xCnt).DrawingName = oCollection(SelCount).DrawingName Then
 
@@ -207,7 +207,7 @@ Public Class Compare
             If ImageDataCollection.Item(xCnt).DrawingName = oCollection(SelCount).DrawingName Then
                 If ImageDataCollection.Item(xCnt).IsUserModify Then
                     Dim message As String = oresmanager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModificationsAreYouSureYouWantToReplaceTheSymbols")
-                    Dim style = MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton3
+                    Dim style = MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2
                     Dim Symbolmsg As Object = MsgBox(message, style, DialogCaption)
                     If Symbolmsg = MsgBoxResult.Yes Then
                         EnableRep = EnableRep + 1
