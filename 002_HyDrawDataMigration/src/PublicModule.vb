@@ -806,11 +806,14 @@ Module PublicModule
             ' pair's model, and adds one where there is none, so every pair ends up linked.
             If ch_Availability.Rows.Count > 0 Then
                 For Each keyPair As KeyValuePair(Of Integer, Integer) In DesModelCodeIDList
-                    oCmd.CommandText = "Update SymbolComponentLink Set ModelCodeID=" & keyPair.Key & " , LibraryID=" & keyPair.Value & " where SymbolName=? and ModelCodeID=" & keyPair.Key
+                    oCmd.CommandText = "Update SymbolComponentLink Set ModelCodeID=" & keyPair.Key & " , LibraryID=" & keyPair.Value & " where SymbolName=? and ModelCodeID=?"
                     oCmd.Parameters.Clear()
                     oCmd.Parameters.AddWithValue("?", If(SymbolName, String.Empty))
+                    oCmd.Parameters.AddWithValue("?", keyPair.Key)
                     If oCmd.ExecuteNonQuery() = 0 Then
                         oCmd.CommandText = "INSERT INTO SymbolComponentLink (SymbolName,ModelCodeID,LibraryID)  VALUES(?," & keyPair.Key & "," & keyPair.Value & ")"
+                        oCmd.Parameters.Clear()
+                        oCmd.Parameters.AddWithValue("?", If(SymbolName, String.Empty))
                         oCmd.ExecuteNonQuery()
                     End If
                 Next
