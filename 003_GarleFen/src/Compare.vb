@@ -182,6 +182,21 @@ Public Class Compare
 
     End Sub
     ''' <summary>
+    ''' True after a failed service call or save, which replaced nothing: the user is told (a failed
+    ''' save was told already), and the shown symbol's name leaves the names to remove from the list.
+    ''' </summary>
+    Private Function ReplaceFailed() As Boolean
+        If ExceptionOccurred = False Then Return False
+        If ServiceEx IsNot Nothing Then
+            Dim ObjHydException As New HyDrawException.HyDrawException
+            ObjHydException.ProcessServiceException(ServiceEx, False, Me)
+        End If
+        CollForRemoveFromListViewImages.Remove(oCollection(SelCount).DrawingName)
+        If CollForRemoveFromListViewImages.Count = 0 Then RepCount = 0
+        Return True
+    End Function
+
+    ''' <summary>
     ''' Acts only on the first entry of ImageDataCollection whose DrawingName matches the shown
     ''' symbol; with no match nothing changes. A symbol the user modified needs confirmation first,
     ''' and after that both branches do the same work. CollForRemoveFromListViewImages keeps every
@@ -210,15 +225,8 @@ Public Class Compare
                     ReplaceDrgNamesColl.Add(oCollection(SelCount).DrawingName)
                     ' The server fetch and save run before the picture is marked.
                     GetDrawingNameForPictureboxSymbol(ReplaceDrgNamesColl)
-                    ' A failed service call or save replaced nothing: the user is told, and the name
-                    ' leaves the names to remove from the list again.
-                    If ExceptionOccurred = True Then
-                        Dim ObjHydException As New HyDrawException.HyDrawException
-                        If ServiceEx IsNot Nothing Then ObjHydException.ProcessServiceException(ServiceEx, False, Me)
-                        CollForRemoveFromListViewImages.Remove(oCollection(SelCount).DrawingName)
-                        If CollForRemoveFromListViewImages.Count = 0 Then RepCount = 0
-                        Exit Sub
-                    End If
+                    ' A failed service call or save replaced nothing.
+                    If ReplaceFailed() Then Exit Sub
 
                     Dim im As Image = My.Resources.tick
                     Dim iMedium As Image = My.Resources.tick_medium
@@ -259,13 +267,7 @@ Public Class Compare
                     CollForRemoveFromListViewImages.Add(oCollection(SelCount).DrawingName)
                     ReplaceDrgNamesColl.Add(oCollection(SelCount).DrawingName)
                     GetDrawingNameForPictureboxSymbol(ReplaceDrgNamesColl)
-                    If ExceptionOccurred = True Then
-                        Dim ObjHydException As New HyDrawException.HyDrawException
-                        If ServiceEx IsNot Nothing Then ObjHydException.ProcessServiceException(ServiceEx, False, Me)
-                        CollForRemoveFromListViewImages.Remove(oCollection(SelCount).DrawingName)
-                        If CollForRemoveFromListViewImages.Count = 0 Then RepCount = 0
-                        Exit Sub
-                    End If
+                    If ReplaceFailed() Then Exit Sub
                     Dim im As Image = My.Resources.tick
                     Dim iMedium As Image = My.Resources.tick_medium
                     Dim iSmall As Image = My.Resources.tick_small
