@@ -111,10 +111,7 @@ Public Class FConfProperties
                 da.Fill(dt)
             End Using
 
-            oConn.Close()
             Return dt
-        Catch exOleDb As OleDbException
-            Throw
         Finally
             oConn.Close()
         End Try

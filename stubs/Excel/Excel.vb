@@ -17,23 +17,13 @@ Namespace Global.Microsoft.Office.Interop.Excel
         Public ReadOnly Property Workbooks As New Workbooks
 
         ''' <summary>
-        ''' Closes the workbooks that are still open.
+        ''' Nothing to end: this Excel is no process of its own, and it keeps no file open.
         ''' </summary>
         Public Sub Quit()
-            Workbooks.CloseAll()
         End Sub
     End Class
 
     Public Class Workbooks
-        Private ReadOnly mvarOpened As New List(Of Workbook)
-
-        Friend Sub CloseAll()
-            For Each oWorkbook As Workbook In mvarOpened
-                oWorkbook.Close()
-            Next
-            mvarOpened.Clear()
-        End Sub
-
         ''' <summary>
         ''' Reads every sheet of the workbook; the file is not kept open.
         ''' </summary>
@@ -54,7 +44,6 @@ Namespace Global.Microsoft.Office.Interop.Excel
                     Loop While oReader.NextResult()
                 End Using
             End Using
-            mvarOpened.Add(oWorkbook)
             Return oWorkbook
         End Function
 
