@@ -75,23 +75,6 @@ Public Class MigrationTests
     End Sub
 
     <Fact>
-    Public Sub ADocumentWithoutASubFolderIsNotMarkedAsImported()
-        Run(SourceComponents, "INSERT INTO DocumentSubFolders VALUES (2, '', 1)", "INSERT INTO Document VALUES (3, 'root.pdf', 1, 2)")
-        Using oForm As New FDocuments
-            oForm.Show()
-            Application.DoEvents()
-            Assert.Equal(3, oForm.DGVCategory.Rows.Count)
-            For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
-                oRow.Selected = True
-            Next
-            Answering(Sub() oForm.BtnOK.PerformClick())
-            For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
-                Assert.Equal(CStr(oRow.Cells(0).Value) <> "root.pdf", oRow.Cells(3).ToolTipText = "Successful Import")
-            Next
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub HelpWithoutTheLibraryManagerBesideTheProgramLeavesTheProgramOpen()
         Dim Manager As String = Path.Combine(Path.GetDirectoryName(GetType(FMigrateData).Assembly.Location), "HyDraw Library Manager 2021.exe")
         File.Move(Manager, Manager & ".away")
@@ -158,17 +141,21 @@ Public Class MigrationTests
 
     <Fact>
     Public Sub TheDocumentsTabImportsTheSelectedDocuments()
+        ' root.pdf has no sub folder, so it is not imported and not marked as imported.
+        Run(SourceComponents, "INSERT INTO DocumentSubFolders VALUES (2, '', 1)", "INSERT INTO Document VALUES (3, 'root.pdf', 1, 2)")
         Using oForm As New FDocuments
             oForm.Show()
             Application.DoEvents()
-            Assert.Equal(2, oForm.DGVCategory.Rows.Count)
+            Assert.Equal(3, oForm.DGVCategory.Rows.Count)
             For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
                 oRow.Selected = True
             Next
             Answering(Sub() oForm.BtnOK.PerformClick())
 
             Assert.Equal("2", oForm.LblCount.Text)
-            Assert.Equal("Successful Import", oForm.DGVCategory.Rows(0).Cells(3).ToolTipText)
+            For Each oRow As DataGridViewRow In oForm.DGVCategory.Rows
+                Assert.Equal(CStr(oRow.Cells(0).Value) <> "root.pdf", oRow.Cells(3).ToolTipText = "Successful Import")
+            Next
         End Using
         Assert.Equal("v100.pdf,v200.pdf", InstalledValue("SELECT group_concat(FileName) FROM (SELECT FileName FROM Document d, DocumentDescription e, DocumentSubFolders s, DocumentMainFolders m WHERE d.DescriptionID = e.DescriptionID AND e.Description = 'Data Sheet' AND d.SubFolderID = s.SubFolderID AND s.FolderName = 'Valves' AND s.FolderID = m.FolderID AND m.FolderPath = 'C:\Docs' ORDER BY FileName)"))
     End Sub

@@ -110,13 +110,20 @@ Public Class UpdateLibraryTests
         WaitFor(Function() oForm.butCheckUpdates.Enabled)
     End Sub
 
-    <Fact>
-    Public Sub AReplaceThatFailsLeavesTheSymbolAsItWas()
-        OpenAndCheckForUpdates()
+    ''' <summary>
+    ''' Opens the Modified Symbols tab's Valves and right-clicks V2, as a user does before its menu.
+    ''' </summary>
+    Private Sub RightClickModifiedV2()
         oForm.TabControl1.SelectedIndex = 1
         oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
         oForm.LstViewImages.Items("V2").Selected = True
         RightClick(oForm.LstViewImages, "V2")
+    End Sub
+
+    <Fact>
+    Public Sub AReplaceThatFailsLeavesTheSymbolAsItWas()
+        OpenAndCheckForUpdates()
+        RightClickModifiedV2()
         ' Its drawing open elsewhere: the error reaches the user and the database row stays.
         Using New FileStream(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg"), FileMode.Open, FileAccess.Read, FileShare.Read)
             Assert.Equal(1, Answering(Sub() oForm.UpdateSymbolsToolStripMenuItem.PerformClick()).Count)
@@ -166,10 +173,7 @@ Public Class UpdateLibraryTests
         Run(LibraryFile, "UPDATE Last_Update_Info SET Update_Date = '2020-01-02 08:00:00'")
 
         ' The modified symbol replaced from the list's context menu.
-        oForm.TabControl1.SelectedIndex = 1
-        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
-        oForm.LstViewImages.Items("V2").Selected = True
-        RightClick(oForm.LstViewImages, "V2")
+        RightClickModifiedV2()
         oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
         Assert.Equal("V2 Green", File.ReadAllText(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg")))
         Assert.Equal(#5/1/2024 12:00:00 PM#, CDate(Query(LibraryFile, "SELECT DateModified FROM GN_PAGEDATA WHERE DrawingName = 'V2'")))
@@ -200,10 +204,7 @@ Public Class UpdateLibraryTests
     <Fact>
     Public Sub AfterNoAtTheCloseWarningTheDialogStillChecksForUpdates()
         OpenAndCheckForUpdates()
-        oForm.TabControl1.SelectedIndex = 1
-        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
-        oForm.LstViewImages.Items("V2").Selected = True
-        RightClick(oForm.LstViewImages, "V2")
+        RightClickModifiedV2()
         oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
         Answering(Sub() oForm.Close(), DialogResult.No)
         Assert.False(oForm.IsDisposed)
@@ -260,10 +261,7 @@ Public Class UpdateLibraryTests
     <Fact>
     Public Sub AnUpdateEndingWhileTheCloseWarningWaitsIsSavedAfterNo()
         OpenAndCheckForUpdates()
-        oForm.TabControl1.SelectedIndex = 1
-        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
-        oForm.LstViewImages.Items("V2").Selected = True
-        RightClick(oForm.LstViewImages, "V2")
+        RightClickModifiedV2()
         oForm.UpdateSymbolsToolStripMenuItem.PerformClick()
         oForm.TabControl1.SelectedIndex = 0
         Dim WorkDone As New ManualResetEvent(False)
@@ -278,10 +276,7 @@ Public Class UpdateLibraryTests
     <Fact>
     Public Sub AReplaceWhileTheServiceIsDownTellsSoAndLeavesTheSymbol()
         OpenAndCheckForUpdates()
-        oForm.TabControl1.SelectedIndex = 1
-        oForm.PopulateImages(oForm.TVModify.Nodes(0), False)
-        oForm.LstViewImages.Items("V2").Selected = True
-        RightClick(oForm.LstViewImages, "V2")
+        RightClickModifiedV2()
         oHost.Close()
         Assert.Single(Answering(Sub() oForm.UpdateSymbolsToolStripMenuItem.PerformClick()))
         Assert.Equal("V2 Gray", File.ReadAllText(Path.Combine(SymbolsPath, "Valves", "Valvesdwg", "V2.dwg")))
