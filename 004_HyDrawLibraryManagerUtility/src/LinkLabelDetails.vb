@@ -3,8 +3,8 @@
 ''' dates, component type and path. Shown from the symbol lists and Compare of parts 002 and 003.
 ''' </summary>
 Public Class LinkLabelDetails
-    Private DM, DC As Date
-    Private MB, WB, DN, CT, SP, VM As String
+    Private mvarDateModified, mvarDateCreated As Date
+    Private mvarModifyBy, mvarModifiedBy, mvarDrawingName, mvarCompType, mvarSymbolPath, mvarVestDateModified As String
 
     Public Sub New(ByVal ModifyBy As String, ByVal DateModified As Date, ByVal ModifiedBy As String, ByVal DrawingName As String, ByVal CompType As String, ByVal SymbolPath As String, ByVal VestDateModified As Date, ByVal DateCreated As Date)
         Me.New(ModifyBy, DateModified, ModifiedBy, DrawingName, CompType, SymbolPath, VestDateModified.ToString, DateCreated, Nothing)
@@ -15,14 +15,14 @@ Public Class LinkLabelDetails
     ''' </summary>
     Public Sub New(ByVal ModifyBy As String, ByVal DateModified As Date, ByVal ModifiedBy As String, ByVal DrawingName As String, ByVal CompType As String, ByVal SymbolPath As String, ByVal VestDateModified As String, ByVal DateCreated As Date, ByVal Title As String)
         InitializeComponent()
-        MB = ModifyBy
-        DM = DateModified
-        WB = ModifiedBy
-        DN = DrawingName
-        CT = CompType
-        SP = SymbolPath
-        VM = VestDateModified
-        DC = DateCreated
+        mvarModifyBy = ModifyBy
+        mvarDateModified = DateModified
+        mvarModifiedBy = ModifiedBy
+        mvarDrawingName = DrawingName
+        mvarCompType = CompType
+        mvarSymbolPath = SymbolPath
+        mvarVestDateModified = VestDateModified
+        mvarDateCreated = DateCreated
         If Title IsNot Nothing Then
             Me.Text = Title
             EnterValues()
@@ -30,13 +30,13 @@ Public Class LinkLabelDetails
     End Sub
 
     Public Sub EnterValues()
-        LblSN.Text = DN
-        LblCT.Text = CT
-        LblPP.Text = SP
-        LblDC.Text = DC.ToString
-        LblDM.Text = DM.ToString
-        LblMB.Text = If(MB = WB, MB, MB & " (" & WB & ")")
-        LblVM.Text = VM
+        LblSN.Text = mvarDrawingName
+        LblCT.Text = mvarCompType
+        LblPP.Text = mvarSymbolPath
+        LblDC.Text = mvarDateCreated.ToString
+        LblDM.Text = mvarDateModified.ToString
+        LblMB.Text = If(mvarModifyBy = mvarModifiedBy, mvarModifyBy, mvarModifyBy & " (" & mvarModifiedBy & ")")
+        LblVM.Text = mvarVestDateModified
     End Sub
 
     Private Sub LinkLabelDetails_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
