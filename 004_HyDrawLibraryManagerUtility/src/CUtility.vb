@@ -2,8 +2,6 @@ Imports System.IO
 Imports System.Xml.Serialization
 <System.Runtime.InteropServices.ProgId("CUtility_NET.CUtility")>
 Public Class CUtility
-    Private mvarApplicationType As String
-
     Private mvarLockLicenseFileName As String
     Private mvarLockIsStandAlone As String
     Private mvarLockLicenseFilePath As String
@@ -12,7 +10,6 @@ Public Class CUtility
     Private mvarLockHyDrawVersion As String
     Private mvarEmailAddressProductActivate As String
     Private mvarHyDrawPaymentPage As String
-    Private oResmanager As VestLocalization.ResManager
     Public ReadOnly Property DefaultResourcePath() As String
         Get
             Return LocalSettingsPath & "\Resources\English"
@@ -86,17 +83,15 @@ Public Class CUtility
     End Property
     Public ReadOnly Property LocalSettingsPath As String
         Get
-            Dim LocalPath As String
             Dim CommonPath As String = GlobalSettingsPath
-            Dim retVal As String
             Try
-                Dim frm As New StreamWriter(CommonPath & "\DocSettings.xml")
-                frm.Close()
-                frm.Dispose()
-                frm = Nothing
-                retVal = GlobalSettingsPath
+                ' The common folder when a file can be written there; else the user's own folder, where
+                ' each missing file below is copied from the common folder or written with its default.
+                Dim probe As New StreamWriter(CommonPath & "\DocSettings.xml")
+                probe.Close()
+                Return CommonPath
             Catch ex As Exception
-                LocalPath = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Fabrikam\Hydraw Library Manager 2020"
+                Dim LocalPath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\Fabrikam\Hydraw Library Manager 2020"
                 If Not System.IO.Directory.Exists(LocalPath) Then
                     System.IO.Directory.CreateDirectory(LocalPath)
                 End If
@@ -104,11 +99,8 @@ Public Class CUtility
                 If CopyFileToLocal("Config.xml", LocalPath, CommonPath) = False Then System.IO.File.WriteAllText(LocalPath & "\Config.xml", My.Resources.Config)
                 If CopyFileToLocal("Settings.xml", LocalPath, CommonPath) = False Then System.IO.File.WriteAllText(LocalPath & "\Settings.xml", My.Resources.Settings)
                 If CopyFileToLocal("ConnectionLineProperty.xml", LocalPath, CommonPath) = False Then System.IO.File.WriteAllText(LocalPath & "\ConnectionLineProperty.xml", My.Resources.ConnectionLineProperty)
-                retVal = LocalPath
-
+                Return LocalPath
             End Try
-
-            Return retVal
         End Get
 
     End Property
@@ -234,16 +226,12 @@ Public Class CUtility
     End Property
     Public ReadOnly Property CopyRightInfo As String
         Get
-            Dim retVal As String
-            retVal = "2019 Fabrikam,Inc."
-            Return retVal
+            Return "2019 Fabrikam,Inc."
         End Get
     End Property
     Public ReadOnly Property LibraryName() As String
         Get
-            Dim f As String
-            f = "HyDrawData.mdb"
-            Return f
+            Return "HyDrawData.mdb"
         End Get
     End Property
     Public ReadOnly Property SubsystemDatabaseName As String
@@ -251,19 +239,14 @@ Public Class CUtility
             Return "MyStacksData.mdb"
         End Get
     End Property
-    'ComponentData.mdb
     Public ReadOnly Property UserLibraryData() As String
         Get
-            Dim f As String
-            f = "ComponentData.mdb"
-            Return f
+            Return "ComponentData.mdb"
         End Get
     End Property
     Public ReadOnly Property PI() As String
         Get
-            Dim f As String
-            f = 22.0 / 7.0
-            Return f
+            Return CStr(22.0 / 7.0)
         End Get
     End Property
 
@@ -328,9 +311,7 @@ Public Class CUtility
 
     Public Property SymbolLibraryPath() As String
         Get
-            Dim f As String
-            f = PathConfiguration.SymbolLibraryPath
-            Return f
+            Return PathConfiguration.SymbolLibraryPath
         End Get
         Set(ByVal value As String)
             PathConfiguration.SymbolLibraryPath = value
@@ -339,9 +320,7 @@ Public Class CUtility
     End Property
     Public Property SubSystemDataPath() As String
         Get
-            Dim f As String
-            f = PathConfiguration.SubSystemDataPath
-            Return f
+            Return PathConfiguration.SubSystemDataPath
         End Get
 
         Set(ByVal Value As String)
@@ -491,37 +470,15 @@ Public Class CUtility
     End Property
 
     Public Function IsFileExist(ByVal FilePath As String) As Boolean
-        Dim retVal As Boolean
-        retVal = IO.File.Exists(FilePath)
-        Return retVal
-
+        Return IO.File.Exists(FilePath)
     End Function
     Public Function IsFolderExist(ByVal folderPath As String) As Boolean
-        Dim retVal As Boolean
-        retVal = IO.Directory.Exists(folderPath)
-        Return retVal
-
+        Return IO.Directory.Exists(folderPath)
     End Function
 
     Public Function UnqualifyPath(ByVal strPath As String) As String
-
-        Dim strNewPath As String
-        Dim strTemp As String
-
-        If Right(strPath, 1) = "\" Then
-
-            strNewPath = Left(strPath, Len(strPath) - 1)
-            strTemp = UnqualifyPath(strNewPath)
-
-        Else
-
-            strTemp = strPath
-
-        End If
-
-        UnqualifyPath = strTemp
-
-
+        If Right(strPath, 1) = "\" Then Return UnqualifyPath(Left(strPath, Len(strPath) - 1))
+        Return strPath
     End Function
     Public Function AddQuotes(ByVal strVal As String) As String
 
@@ -547,15 +504,10 @@ Public Class CUtility
 #Region " Path Related Functions "
 
     Public Function GetFileName(ByVal FilePath As String) As String
-
-        Dim retVal As String
-        retVal = String.Empty
-
         If Trim(FilePath) = "" Then
             GetFileName = ""
         Else
-            Dim f As Object
-            f = Split(FilePath, "\")
+            Dim f As String() = Split(FilePath, "\")
             GetFileName = f(UBound(f))
         End If
 
@@ -582,11 +534,9 @@ Public Class CUtility
         If Trim(FilePath) = "" Then
             GetFolderPath = ""
         Else
-            Dim f As Object, Result As String
-            Dim i As Short
-            f = Split(FilePath, "\")
-            Result = ""
-            For i = 0 To UBound(f) - 1
+            Dim f As String() = Split(FilePath, "\")
+            Dim Result As String = ""
+            For i As Integer = 0 To UBound(f) - 1
                 Result = Result & f(i) & "\"
             Next i
             GetFolderPath = Result
@@ -594,15 +544,12 @@ Public Class CUtility
 
     End Function
     Public Function GetFileExt(ByVal FileName As String) As String
-
-        Dim f As Object
-
         If Trim(FileName) = "" Then
             GetFileExt = ""
             Exit Function
         End If
 
-        f = Split(FileName, ".")
+        Dim f As String() = Split(FileName, ".")
 
         If UBound(f) > 0 Then
             GetFileExt = "." & f(UBound(f))
@@ -645,29 +592,20 @@ Public Class CUtility
         Return f.ToString(oldCI.NumberFormat)
     End Function
 
+    ''' <summary>
+    ''' Reads Settings.xml from the settings folder; one that can't be parsed gives the defaults.
+    ''' </summary>
     Public Shared Function ReadApplicationSetting() As Settings
-        'Read the Hydraw wp/cad versions
-        Dim APPSETTING As Settings = Nothing
-        Dim ReadConfig As StreamReader = Nothing
-        ReadApplicationSetting = Nothing
-        Dim reader As XmlSerializer = Nothing
         Dim oUtility As New CUtility
-        reader = New XmlSerializer(GetType(Settings))
-        Dim SettingsPath As String = oUtility.SettingsFile
-        ReadConfig = New StreamReader(SettingsPath)
+        Dim serializer As New XmlSerializer(GetType(Settings))
+        Dim settingsReader As New StreamReader(oUtility.SettingsFile)
         Try
-            ReadApplicationSetting = CType(reader.Deserialize(ReadConfig), Settings)
+            Return CType(serializer.Deserialize(settingsReader), Settings)
         Catch ex As Exception
-            ReadApplicationSetting = New Settings()
+            Return New Settings()
+        Finally
+            settingsReader.Close()
         End Try
-
-
-        ReadConfig.Close()
-
-        reader = Nothing
-        ReadConfig = Nothing
-
-        Return ReadApplicationSetting
     End Function
     Public Function ReadProxySettings(ByRef host As String, ByRef port As String, ByRef username As String, ByRef password As String, ByRef IsProxyConnection As Boolean, ByRef IsAuthRequired As Boolean) As Boolean
         Dim ProxySettingsPath As String = LocalSettingsPath & "\ProxySettings.dat"
@@ -829,20 +767,18 @@ Optional ByVal separate_bytes As Boolean = True) As String
         Dim intPart As Integer
         Dim intVal As Integer
         Dim strFirstPart, strSecondpart As String
-        Dim RawID As String = CurrentID
 
-        intVal = 0
-        If RawID.Trim = String.Empty Then Return 1
-        If Int32.TryParse(RawID, intVal) Then
+        If CurrentID.Trim = String.Empty Then Return "1"
+        If Int32.TryParse(CurrentID, intVal) Then
             intVal = intVal + 1
             Return intVal.ToString
         Else
             strSecondpart = String.Empty
             strFirstPart = String.Empty
-            If RawID.Length > 1 Then
-                SplitText(RawID, strFirstPart, strSecondpart)
+            If CurrentID.Length > 1 Then
+                SplitText(CurrentID, strFirstPart, strSecondpart)
             Else
-                strSecondpart = RawID
+                strSecondpart = CurrentID
                 strFirstPart = String.Empty
             End If
 
@@ -918,23 +854,23 @@ Optional ByVal separate_bytes As Boolean = True) As String
 #Region "Ballon Type"
 
     Public Shared Function GetBalloonTypeIndex(ByVal BalloonTypeString As String) As Settings.EnumBalloonType
-        Dim Resmanger As New VestLocalization.ResManager
+        Dim oResManager As New VestLocalization.ResManager
 
         Select Case BalloonTypeString
-            Case Resmanger.GetString("None")
+            Case oResManager.GetString("None")
                 Return Settings.EnumBalloonType.kNone
-            Case Resmanger.GetString("Circle")
+            Case oResManager.GetString("Circle")
                 Return Settings.EnumBalloonType.kCircle
 
-            Case Resmanger.GetString("Oval")
+            Case oResManager.GetString("Oval")
                 Return Settings.EnumBalloonType.kOval
 
-            Case Resmanger.GetString("Rectangle")
+            Case oResManager.GetString("Rectangle")
                 Return Settings.EnumBalloonType.kRectangle
-            Case Resmanger.GetString("Rounded Rectangle")
+            Case oResManager.GetString("Rounded Rectangle")
                 Return Settings.EnumBalloonType.kRoundedRectangle
 
-            Case Resmanger.GetString("Hexagon")
+            Case oResManager.GetString("Hexagon")
                 Return Settings.EnumBalloonType.kHexagon
 
             Case Else
@@ -1250,54 +1186,40 @@ Optional ByVal separate_bytes As Boolean = True) As String
         End Sub
     End Class
     Public Sub SaveConfigFile(Optional ByVal UserSpecifiedPath As String = "")
-        Dim frm As StreamWriter
+        Dim configWriter As StreamWriter
 
         If UserSpecifiedPath <> String.Empty Then
             If IsFolderExist(IO.Directory.GetParent(UserSpecifiedPath).FullName) Then
-                frm = New StreamWriter(UserSpecifiedPath)
+                configWriter = New StreamWriter(UserSpecifiedPath)
             Else
                 Exit Sub
             End If
         Else
-            Dim configPath As String
-            configPath = ConfigFile
-            frm = New StreamWriter(configPath)
+            configWriter = New StreamWriter(ConfigFile)
         End If
 
-        Dim reader As New XmlSerializer(GetType(PathConfig))
-        reader.Serialize(frm, PathConfiguration)
-        frm.Close()
-        frm = Nothing
-        reader = Nothing
-
+        Dim serializer As New XmlSerializer(GetType(PathConfig))
+        serializer.Serialize(configWriter, PathConfiguration)
+        configWriter.Close()
     End Sub
     Private Sub ReadConfig(Optional ByVal UserSpecifiedPath As String = "")
-        Dim Reader As XmlSerializer
-        Dim ReadSettings As StreamReader
-
         Try
+            Dim serializer As New XmlSerializer(GetType(PathConfig))
+            Dim configReader As StreamReader
 
-            Reader = New XmlSerializer(GetType(PathConfig))
-
-            If UserSpecifiedPath <> String.Empty And IsFileExist(UserSpecifiedPath) Then
-                ReadSettings = New StreamReader(UserSpecifiedPath)
+            If UserSpecifiedPath <> String.Empty AndAlso IsFileExist(UserSpecifiedPath) Then
+                configReader = New StreamReader(UserSpecifiedPath)
             Else
-                Dim configPath As String
-                configPath = ConfigFile
-                ReadSettings = New StreamReader(configPath)
+                configReader = New StreamReader(ConfigFile)
             End If
 
             Try
-                PathConfiguration = CType(Reader.Deserialize(ReadSettings), PathConfig)
+                PathConfiguration = CType(serializer.Deserialize(configReader), PathConfig)
             Catch ex As Exception
                 PathConfiguration = New PathConfig
             End Try
 
-
-            ReadSettings.Close()
-
-            Reader = Nothing
-            ReadSettings = Nothing
+            configReader.Close()
         Catch ex As Exception
             PathConfiguration = New PathConfig
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "ReadConfig")
