@@ -246,7 +246,7 @@ Public Class CUtility
     End Property
     Public ReadOnly Property PI() As String
         Get
-            Return CStr(22.0 / 7.0)
+            Return CStr(CPI)
         End Get
     End Property
 
