@@ -1,5 +1,4 @@
 Imports VestLocalization
-Imports HyDrawLibraryManager
 
 
 Public Class FProperties

@@ -1,7 +1,6 @@
 Imports System.Data.OleDb
 Imports VestLocalization
 Imports VB = Microsoft.VisualBasic
-Imports JalnoVikLibraryManager.My
 Imports HyDrawDataManger
 
 Partial Public Class ImportfromExcel

@@ -1,6 +1,5 @@
 Imports VestLocalization
 
-Imports HyDrawLibraryManagerUtility
 Imports HyDrawSystem
 Imports HyDrawDataManger
 

@@ -475,7 +475,6 @@ Partial Public Class ImportfromExcel
 
         ReDim strArrayColumnHeaders(XlRange.Columns.Count - 1)
         Dim iStart As Integer = 1
-        Dim icount As Integer
         Dim i As Integer
         For i = iStart To MaxColNo
             ColumnName = "Column " + ColumnNameFromIndex(i + UsedRangeColStartIndex)
@@ -621,7 +620,6 @@ Partial Public Class ImportfromExcel
     End Function
     Private Function PopulateGridView() As Boolean
         Dim NewRowIndex As Integer
-        Dim success As Boolean
         Try
             MissingModelCodeRows = 0
 
@@ -700,7 +698,6 @@ Partial Public Class ImportfromExcel
             End If
             'Enhancement518
             Dim ComptypefromExcelindex As Integer
-            Dim ComptypefromExcelvalue As String
             For iCount = FirstRowtoImport To oExcelTable.Rows.Count - 1
 
                 strComponentType = String.Empty

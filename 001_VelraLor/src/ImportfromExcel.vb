@@ -2,7 +2,6 @@ Imports Microsoft.Office.Interop
 Imports System.Data.OleDb
 Imports VestLocalization
 Imports System.ComponentModel
-Imports HyDrawDataManger.Common.Utils
 Imports HyDrawLibraryManager_Utility
 Imports System.Windows.Forms
 
