@@ -104,7 +104,6 @@ Partial Public Class ImportfromExcel
         Dim iExistingPartNumber As Integer
         Dim strRowModelCode As String
         Dim ColIndex As Integer
-        Dim strPartNumber As String
 
         Dim iArrIndex1 As Integer
 
@@ -205,7 +204,6 @@ Partial Public Class ImportfromExcel
                         iSelectedModelCodeID = 0
                         iExistingPartNumber = 0
                         strRowModelCode = String.Empty
-                        strPartNumber = String.Empty
                         If dgvModelList.Columns.Contains("ModelCode") Then
                             strRowModelCode = dgvModelList.Rows(dgvRowIndex).Cells("ModelCode").Value
                         End If

@@ -178,7 +178,6 @@ Partial Public Class ImportfromExcel
         IsManufacturerImported = False
         IspartnumberImported = False
 
-        Dim CurrentHydrawPropName As String = String.Empty
         Dim oColumns() As Columns
         ' The array is sized to every row, but hidden rows are skipped. The component-type row
         ' therefore leaves an empty slot at its own index in the saved columns.
@@ -203,7 +202,6 @@ Partial Public Class ImportfromExcel
                     MsgBox(DataGridViewMapProp.Rows(i).Cells(1).Value & " " & resManager.GetString("IsUsedForMultipleColumns"), MsgBoxStyle.OkOnly, MsgCaption)
                     Return False
                 End If
-                CurrentHydrawPropName = DataGridViewMapProp.Rows(i).Cells(1).Value
                 Dim currentPropInternalName As String = DataGridViewMapProp.Rows(i).Cells(1).Tag
                 If currentPropInternalName.Trim.ToUpper = "MODELCODE" Then IsModelCodeImported = True
                 If currentPropInternalName.Trim.ToUpper = "BASEMODEL" Then IsModelFamilyImported = True
@@ -256,7 +254,6 @@ Partial Public Class ImportfromExcel
     ''' <remarks></remarks>
     Private Function IsPropertyAlreadyUsed(ByVal Index As Integer) As Boolean
         If Index = 0 Then Return False
-        Dim ColIndex As Integer = 0
         Dim CurrentHydrawPropName As String = DataGridViewMapProp.Rows(Index).Cells(1).Value
         Dim i As Integer
         For i = 0 To Index - 1
