@@ -92,7 +92,7 @@ Partial Public Class ImportfromExcel
         Dim iRowIndex As Integer
         Dim dgvRowIndex As Integer
         Dim RowComponentType As String
-        Dim iModelCodeID As Integer
+        Dim iResultRowIndex As Integer
         Dim strModelcode As String
         Dim Confirm As MsgBoxResult
         Dim IsUpdated As Boolean
@@ -101,7 +101,7 @@ Partial Public Class ImportfromExcel
         Dim iArrIndex As Integer
 
         Dim iSelectedModelCodeID As Integer
-        Dim iExistingPartNumber As Integer
+        Dim iPartNumberModelCodeID As Integer
         Dim strRowModelCode As String
         Dim ColIndex As Integer
 
@@ -148,7 +148,7 @@ Partial Public Class ImportfromExcel
                 dgvRowIndex = dgvModelList.SelectedRows(iRowIndex).Index
                 ' The result is marked below on this row by its position now; the row's Tag keeps
                 ' its position when the grid was filled, which sorting the grid changes.
-                iModelCodeID = dgvRowIndex
+                iResultRowIndex = dgvRowIndex
 
                 ' Passed by reference as ProcessCancelled; it comes back True when the user
                 ' cancels a warning or required fields are missing, and such rows get no failure
@@ -202,7 +202,7 @@ Partial Public Class ImportfromExcel
                         End If
                     Else
                         iSelectedModelCodeID = 0
-                        iExistingPartNumber = 0
+                        iPartNumberModelCodeID = 0
                         strRowModelCode = String.Empty
                         If dgvModelList.Columns.Contains("ModelCode") Then
                             strRowModelCode = dgvModelList.Rows(dgvRowIndex).Cells("ModelCode").Value
@@ -224,7 +224,7 @@ Partial Public Class ImportfromExcel
                         Next
 
                         isModelCodeExist = mvarComponentData.IsPartNumberExists(strModelcode)
-                        iExistingPartNumber = mvarComponentData.getModelCodeIDbyPartNumber(strModelcode)
+                        iPartNumberModelCodeID = mvarComponentData.getModelCodeIDbyPartNumber(strModelcode)
                         If Not isModelCodeExist Then
                             If chkAddNewModels.Checked Then
                                 ' The code treats 0 as "model code not found". A new model is
@@ -261,7 +261,7 @@ Partial Public Class ImportfromExcel
                                 ' 12 and the part number gives ID 12, so the row updates; if the
                                 ' part number gives 15, the row is listed as linked to a different
                                 ' part number and left alone.
-                                If iSelectedModelCodeID = 0 Or iSelectedModelCodeID = iExistingPartNumber Then
+                                If iSelectedModelCodeID = 0 Or iSelectedModelCodeID = iPartNumberModelCodeID Then
                                     IsUpdated = UpdateModelData(dgvRowIndex,  strModelcode, RowComponentType, FindExistingModelsUsingModelCode, isDataValid)
 
                                     If IsUpdated Then
@@ -281,21 +281,21 @@ Partial Public Class ImportfromExcel
                         If ChkRemoveImportedItems.Checked = True Then
                             ' Hidden rows stay in the grid and come back when
                             ' ChkRemoveImportedItems is unchecked.
-                            dgvModelList.Rows(iModelCodeID).Visible = False
+                            dgvModelList.Rows(iResultRowIndex).Visible = False
                         End If
-                        dgvModelList.Rows(iModelCodeID).Cells(0).Value = My.Resources.GreenTick
+                        dgvModelList.Rows(iResultRowIndex).Cells(0).Value = My.Resources.GreenTick
                         ' Tag 1 marks the row as imported; ChkRemove_CheckedChanged uses it to
                         ' hide or show imported rows.
-                        dgvModelList.Rows(iModelCodeID).Cells(0).Tag = 1
+                        dgvModelList.Rows(iResultRowIndex).Cells(0).Tag = 1
                     ElseIf isDataValid = False Then
-                        dgvModelList.Rows(iModelCodeID).Cells(0).Value = My.Resources.NetErr
-                        dgvModelList.Rows(iModelCodeID).Cells(0).Tag = 0
+                        dgvModelList.Rows(iResultRowIndex).Cells(0).Value = My.Resources.NetErr
+                        dgvModelList.Rows(iResultRowIndex).Cells(0).Tag = 0
                     End If
                 Else
                     ' Empty types were rejected above; this covers a type name that does not exist
                     ' for the current application.
                     MsgBox(resManager.GetString("Componenttype") & " " & RowComponentType & " " & resManager.GetString("DoesnotExistInTheLibrary"), MsgBoxStyle.OkOnly)
-                    dgvModelList.Rows(iModelCodeID).Cells(0).Value = My.Resources.NetErr
+                    dgvModelList.Rows(iResultRowIndex).Cells(0).Value = My.Resources.NetErr
                 End If
                 ' Progress is taken before the row is counted, so with 4 selected rows it shows 0,
                 ' 25, 50 and 75 and is hidden before reaching 100.

@@ -538,11 +538,11 @@ Partial Public Class ImportfromExcel
 
     End Sub
 
-    Private Function IsEmptyRow(ByRef symbolData() As String) As Boolean
+    Private Function IsEmptyRow(ByRef rowData() As String) As Boolean
 
         Dim i As Integer
-        For i = 0 To symbolData.Length - 1
-            If symbolData(i) <> String.Empty Then
+        For i = 0 To rowData.Length - 1
+            If rowData(i) <> String.Empty Then
                 IsEmptyRow = False
                 Exit Function
             End If
