@@ -598,7 +598,6 @@ Partial Public Class ImportfromExcel
     'Enhancement 452
     Private Function FindColumnNameInExcelUsingTag() As String
         Dim ExcelColName As String = String.Empty
-        Dim ColName As String
         Dim propertytag As String = String.Empty
 
         If FindExistingModelsUsingModelCode = True Then
@@ -616,7 +615,7 @@ Partial Public Class ImportfromExcel
                 Return ExcelColName
             End If
         Next
-        Return ColName
+        Return Nothing
     End Function
     Private Function PopulateGridView() As Boolean
         Dim NewRowIndex As Integer
