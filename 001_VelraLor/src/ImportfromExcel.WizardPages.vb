@@ -475,7 +475,6 @@ Partial Public Class ImportfromExcel
 
         ReDim strArrayColumnHeaders(XlRange.Columns.Count - 1)
         Dim iStart As Integer = 1
-        Dim icount As Integer
         Dim i As Integer
         For i = iStart To MaxColNo
             ColumnName = "Column " + ColumnNameFromIndex(i + UsedRangeColStartIndex)
@@ -539,11 +538,11 @@ Partial Public Class ImportfromExcel
 
     End Sub
 
-    Private Function IsEmptyRow(ByRef symbolData() As String) As Boolean
+    Private Function IsEmptyRow(ByRef rowData() As String) As Boolean
 
         Dim i As Integer
-        For i = 0 To symbolData.Length - 1
-            If symbolData(i) <> String.Empty Then
+        For i = 0 To rowData.Length - 1
+            If rowData(i) <> String.Empty Then
                 IsEmptyRow = False
                 Exit Function
             End If
@@ -599,7 +598,6 @@ Partial Public Class ImportfromExcel
     'Enhancement 452
     Private Function FindColumnNameInExcelUsingTag() As String
         Dim ExcelColName As String = String.Empty
-        Dim ColName As String
         Dim propertytag As String = String.Empty
 
         If FindExistingModelsUsingModelCode = True Then
@@ -617,11 +615,10 @@ Partial Public Class ImportfromExcel
                 Return ExcelColName
             End If
         Next
-        Return ColName
+        Return Nothing
     End Function
     Private Function PopulateGridView() As Boolean
         Dim NewRowIndex As Integer
-        Dim success As Boolean
         Try
             MissingModelCodeRows = 0
 
@@ -700,7 +697,6 @@ Partial Public Class ImportfromExcel
             End If
             'Enhancement518
             Dim ComptypefromExcelindex As Integer
-            Dim ComptypefromExcelvalue As String
             For iCount = FirstRowtoImport To oExcelTable.Rows.Count - 1
 
                 strComponentType = String.Empty
