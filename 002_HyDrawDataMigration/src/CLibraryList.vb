@@ -21,7 +21,7 @@ Friend Class CLibraryList
     ''' </summary>
     Private Sub GetLibraryData()
         Dim CurDir As String = String.Empty
-        Dim strDataBaseName, strSymbolLibraryPath, strLibraryId, strLibraryName As String
+        Dim strDataBaseName, strLibraryId, strLibraryName As String
         Dim strRoot As String
         Dim strDataBasePath As Object = String.Empty
         Dim strLibraryPath As String

@@ -61,7 +61,6 @@ Public Class FUpdatePortName
     ''' </summary>
     Private Function validatepath(ByVal LibPath As String) As Boolean
         Dim oCultureInfo As CultureInfo
-        Dim blnStatus As Boolean
         Dim strResult() As String
         Dim strresult1 As String
         Dim strExtension As String

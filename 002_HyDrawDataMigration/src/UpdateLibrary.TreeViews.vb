@@ -3,7 +3,6 @@ Imports System.Data.SqlClient
 Imports System.Windows.Forms
 Imports System.Drawing.Drawing2D
 Imports System.Data
-Imports VestLocalization.VestLocalization
 
 Partial Public Class UpdateLibrary
     Inherits System.Windows.Forms.Form

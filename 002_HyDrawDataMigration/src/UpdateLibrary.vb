@@ -1,20 +1,12 @@
 Imports HyDrawDataManger
 
 Imports System.Security.Cryptography
-Imports CurrentLibraryManager
 Imports Microsoft.VisualBasic.FileIO
-Imports BaseLibraryManager
-Imports MathEngine
-Imports DrawingManager.Base
-Imports DrawingManager.Document
-Imports DrawingManager
-Imports HyDrawLibraryManager_Utility.clsSymbol
 Imports HyDrawSystem
 Imports System.ComponentModel
 Imports System.Data
 Imports System.Data.OleDb
 Imports VestLocalization
-Imports HyDrawDataMigration.xmlcategories
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class UpdateLibrary
     Inherits Form
