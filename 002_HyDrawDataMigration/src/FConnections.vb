@@ -308,21 +308,21 @@ Public Class FConnections
         DestinationDataTable.TableName = "DestinationTableTable"
         DsModels.Tables.Add(SourceDataTable)
         DsModels.Tables.Add(DestinationDataTable)
-        Dim dcParentFora(DsModels.Tables(0).Columns.Count - 1) As DataColumn
+        Dim dcParentColumns(DsModels.Tables(0).Columns.Count - 1) As DataColumn
         Dim i As Integer = 0
         For i = 0 To SourceDataTable.Columns.Count - 1
-            dcParentFora(i) = SourceDataTable.Columns(i)
+            dcParentColumns(i) = SourceDataTable.Columns(i)
             NewAndModifiedComponents.Columns.Add(DsModels.Tables(0).Columns(i).ColumnName, DsModels.Tables(0).Columns(i).DataType)
         Next
-        Dim dcChildAgente(DsModels.Tables(1).Columns.Count - 1) As DataColumn
-        For i = 0 To dcChildAgente.Length - 1
-            dcChildAgente(i) = DestinationDataTable.Columns(i)
+        Dim dcChildColumns(DsModels.Tables(1).Columns.Count - 1) As DataColumn
+        For i = 0 To dcChildColumns.Length - 1
+            dcChildColumns(i) = DestinationDataTable.Columns(i)
         Next
         ' createConstraints is False, so duplicate or unmatched rows in either table do not throw
         ' when the relation is added. Columns paired by position must have the same data type.
-        Dim dsRelacao As New DataRelation(String.Empty, dcParentFora, _
-                          dcChildAgente, False)
-        DsModels.Relations.Add(dsRelacao)
+        Dim ParentRelation As New DataRelation(String.Empty, dcParentColumns, _
+                          dcChildColumns, False)
+        DsModels.Relations.Add(ParentRelation)
 
 
         Dim parentRow As DataRow
@@ -330,7 +330,7 @@ Public Class FConnections
         NewAndModifiedComponents.BeginLoadData()
 
         For Each parentRow In SourceDataTable.Rows
-            childRow = parentRow.GetChildRows(dsRelacao)
+            childRow = parentRow.GetChildRows(ParentRelation)
 
             If (childRow Is Nothing Or childRow.Length = 0) Then
 

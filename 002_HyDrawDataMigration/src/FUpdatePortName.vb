@@ -4,7 +4,7 @@ Imports System.Globalization
 
 ''' <summary>
 ''' Lists libraries from HyDrawData.mdb in the root folder passed to the constructor, so the form
-''' must be created through New(val, val2).
+''' must be created through New(RootFolder, LibrariesPath).
 ''' </summary>
 Public Class FUpdatePortName
     Private strRootFolder As String
@@ -49,10 +49,10 @@ Public Class FUpdatePortName
             End If
         Next
     End Sub
-    Public Sub New(ByVal val As String, val2 As String)
+    Public Sub New(ByVal RootFolder As String, LibrariesPath As String)
         InitializeComponent()
-        strRootFolder = val
-        strlibarriespath = val2
+        strRootFolder = RootFolder
+        strlibarriespath = LibrariesPath
     End Sub
 
     ''' <summary>

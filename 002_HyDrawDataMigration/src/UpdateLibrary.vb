@@ -344,23 +344,23 @@ Partial Public Class UpdateLibrary
         LstViewImages.Clear()
         Dim oImages As New List(Of Image)
         Dim oNames As New List(Of String)
-        Dim imin As Integer = 16
-        Dim imayMax As Integer = 16
+        Dim cellWidth As Integer = 16
+        Dim cellHeight As Integer = 16
         For Each oImageData As ImageData In ImageDataCollection
             If collNodeTage.Contains(oImageData.NodeID) And oImageData.IsUpdated = False And oImageData.IsNewSymbols = IsNew Then
                 Dim image As Image = Image.FromStream(New System.IO.MemoryStream(oImageData.Image))
-                imin = Math.Max(imin, Math.Min(image.Width + 10, 256))
-                imayMax = Math.Max(imayMax, Math.Min(image.Height + 50, 256))
+                cellWidth = Math.Max(cellWidth, Math.Min(image.Width + 10, 256))
+                cellHeight = Math.Max(cellHeight, Math.Min(image.Height + 50, 256))
                 oImages.Add(image)
                 oNames.Add(oImageData.DrawingName)
             End If
         Next
         Dim ImageList As New ImageList
-        ImageList.ImageSize = New Size(imin, imayMax)
+        ImageList.ImageSize = New Size(cellWidth, cellHeight)
         For i As Integer = 0 To oImages.Count - 1
-            Dim bm As New Bitmap(imin, imayMax)
-            Dim y As Double = Math.Min(1, Math.Min(imin / oImages(i).Width, imayMax / oImages(i).Height))
-            Graphics.FromImage(bm).DrawImage(oImages(i), 0, 0, CInt(oImages(i).Width * y), CInt(oImages(i).Height * y))
+            Dim bm As New Bitmap(cellWidth, cellHeight)
+            Dim scale As Double = Math.Min(1, Math.Min(cellWidth / oImages(i).Width, cellHeight / oImages(i).Height))
+            Graphics.FromImage(bm).DrawImage(oImages(i), 0, 0, CInt(oImages(i).Width * scale), CInt(oImages(i).Height * scale))
             ImageList.Images.Add(bm)
             Dim LstVi As New ListViewItem(oNames(i), i)
             LstVi.Tag = oNames(i)
