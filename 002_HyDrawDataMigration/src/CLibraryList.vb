@@ -27,7 +27,7 @@ Friend Class CLibraryList
         Dim strLibraryPath As String
         Dim IsUserData As Boolean
         Dim IsDefaultData As Boolean
-        Dim ContourData As New HyDrawGenData(ostrRootFolder & "\Data", Nothing)
+        Dim oHyDrawGenData As New HyDrawGenData(ostrRootFolder & "\Data", Nothing)
 
         Dim dt As DataTable = GetLibraryDetailsList(SourceDataPath)
         For counter As Integer = 0 To dt.Rows.Count - 1
@@ -57,8 +57,8 @@ Friend Class CLibraryList
 
         dt.Dispose()
         dt = Nothing
-        ContourData.Dispose()
-        ContourData = Nothing
+        oHyDrawGenData.Dispose()
+        oHyDrawGenData = Nothing
     End Sub
 
     ''' <summary>

@@ -141,7 +141,7 @@ Public Class FCADFiles
 
         Dim FileID As Integer = mvrGeometry.GetGeometryId(CADFileName)
         Dim Destination As New AccessDatabase(DestinationDataPath & "\GeometryData.mdb")
-        For Each oLink As DataRow In New AccessDatabase(SourceDataPath & "\GeometryData.mdb").Table("Select CompID from ComponentCADFile where FileID=?", GetModelCodeIDFromCADFileName(CADFileName)).Rows
+        For Each oLink As DataRow In New AccessDatabase(SourceDataPath & "\GeometryData.mdb").Table("Select CompID from ComponentCADFile where FileID=?", GetCADFileIDFromCADFileName(CADFileName)).Rows
             Dim oModel As DataTable = New AccessDatabase(SourceDataPath & "\ComponentData.mdb").Table("Select ModelCode from Components where ModelCodeID=?", CInt(oLink(0)))
             If oModel.Rows.Count > 0 AndAlso mvarComponentData.IsModelCodeExists(oModel.Rows(0)(0).ToString) Then
                 Destination.Execute("Insert into ComponentCADFile(CompID,FileID) Values(?,?)", mvarComponentData.getModelCodeIDbyModelCode(oModel.Rows(0)(0).ToString), FileID)

@@ -346,12 +346,12 @@ Public Class FDocuments
         Dim tempfoldertable As New DataTable
         Dim temptable As New DataTable
         Dim FolderpathTable As DataTable
-        Dim tempDestinationtable As New DataTable
+        Dim tempSourcetable As New DataTable
         Dim temptableDestination As New DataTable
         Dim Componentstable As New DataTable
-        tempDestinationtable = list(PublicModule.SourceDataPath, index)
+        tempSourcetable = list(PublicModule.SourceDataPath, index)
         temptableDestination = list(PublicModule.DestinationDataPath, index)
-        Componentstable = FetchDocumentDataTableFromSourceAndDestination(tempDestinationtable, temptableDestination)
+        Componentstable = FetchDocumentDataTableFromSourceAndDestination(tempSourcetable, temptableDestination)
         If Not Componentstable Is Nothing Then
             If Componentstable.Rows.Count > 0 Then
                 For i As Integer = 0 To Componentstable.Rows.Count - 1
@@ -503,7 +503,7 @@ Public Class FDocuments
                     System.Windows.Forms.Application.DoEvents()
                     System.Windows.Forms.Application.DoEvents()
                     Dim rootfolder As String
-                    Dim ModelCode As String
+                    Dim FileName As String
                     Dim FolderName As String
                     Dim Cnt As Integer = 0
                     Dim Description As String
@@ -518,8 +518,8 @@ Public Class FDocuments
 
                         If Not String.IsNullOrEmpty(Me.DGVCategory.Rows(CurrentRow).Cells(2).Value()) Then
 
-                            ModelCode = Me.DGVCategory.Rows(CurrentRow).Cells(0).Value() 'FileName
-                            Description = Me.GetDescription(ModelCode, PublicModule.SourceDataPath)
+                            FileName = Me.DGVCategory.Rows(CurrentRow).Cells(0).Value()
+                            Description = Me.GetDescription(FileName, PublicModule.SourceDataPath)
                             FolderName = Me.DGVCategory.Rows(CurrentRow).Cells(2).Value 'Folder Name
                             rootfolder = Me.DGVCategory.Rows(CurrentRow).Cells(1).Value
 
@@ -533,11 +533,11 @@ Public Class FDocuments
                                 IsWebFolder = False
                             End If
 
-                            If mvrComponent.isDocumentExists(ModelCode) = False Then
+                            If mvrComponent.isDocumentExists(FileName) = False Then
                                 ' Insert exceptions are caught here, so they never reach the outer
                                 ' handler: the row is marked as failed and the next row is imported.
                                 Try
-                                    PublicModule.mvarComponentData.InsertDocumentsCopy(ModelCode, Description, FolderName, rootfolder, IsWebFolder)
+                                    PublicModule.mvarComponentData.InsertDocumentsCopy(FileName, Description, FolderName, rootfolder, IsWebFolder)
 
                                 Catch ex As Exception
                                     Me.DGVCategory.Rows(CurrentRow).Cells(3).Value = My.Resources.yellow
@@ -548,7 +548,7 @@ Public Class FDocuments
 
                             Else
                                 'update
-                                PublicModule.mvarComponentData.UpdateDocument(ModelCode, ModelCode, Description, FolderName, rootfolder, IsWebFolder)
+                                PublicModule.mvarComponentData.UpdateDocument(FileName, FileName, Description, FolderName, rootfolder, IsWebFolder)
 
                             End If
                             Cnt = Cnt + 1
@@ -776,12 +776,12 @@ Public Class FDocuments
             If Me.BtnSelectAllGrid.Text.ToUpper = PublicModule_New.oresmanager.GetString("SelectAll").ToUpper Then
                 IndexForPopulateListModels = 0
                 Me.DGVCategory.Rows.Clear()
-                Dim tempDestinationtable As New DataTable
-                tempDestinationtable = listAll(PublicModule.SourceDataPath)
+                Dim tempSourcetable As New DataTable
+                tempSourcetable = listAll(PublicModule.SourceDataPath)
                 Dim temptableDestination As New DataTable
                 temptableDestination = listAll(PublicModule.DestinationDataPath)
                 Dim Componentstable As New DataTable
-                Componentstable = FetchAllDocumentDataTableFromSourceAndDestination(tempDestinationtable, temptableDestination)
+                Componentstable = FetchAllDocumentDataTableFromSourceAndDestination(tempSourcetable, temptableDestination)
                 Me.ListAllModels(Componentstable)
                 ' SetItemChecked raises ItemCheck, not SelectedIndexChanged, so this loop does not
                 ' rebuild the grid that was just filled.
@@ -826,12 +826,12 @@ Public Class FDocuments
                     OSelectedCkdItemCollection.Add(oCollectionComponentTag(Me.CompCheckList.Items.IndexOf(Me.CompCheckList.CheckedItems(ckdItems))))
                 Next
 
-                Dim tempDestinationtable As New DataTable
-                tempDestinationtable = Listselected(PublicModule.SourceDataPath)
+                Dim tempSourcetable As New DataTable
+                tempSourcetable = Listselected(PublicModule.SourceDataPath)
                 Dim temptableDestination As New DataTable
                 temptableDestination = Listselected(PublicModule.DestinationDataPath)
                 Dim Componentstable As New DataTable
-                Componentstable = FetchAllDocumentDataTableFromSourceAndDestination(tempDestinationtable, temptableDestination)
+                Componentstable = FetchAllDocumentDataTableFromSourceAndDestination(tempSourcetable, temptableDestination)
                 Me.ListAllModels(Componentstable)
 
             End If

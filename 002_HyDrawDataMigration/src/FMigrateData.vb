@@ -87,7 +87,7 @@ Public Class FMigrateData
             Dim shortText As String = LblTsbDestinationDataPath.Text.Substring(0, 62)
             shortText += "..."
             LblTsbDestinationDataPath.Text = shortText
-            sourceLibrary_tooltip.SetToolTip(LblTsbDestinationDataPath, longText)
+            destinationLibrary_tooltip.SetToolTip(LblTsbDestinationDataPath, longText)
         End If
 
         ' Same rule with a 53-character limit: 50 characters plus "...".
@@ -96,7 +96,7 @@ Public Class FMigrateData
             Dim shortText As String = LblTsbSourceDataPath.Text.Substring(0, 50)
             shortText += "..."
             LblTsbSourceDataPath.Text = shortText
-            destinationLibrary_tooltip.SetToolTip(LblTsbSourceDataPath, longText)
+            sourceLibrary_tooltip.SetToolTip(LblTsbSourceDataPath, longText)
         End If
 
         Label3.Visible = False

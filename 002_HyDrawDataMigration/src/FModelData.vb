@@ -892,7 +892,7 @@ Public Class FModelData
     ''' Symbols".
     ''' </summary>
     Private Sub LinkedToSymbol(ByVal modelcode As String, ByVal DrawingName As String)
-        Dim SymbolID As Integer
+        Dim ModelCodeID As Integer
         Dim LibraryID As Integer
         Dim oGenData As New HyDrawDataManger.HyDrawGenData("", Nothing)
         LibraryID = oGenData.GetLibraryID(CombApp.Text)
@@ -901,8 +901,8 @@ Public Class FModelData
         End If
 
         If LibraryID > 0 Then
-            SymbolID = mvarComponentData.getModelCodeIDbyModelCode(modelcode)
-            mvarComponentData.LinkComponentToSymbol(DrawingName, SymbolID, LibraryID)
+            ModelCodeID = mvarComponentData.getModelCodeIDbyModelCode(modelcode)
+            mvarComponentData.LinkComponentToSymbol(DrawingName, ModelCodeID, LibraryID)
         End If
     End Sub
     ''' <summary>

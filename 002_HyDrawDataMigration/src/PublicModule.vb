@@ -84,7 +84,7 @@ Module PublicModule
     ''' Copies the symbol links of a source model, found by ModelCode, onto the destination model
     ''' whose ModelCodeID is InsertedModelCode.
     ''' </summary>
-    Public Sub ImportSymbolsLinkedToModelData(ByVal modelcodelist As String, ByVal InsertedModelCode As String, ByVal libraryID As Integer)
+    Public Sub ImportSymbolsLinkedToModelData(ByVal modelcode As String, ByVal InsertedModelCode As String, ByVal libraryID As Integer)
         Dim ConStr As String
         Dim cmd As OleDbCommand
         Dim SymbolNameList As New List(Of String)
@@ -94,7 +94,7 @@ Module PublicModule
         oConn.Open()
         Dim sql_Component As String = "Select ModelCodeID from Components where ModelCode=?"
         cmd = New OleDbCommand(sql_Component, oConn)
-        cmd.Parameters.AddWithValue("?", If(modelcodelist, String.Empty))
+        cmd.Parameters.AddWithValue("?", If(modelcode, String.Empty))
         ' ExecuteScalar gives Nothing for an unknown ModelCode, which becomes 0, so the link query
         ' then looks for ModelCodeID 0.
         Dim modelcodeID As Integer = cmd.ExecuteScalar
@@ -588,9 +588,9 @@ Module PublicModule
         Return ModelCodeID
     End Function
     ''' <summary>
-    ''' Returns the CADFiles ID for the file name, not a ModelCodeID, and 0 when the file is absent.
+    ''' Returns the CADFiles ID for the file name, and 0 when the file is absent.
     ''' </summary>
-    Public Function GetModelCodeIDFromCADFileName(ByVal FileName As String) As Integer
+    Public Function GetCADFileIDFromCADFileName(ByVal FileName As String) As Integer
         Dim cmd As OleDbCommand
         Dim ConStr As String = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & SourceDataPath & "\GeometryData.mdb"
         oConn = New OleDbConnection(ConStr)
