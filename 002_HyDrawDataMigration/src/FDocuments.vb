@@ -668,9 +668,9 @@ Public Class FDocuments
             End If
             Dim subFolder As String = FolderSubString
             mvrComponent.AddDocsDescription(CatagoryName)
-            Dim DescriptionId As Integer = CInt(mvrComponent.GetDocsDescriptionId(CatagoryName))
+            Dim DescriptionId As Integer = mvrComponent.GetDocsDescriptionId(CatagoryName)
             mvrComponent.InsertDocsMainFolder(RootPath, IsWebFolder)
-            Dim RootFoldeId As Integer = CInt(mvrComponent.GetDocsMainFolderID(RootPath))
+            Dim RootFoldeId As Integer = mvrComponent.GetDocsMainFolderID(RootPath)
             mvrComponent.InsertDocsSubFolder(subFolder, RootFoldeId)
             mvrComponent.InsertDocuments(FileName, CatagoryName, subFolder, RootPath, IsWebFolder)
         Catch ex As Exception

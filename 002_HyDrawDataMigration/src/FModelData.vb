@@ -92,7 +92,6 @@ Public Class FModelData
             populateCompType()
 
         Catch ex As Exception
-            Dim exp = ex
         End Try
     End Sub
     ''' <summary>
@@ -263,8 +262,6 @@ Public Class FModelData
 
 
         Dim dt As New DataTable
-        dt = Nothing
-        dt = New DataTable
         Using dataAdapter As New OleDbDataAdapter(Query, oConn)
             dataAdapter.Fill(dt)
         End Using
@@ -1009,8 +1006,6 @@ Public Class FModelData
         End If
         Query = Query & " order by ComponentType"
         Dim dt As New DataTable
-        dt = Nothing
-        dt = New DataTable
         Using dataAdapter As New OleDbDataAdapter(Query, oConn)
             ' This is a prefix match: "Val" becomes "Val%". A % or _ typed by the user also acts
             ' as a wildcard.

@@ -50,8 +50,6 @@ Module PublicModule
             oConn.Open()
             Dim ComponentTypeCommand As String = "SELECT ComponentType from ComponentTypes  WHERE ComponentTypeID=" & ComponentTypeID & ""
             Dim ComponentTypetable As DataTable = New DataTable
-            ComponentTypetable = Nothing
-            ComponentTypetable = New DataTable
             Using oradapter As OleDbDataAdapter = New OleDbDataAdapter(ComponentTypeCommand, oConn)
                 oradapter.Fill(ComponentTypetable)
             End Using
@@ -167,8 +165,6 @@ Module PublicModule
         Using oradapter As OleDbDataAdapter = New OleDbDataAdapter(sql_Component, oConn)
             oradapter.Fill(accessorytable)
         End Using
-        Dim wstring As String
-        wstring = String.Empty
         If accessorytable.Rows.Count > 0 Then
             ConStr = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & DestinationDataPath & "\ComponentData.mdb"
             Dim oConnNew As OleDbConnection
@@ -570,8 +566,6 @@ Module PublicModule
     ''' Returns 0 when either step finds nothing.
     ''' </summary>
     Public Function GetModelCodeIDFromDocumentFileName(ByVal FileName As String) As Integer
-        Dim SymbolNameList As New List(Of String)
-        Dim LibraryIDList As New List(Of Integer)
         Dim ConStr As String
         Dim cmd As OleDbCommand
         ConStr = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & SourceDataPath & "\ComponentData.mdb"
