@@ -349,7 +349,7 @@ Public Class FConnections
         DataGridView1.Rows.Clear()
         LblAvailable.Text = "Available" & " " & CombType.Text
     End Sub
-    Private Sub FModelData_Resize(sender As System.Object, e As System.EventArgs) Handles Me.Resize
+    Private Sub FConnections_Resize(sender As System.Object, e As System.EventArgs) Handles Me.Resize
         LabelsLocation()
     End Sub
 

@@ -24,7 +24,7 @@ Public Class FMigrateData
         oresmanager.UpdateFromResourceFile(Me.Controls, Me.Text)
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FMigrateData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'This feature is not compatible with SQLLibrary 
             If PublicModule_New.oUtility.UseSQLLibrary = True Then

@@ -16,7 +16,7 @@ Public Class FUpdatePortName
     Private oTable As New DataTable
 
 
-    Private Sub FSymbolLibrary_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FUpdatePortName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Label3.Visible = False
         populateData()
         ProgressBar1.Minimum = 0

@@ -123,7 +123,7 @@ Partial Public Class UpdateLibrary
     Private IsNewSymbol As Boolean
 
     Private Shared resManager As ResManager
-    Private ServerDataTable As DataTable
+    Private SourceDataTable As DataTable
     Private LocalPAGEDATA As DataTable
     Private NewsymbolDT As New DataTable
     Private ImageDataCollection As New BindingList(Of ImageData)
@@ -230,9 +230,9 @@ Partial Public Class UpdateLibrary
         ExcludeForAnotherNode = 0
         LstViewImages.Clear()
         Me.Cursor = Cursors.WaitCursor
-        ServerDataTable = New LibrariesData(strlibarriespath & "\" & LibraryName & "\MenuData\" & DataBaseName, String.Empty, Nothing).GetNumberOfUpdates()
+        SourceDataTable = New LibrariesData(strlibarriespath & "\" & LibraryName & "\MenuData\" & DataBaseName, String.Empty, Nothing).GetNumberOfUpdates()
         tempMenuDataTable = FetchMenuDataTable(LibraryName)
-        If System.IO.File.Exists(oLibraryPath) Then LocalPAGEDATA = New LibrariesData(oLibraryPath, String.Empty, Nothing).GetNumberOfUpdates() Else LocalPAGEDATA = ServerDataTable.Clone()
+        If System.IO.File.Exists(oLibraryPath) Then LocalPAGEDATA = New LibrariesData(oLibraryPath, String.Empty, Nothing).GetNumberOfUpdates() Else LocalPAGEDATA = SourceDataTable.Clone()
         FetchNewAndModifiedSymbols()
         NumberOfNewAndModifiedSymbols = NewsymbolDT.Rows.Count + ModifiedSymbolDT.Rows.Count
         ImageDataCollection = FetchImages(LibraryName, NewsymbolDT, ModifiedSymbolDT)
@@ -251,9 +251,9 @@ Partial Public Class UpdateLibrary
     ''' copy has another DateModified.
     ''' </summary>
     Private Sub FetchNewAndModifiedSymbols()
-        NewsymbolDT = ServerDataTable.Clone()
-        ModifiedSymbolDT = ServerDataTable.Clone()
-        For Each oRow As DataRow In ServerDataTable.Rows
+        NewsymbolDT = SourceDataTable.Clone()
+        ModifiedSymbolDT = SourceDataTable.Clone()
+        For Each oRow As DataRow In SourceDataTable.Rows
             Dim LocalRows As DataRow() = LocalPAGEDATA.Select("DrawingName='" & oRow("DrawingName") & "'")
             If LocalRows.Length = 0 Then
                 NewsymbolDT.ImportRow(oRow)
