@@ -21,13 +21,13 @@ Friend Class CLibraryList
     ''' </summary>
     Private Sub GetLibraryData()
         Dim CurDir As String = String.Empty
-        Dim strDataBaseName, strSymbolLibraryPath, strLibraryId, strLibraryName As String
+        Dim strDataBaseName, strLibraryId, strLibraryName As String
         Dim strRoot As String
         Dim strDataBasePath As Object = String.Empty
         Dim strLibraryPath As String
         Dim IsUserData As Boolean
         Dim IsDefaultData As Boolean
-        Dim ContourData As New HyDrawGenData(ostrRootFolder & "\Data", Nothing)
+        Dim oHyDrawGenData As New HyDrawGenData(ostrRootFolder & "\Data", Nothing)
 
         Dim dt As DataTable = GetLibraryDetailsList(SourceDataPath)
         For counter As Integer = 0 To dt.Rows.Count - 1
@@ -57,8 +57,8 @@ Friend Class CLibraryList
 
         dt.Dispose()
         dt = Nothing
-        ContourData.Dispose()
-        ContourData = Nothing
+        oHyDrawGenData.Dispose()
+        oHyDrawGenData = Nothing
     End Sub
 
     ''' <summary>

@@ -24,7 +24,7 @@ Public Class FMigrateData
         oresmanager.UpdateFromResourceFile(Me.Controls, Me.Text)
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FMigrateData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             'This feature is not compatible with SQLLibrary 
             If PublicModule_New.oUtility.UseSQLLibrary = True Then
@@ -87,7 +87,7 @@ Public Class FMigrateData
             Dim shortText As String = LblTsbDestinationDataPath.Text.Substring(0, 62)
             shortText += "..."
             LblTsbDestinationDataPath.Text = shortText
-            sourceLibrary_tooltip.SetToolTip(LblTsbDestinationDataPath, longText)
+            destinationLibrary_tooltip.SetToolTip(LblTsbDestinationDataPath, longText)
         End If
 
         ' Same rule with a 53-character limit: 50 characters plus "...".
@@ -96,7 +96,7 @@ Public Class FMigrateData
             Dim shortText As String = LblTsbSourceDataPath.Text.Substring(0, 50)
             shortText += "..."
             LblTsbSourceDataPath.Text = shortText
-            destinationLibrary_tooltip.SetToolTip(LblTsbSourceDataPath, longText)
+            sourceLibrary_tooltip.SetToolTip(LblTsbSourceDataPath, longText)
         End If
 
         Label3.Visible = False

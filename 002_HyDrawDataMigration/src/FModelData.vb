@@ -92,7 +92,6 @@ Public Class FModelData
             populateCompType()
 
         Catch ex As Exception
-            Dim exp = ex
         End Try
     End Sub
     ''' <summary>
@@ -263,8 +262,6 @@ Public Class FModelData
 
 
         Dim dt As New DataTable
-        dt = Nothing
-        dt = New DataTable
         Using dataAdapter As New OleDbDataAdapter(Query, oConn)
             dataAdapter.Fill(dt)
         End Using
@@ -892,7 +889,7 @@ Public Class FModelData
     ''' Symbols".
     ''' </summary>
     Private Sub LinkedToSymbol(ByVal modelcode As String, ByVal DrawingName As String)
-        Dim SymbolID As Integer
+        Dim ModelCodeID As Integer
         Dim LibraryID As Integer
         Dim oGenData As New HyDrawDataManger.HyDrawGenData("", Nothing)
         LibraryID = oGenData.GetLibraryID(CombApp.Text)
@@ -901,8 +898,8 @@ Public Class FModelData
         End If
 
         If LibraryID > 0 Then
-            SymbolID = mvarComponentData.getModelCodeIDbyModelCode(modelcode)
-            mvarComponentData.LinkComponentToSymbol(DrawingName, SymbolID, LibraryID)
+            ModelCodeID = mvarComponentData.getModelCodeIDbyModelCode(modelcode)
+            mvarComponentData.LinkComponentToSymbol(DrawingName, ModelCodeID, LibraryID)
         End If
     End Sub
     ''' <summary>
@@ -1009,8 +1006,6 @@ Public Class FModelData
         End If
         Query = Query & " order by ComponentType"
         Dim dt As New DataTable
-        dt = Nothing
-        dt = New DataTable
         Using dataAdapter As New OleDbDataAdapter(Query, oConn)
             ' This is a prefix match: "Val" becomes "Val%". A % or _ typed by the user also acts
             ' as a wildcard.

@@ -4,7 +4,7 @@ Imports System.Globalization
 
 ''' <summary>
 ''' Lists libraries from HyDrawData.mdb in the root folder passed to the constructor, so the form
-''' must be created through New(val, val2).
+''' must be created through New(RootFolder, LibrariesPath).
 ''' </summary>
 Public Class FUpdatePortName
     Private strRootFolder As String
@@ -16,7 +16,7 @@ Public Class FUpdatePortName
     Private oTable As New DataTable
 
 
-    Private Sub FSymbolLibrary_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FUpdatePortName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Label3.Visible = False
         populateData()
         ProgressBar1.Minimum = 0
@@ -49,10 +49,10 @@ Public Class FUpdatePortName
             End If
         Next
     End Sub
-    Public Sub New(ByVal val As String, val2 As String)
+    Public Sub New(ByVal RootFolder As String, LibrariesPath As String)
         InitializeComponent()
-        strRootFolder = val
-        strlibarriespath = val2
+        strRootFolder = RootFolder
+        strlibarriespath = LibrariesPath
     End Sub
 
     ''' <summary>
@@ -61,7 +61,6 @@ Public Class FUpdatePortName
     ''' </summary>
     Private Function validatepath(ByVal LibPath As String) As Boolean
         Dim oCultureInfo As CultureInfo
-        Dim blnStatus As Boolean
         Dim strResult() As String
         Dim strresult1 As String
         Dim strExtension As String

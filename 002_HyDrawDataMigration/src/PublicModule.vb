@@ -50,8 +50,6 @@ Module PublicModule
             oConn.Open()
             Dim ComponentTypeCommand As String = "SELECT ComponentType from ComponentTypes  WHERE ComponentTypeID=" & ComponentTypeID & ""
             Dim ComponentTypetable As DataTable = New DataTable
-            ComponentTypetable = Nothing
-            ComponentTypetable = New DataTable
             Using oradapter As OleDbDataAdapter = New OleDbDataAdapter(ComponentTypeCommand, oConn)
                 oradapter.Fill(ComponentTypetable)
             End Using
@@ -84,7 +82,7 @@ Module PublicModule
     ''' Copies the symbol links of a source model, found by ModelCode, onto the destination model
     ''' whose ModelCodeID is InsertedModelCode.
     ''' </summary>
-    Public Sub ImportSymbolsLinkedToModelData(ByVal modelcodelist As String, ByVal InsertedModelCode As String, ByVal libraryID As Integer)
+    Public Sub ImportSymbolsLinkedToModelData(ByVal modelcode As String, ByVal InsertedModelCode As String, ByVal libraryID As Integer)
         Dim ConStr As String
         Dim cmd As OleDbCommand
         Dim SymbolNameList As New List(Of String)
@@ -94,7 +92,7 @@ Module PublicModule
         oConn.Open()
         Dim sql_Component As String = "Select ModelCodeID from Components where ModelCode=?"
         cmd = New OleDbCommand(sql_Component, oConn)
-        cmd.Parameters.AddWithValue("?", If(modelcodelist, String.Empty))
+        cmd.Parameters.AddWithValue("?", If(modelcode, String.Empty))
         ' ExecuteScalar gives Nothing for an unknown ModelCode, which becomes 0, so the link query
         ' then looks for ModelCodeID 0.
         Dim modelcodeID As Integer = cmd.ExecuteScalar
@@ -167,8 +165,6 @@ Module PublicModule
         Using oradapter As OleDbDataAdapter = New OleDbDataAdapter(sql_Component, oConn)
             oradapter.Fill(accessorytable)
         End Using
-        Dim wstring As String
-        wstring = String.Empty
         If accessorytable.Rows.Count > 0 Then
             ConStr = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & DestinationDataPath & "\ComponentData.mdb"
             Dim oConnNew As OleDbConnection
@@ -570,8 +566,6 @@ Module PublicModule
     ''' Returns 0 when either step finds nothing.
     ''' </summary>
     Public Function GetModelCodeIDFromDocumentFileName(ByVal FileName As String) As Integer
-        Dim SymbolNameList As New List(Of String)
-        Dim LibraryIDList As New List(Of Integer)
         Dim ConStr As String
         Dim cmd As OleDbCommand
         ConStr = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & SourceDataPath & "\ComponentData.mdb"
@@ -588,9 +582,9 @@ Module PublicModule
         Return ModelCodeID
     End Function
     ''' <summary>
-    ''' Returns the CADFiles ID for the file name, not a ModelCodeID, and 0 when the file is absent.
+    ''' Returns the CADFiles ID for the file name, and 0 when the file is absent.
     ''' </summary>
-    Public Function GetModelCodeIDFromCADFileName(ByVal FileName As String) As Integer
+    Public Function GetCADFileIDFromCADFileName(ByVal FileName As String) As Integer
         Dim cmd As OleDbCommand
         Dim ConStr As String = "Provider=Microsoft.ACE.OLEDB.12.0; Data Source=" & SourceDataPath & "\GeometryData.mdb"
         oConn = New OleDbConnection(ConStr)

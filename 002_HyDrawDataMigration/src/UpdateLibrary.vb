@@ -1,20 +1,12 @@
 Imports HyDrawDataManger
 
 Imports System.Security.Cryptography
-Imports CurrentLibraryManager
 Imports Microsoft.VisualBasic.FileIO
-Imports BaseLibraryManager
-Imports MathEngine
-Imports DrawingManager.Base
-Imports DrawingManager.Document
-Imports DrawingManager
-Imports HyDrawLibraryManager_Utility.clsSymbol
 Imports HyDrawSystem
 Imports System.ComponentModel
 Imports System.Data
 Imports System.Data.OleDb
 Imports VestLocalization
-Imports HyDrawDataMigration.xmlcategories
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class UpdateLibrary
     Inherits Form
@@ -131,7 +123,7 @@ Partial Public Class UpdateLibrary
     Private IsNewSymbol As Boolean
 
     Private Shared resManager As ResManager
-    Private ServerDataTable As DataTable
+    Private SourceDataTable As DataTable
     Private LocalPAGEDATA As DataTable
     Private NewsymbolDT As New DataTable
     Private ImageDataCollection As New BindingList(Of ImageData)
@@ -238,9 +230,9 @@ Partial Public Class UpdateLibrary
         ExcludeForAnotherNode = 0
         LstViewImages.Clear()
         Me.Cursor = Cursors.WaitCursor
-        ServerDataTable = New LibrariesData(strlibarriespath & "\" & LibraryName & "\MenuData\" & DataBaseName, String.Empty, Nothing).GetNumberOfUpdates()
+        SourceDataTable = New LibrariesData(strlibarriespath & "\" & LibraryName & "\MenuData\" & DataBaseName, String.Empty, Nothing).GetNumberOfUpdates()
         tempMenuDataTable = FetchMenuDataTable(LibraryName)
-        If System.IO.File.Exists(oLibraryPath) Then LocalPAGEDATA = New LibrariesData(oLibraryPath, String.Empty, Nothing).GetNumberOfUpdates() Else LocalPAGEDATA = ServerDataTable.Clone()
+        If System.IO.File.Exists(oLibraryPath) Then LocalPAGEDATA = New LibrariesData(oLibraryPath, String.Empty, Nothing).GetNumberOfUpdates() Else LocalPAGEDATA = SourceDataTable.Clone()
         FetchNewAndModifiedSymbols()
         NumberOfNewAndModifiedSymbols = NewsymbolDT.Rows.Count + ModifiedSymbolDT.Rows.Count
         ImageDataCollection = FetchImages(LibraryName, NewsymbolDT, ModifiedSymbolDT)
@@ -259,9 +251,9 @@ Partial Public Class UpdateLibrary
     ''' copy has another DateModified.
     ''' </summary>
     Private Sub FetchNewAndModifiedSymbols()
-        NewsymbolDT = ServerDataTable.Clone()
-        ModifiedSymbolDT = ServerDataTable.Clone()
-        For Each oRow As DataRow In ServerDataTable.Rows
+        NewsymbolDT = SourceDataTable.Clone()
+        ModifiedSymbolDT = SourceDataTable.Clone()
+        For Each oRow As DataRow In SourceDataTable.Rows
             Dim LocalRows As DataRow() = LocalPAGEDATA.Select("DrawingName='" & oRow("DrawingName") & "'")
             If LocalRows.Length = 0 Then
                 NewsymbolDT.ImportRow(oRow)
@@ -352,23 +344,23 @@ Partial Public Class UpdateLibrary
         LstViewImages.Clear()
         Dim oImages As New List(Of Image)
         Dim oNames As New List(Of String)
-        Dim imin As Integer = 16
-        Dim imayMax As Integer = 16
+        Dim cellWidth As Integer = 16
+        Dim cellHeight As Integer = 16
         For Each oImageData As ImageData In ImageDataCollection
             If collNodeTage.Contains(oImageData.NodeID) And oImageData.IsUpdated = False And oImageData.IsNewSymbols = IsNew Then
                 Dim image As Image = Image.FromStream(New System.IO.MemoryStream(oImageData.Image))
-                imin = Math.Max(imin, Math.Min(image.Width + 10, 256))
-                imayMax = Math.Max(imayMax, Math.Min(image.Height + 50, 256))
+                cellWidth = Math.Max(cellWidth, Math.Min(image.Width + 10, 256))
+                cellHeight = Math.Max(cellHeight, Math.Min(image.Height + 50, 256))
                 oImages.Add(image)
                 oNames.Add(oImageData.DrawingName)
             End If
         Next
         Dim ImageList As New ImageList
-        ImageList.ImageSize = New Size(imin, imayMax)
+        ImageList.ImageSize = New Size(cellWidth, cellHeight)
         For i As Integer = 0 To oImages.Count - 1
-            Dim bm As New Bitmap(imin, imayMax)
-            Dim y As Double = Math.Min(1, Math.Min(imin / oImages(i).Width, imayMax / oImages(i).Height))
-            Graphics.FromImage(bm).DrawImage(oImages(i), 0, 0, CInt(oImages(i).Width * y), CInt(oImages(i).Height * y))
+            Dim bm As New Bitmap(cellWidth, cellHeight)
+            Dim scale As Double = Math.Min(1, Math.Min(cellWidth / oImages(i).Width, cellHeight / oImages(i).Height))
+            Graphics.FromImage(bm).DrawImage(oImages(i), 0, 0, CInt(oImages(i).Width * scale), CInt(oImages(i).Height * scale))
             ImageList.Images.Add(bm)
             Dim LstVi As New ListViewItem(oNames(i), i)
             LstVi.Tag = oNames(i)
