@@ -29,7 +29,6 @@ Class CLibraryList
         Dim strAppPath As String = String.Empty
         Dim strDatabaseName As String
         Dim strSymbolPath As String
-        Dim strLibraryPath As String
         Dim strLibraryID As String
         Dim strLibraryName As String
         Dim strDatabasePath As Object = String.Empty

@@ -224,7 +224,6 @@ Partial Public Class UpdateLibrary
     ''' </summary>
     Function CheckUserModifiedSymbolInSelectedSymbols()
         Dim UserModify As Integer = 0
-        Dim Imdata As ImageData
         Dim drName As String
 
         ' CollDrgNames is 1-based and ImageDataCollection is 0-based.

@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.IO.Compression
 Imports VestLocalization
 Imports System.Configuration.ConfigurationManager
-Imports DataTransfer
 Imports System.Threading.Thread
 
 Partial Public Class UpdateLibrary

@@ -1,4 +1,3 @@
-Imports DataManager
 Imports VestLocalization
 Imports System.CodeDom.Compiler
 

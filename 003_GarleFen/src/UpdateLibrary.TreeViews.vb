@@ -1,7 +1,6 @@
 Option Explicit On
 
 Imports System.ServiceModel
-Imports HydrawLibraryManager
 Imports HyDrawDataManger
 Imports Microsoft.VisualBasic.ApplicationServices
 Imports System.ComponentModel
@@ -556,8 +555,6 @@ Partial Public Class UpdateLibrary
     End Sub
     Private Sub TVAdd_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TVAdd.NodeMouseClick
 
-
-        Dim clsSymbols As Object
 
         ' A single click on a folder with children selects it explicitly before its images load.
         If e.Node.Nodes.Count > 0 And e.Clicks = 1 Then

@@ -1,13 +1,6 @@
 Imports System.Data
 Imports System.ComponentModel
-Imports TalreRa.General
-Imports HyDrawLibraryManager
-Imports TalreRa.Hydraw.Interfaces
-Imports TalreRa.Hydraw
-Imports TalreRa.HydrawException
-Imports TalreRa.Logging
 Imports System.Diagnostics
-Imports RenneRo
 Imports GarleFen.My.Resources
 Imports System.IO
 
