@@ -305,7 +305,7 @@ Public Class Compare
     ''' </summary>
     Private Sub GetDrawingNameForPictureboxSymbol(ByVal DrgNamesColl As List(Of String))
 
-        Dim MySationObj As New VestLocalization.ResManager
+        Dim resxMgr As New VestLocalization.ResManager
         Application.DoEvents()
         Dim arDrawingNames(0) As Object
         arDrawingNames(0) = DrgNamesColl(0)
@@ -363,7 +363,7 @@ Public Class Compare
     ''' </summary>
     Public Sub CmpLnkLabelDetails_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles CmpLnkLabelDetails.LinkClicked
         Dim DisplayCompanyString As String
-        Dim oPublicFunctionsOffline As New HyDrawDataManger.ComponentData("", Nothing)
+        Dim oComponentData As New HyDrawDataManger.ComponentData("", Nothing)
         '------------------------------------------------------------------------------------
         'Here oLibrariesData variable is reading the DB from Original library data base for 
         'the information of time created and modified of images populated by the method
@@ -387,7 +387,7 @@ Public Class Compare
                             Dim CompTypeID As String = oLibrariesData.GetComponentTypeID(oCollection(I).DrawingName)
                             ' CompTypeID must be numeric text, because CInt throws on anything
                             ' else.
-                            Dim CompType As String = oPublicFunctionsOffline.GetCompTypeFromCompTypeID(CInt(CompTypeID))
+                            Dim CompType As String = oComponentData.GetCompTypeFromCompTypeID(CInt(CompTypeID))
                             Dim sPath As String = oLibrariesData.GetPath(oCollection(I).DrawingName)
                             Dim DateCreated As DateTime = oLibrariesData.GetDateCreatedOfSelectedItem(oCollection(I).DrawingName)
                             ' The string holds two line breaks, so it is display text for the
@@ -432,7 +432,7 @@ Public Class Compare
                         Dim DateModified As DateTime = oLibrariesData.GetDateModifiedOfSelectedItem(oCollection(I).DrawingName)
                         Dim DrgName As String = oCollection(I).DrawingName & ".dwg"
                         Dim CompTypeID As String = oLibrariesData.GetComponentTypeID(oCollection(I).DrawingName)
-                        Dim CompType As String = oPublicFunctionsOffline.GetCompTypeFromCompTypeID(CInt(CompTypeID))
+                        Dim CompType As String = oComponentData.GetCompTypeFromCompTypeID(CInt(CompTypeID))
                         Dim DateCreated As DateTime = oLibrariesData.GetDateCreatedOfSelectedItem(oCollection(I).DrawingName)
                         Dim sPath As String = oLibrariesData.GetPath(oCollection(I).DrawingName)
                         Dim Sourcedir As String = oUtility.SymbolLibraryPath & "\" & vbNewLine & cLibraryName & "\Symbols\" & sPath & "\" & sPath & "dwg\" & vbNewLine & oCollection(I).DrawingName & ".dwg"
@@ -446,7 +446,7 @@ Public Class Compare
                 Next
             End If
         Next
-        oPublicFunctionsOffline.Dispose()
+        oComponentData.Dispose()
         oLibrariesData.Dispose()
     End Sub
     ''' <summary>
