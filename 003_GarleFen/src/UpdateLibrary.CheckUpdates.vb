@@ -352,19 +352,19 @@ Partial Class UpdateLibrary
 
     Private Sub DeleteNode(node As TreeNode)
         If LstViewImages.Items.Count = 0 Then
-            Dim StrToBeDeletedNode As TreeNode = node
+            Dim nodeToDelete As TreeNode = node
             Try
                 node = node.Parent
-                If Not IsNothing(StrToBeDeletedNode) Then
+                If Not IsNothing(nodeToDelete) Then
                     ' Removed from its parent's nodes: under Mono the tree's own Nodes.Remove takes top nodes only.
-                    StrToBeDeletedNode.Remove()
+                    nodeToDelete.Remove()
                 End If
                 ' The parent goes too only when no other folder is left under it.
                 If Not IsNothing(node) AndAlso node.Nodes.Count = 0 Then Call DeleteNode(node)
             Catch excep As Exception
                 Try
-                    If Not IsNothing(StrToBeDeletedNode) Then
-                        StrToBeDeletedNode.Remove()
+                    If Not IsNothing(nodeToDelete) Then
+                        nodeToDelete.Remove()
                         Exit Sub
                     End If
                 Catch

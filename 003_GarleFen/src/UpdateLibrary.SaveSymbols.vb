@@ -24,15 +24,15 @@ Partial Public Class UpdateLibrary
         Dim uniqueMissingCompTypesElect As New Collection
         Dim indexList As New Collection
         Dim missingType As String
-        Dim compTypeID, rowIndex, i2, tempCompTypeID As Integer
+        Dim compTypeID, applicationID, i2, tempCompTypeID As Integer
         For index As Integer = 0 To PageDataTableWithUpdates.Rows.Count - 1
-            ' rowIndex holds the ApplicationID, not a row position. Values 1, 2 and 3 select the
+            ' The ApplicationID values 1, 2 and 3 select the
             ' hydraulic, pneumatic or electrical type table.
             tempCompTypeID = PageDataTableWithUpdates.Rows(index).Item("ComponentTypeID")
-            rowIndex = PageDataTableWithUpdates.Rows(index).Item("ApplicationID")
+            applicationID = PageDataTableWithUpdates.Rows(index).Item("ApplicationID")
             'To make sure which application is used.
             Try
-                If rowIndex = 1 Then
+                If applicationID = 1 Then
                     ' GetValue(0) throws when no type row matches. The Catch below then skips this
                     ' page row and leaves its ComponentTypeID unchanged.
                     dtReturn = HydComponentTypes.Select("ComponentTypeID=" & tempCompTypeID).GetValue(0)
@@ -46,7 +46,7 @@ Partial Public Class UpdateLibrary
                     ' Trimmed because the name is used as a Collection key and must match across
                     ' both lookups.
                     missingType = missingType.Trim()
-                    compTypeID = oComponentData.GetCompTypeIDFromCompType(missingType, rowIndex)
+                    compTypeID = oComponentData.GetCompTypeIDFromCompType(missingType, applicationID)
                     ' 0 means the name has no local component type.
                     If compTypeID = 0 Then
                         If Not (AssignedComponnentTypesHyd.Contains(missingType)) Then
@@ -68,7 +68,7 @@ Partial Public Class UpdateLibrary
                             PageDataTableWithUpdates.Rows(index).Item("ComponentTypeID") = compTypeID
                         End If
                     End If
-                ElseIf rowIndex = 2 Then
+                ElseIf applicationID = 2 Then
                     dtReturn = PneumComponentTypes.Select("ComponentTypeID=" & tempCompTypeID).GetValue(0)
                     If oUtility.Language = "it-IT" Then
                         missingType = dtReturn.Item("ComponentType_IT")
@@ -76,7 +76,7 @@ Partial Public Class UpdateLibrary
                         missingType = dtReturn.Item("ComponentType")
                     End If
                     missingType = missingType.Trim()
-                    compTypeID = oComponentData.GetCompTypeIDFromCompType(missingType, rowIndex)
+                    compTypeID = oComponentData.GetCompTypeIDFromCompType(missingType, applicationID)
                     If compTypeID = 0 Then
                         If Not (AssignedComponnentTypesPneum.Contains(missingType)) Then
                             If Not (uniqueMissingCompTypesPneum.Contains(missingType)) Then
@@ -91,7 +91,7 @@ Partial Public Class UpdateLibrary
                             PageDataTableWithUpdates.Rows(index).Item("ComponentTypeID") = compTypeID
                         End If
                     End If
-                ElseIf rowIndex = 3 Then
+                ElseIf applicationID = 3 Then
                     dtReturn = ElectComponentTypes.Select("ComponentTypeID=" & tempCompTypeID).GetValue(0)
                     If oUtility.Language = "it-IT" Then
                         missingType = dtReturn.Item("ComponentType_IT")
@@ -99,7 +99,7 @@ Partial Public Class UpdateLibrary
                         missingType = dtReturn.Item("ComponentType")
                     End If
                     missingType = missingType.Trim()
-                    compTypeID = oComponentData.GetCompTypeIDFromCompType(missingType, rowIndex)
+                    compTypeID = oComponentData.GetCompTypeIDFromCompType(missingType, applicationID)
                     If compTypeID = 0 Then
                         If Not (AssignedComponnentTypesElect.Contains(missingType)) Then
                             If Not (uniqueMissingCompTypesElect.Contains(missingType)) Then
@@ -479,8 +479,8 @@ Partial Public Class UpdateLibrary
                                                                            Order By row.Item("SortOrder") Descending
                         If SearchRows.Count > 0 Then
                             tempDataRow = SearchRows.First
-                            Dim DirectOrNot As String = tempDataRow("FolderID").ToString
-                            SortOrder = oLibraryData.GetMenuSortOrder(oLibraryData.GetNodeIdFromMenuData(DirectOrNot))
+                            Dim siblingFolderId As String = tempDataRow("FolderID").ToString
+                            SortOrder = oLibraryData.GetMenuSortOrder(oLibraryData.GetNodeIdFromMenuData(siblingFolderId))
                             ' The new folder goes directly after that sibling's local position.
                             ' For example, a sibling at local order 5 puts the new folder at 6.
                             oLibraryData.MakeSpaceForMenuBelow(SortOrder, ParentId)

@@ -178,11 +178,11 @@ Partial Public Class UpdateLibrary
 
     ''' <summary>
     ''' Column names must match tempMenuDataTable, because ImportRow fills only columns whose names
-    ''' match. The type comes from the name string, so SortOrder1 actually holds IsStackable.
+    ''' match. The type comes from the name string.
     ''' </summary>
     Private Sub DesigntmpTableTreeVw()
         tmpTableForTreeVw = New DataTable("tmpTableForTreeVw")
-        Dim NodeID1, NodeName1, ParentID1, SortOrder1 As DataColumn
+        Dim NodeID1, NodeName1, ParentID1, IsStackable1 As DataColumn
         NodeID1 = Nothing
         CreateColumnsInDataTable(NodeID1, "NodeID", "System.Int32", tmpTableForTreeVw)
 
@@ -194,15 +194,15 @@ Partial Public Class UpdateLibrary
 
         CreateColumnsInDataTable(ParentID1, "ParentID", "System.Int32", tmpTableForTreeVw)
 
-        SortOrder1 = Nothing
+        IsStackable1 = Nothing
 
-        CreateColumnsInDataTable(SortOrder1, "IsStackable", "System.String", tmpTableForTreeVw)
-        Dim tmp1 As DataColumn = Nothing
+        CreateColumnsInDataTable(IsStackable1, "IsStackable", "System.String", tmpTableForTreeVw)
+        Dim SortOrder1 As DataColumn = Nothing
 
-        CreateColumnsInDataTable(tmp1, "SortOrder", "System.Int32", tmpTableForTreeVw)
-        Dim tmp3 As DataColumn = Nothing
+        CreateColumnsInDataTable(SortOrder1, "SortOrder", "System.Int32", tmpTableForTreeVw)
+        Dim FolderID1 As DataColumn = Nothing
 
-        CreateColumnsInDataTable(tmp3, "FolderID", "System.Guid", tmpTableForTreeVw)
+        CreateColumnsInDataTable(FolderID1, "FolderID", "System.Guid", tmpTableForTreeVw)
     End Sub
 
     ''' <summary>
