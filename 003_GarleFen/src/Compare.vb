@@ -309,7 +309,6 @@ Public Class Compare
         Application.DoEvents()
         Dim arDrawingNames(0) As Object
         arDrawingNames(0) = DrgNamesColl(0)
-        Dim REt As Integer = 1
 
         Dim VisioFilesDataCol As New ComponentModel.BindingList(Of HyDrawDataService.VisioFilesData)
         Dim oPublicFunctions As New PublicFunctions

@@ -440,7 +440,6 @@ Partial Class UpdateLibrary
     Private Sub CompareSelectedSymbol_Click(sender As System.Object, e As System.EventArgs) Handles CompareSelectedSymbol.Click
         RepCount = 0
         Dim ObjcompData As New HyDrawDataManger.ComponentData("", Nothing)
-        Dim oImageData As New GarleFen.HyDrawDataService.ImageData
         Dim Symbol As String = LstViewImages.Items(LstViewImages.FocusedItem.Index).Name
         Dim ListSymbolDataObj As New List(Of GarleFen.HyDrawDataService.ImageData)
 

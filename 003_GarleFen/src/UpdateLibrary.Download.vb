@@ -684,8 +684,6 @@ Partial Public Class UpdateLibrary
     End Function
 
     Private Sub AddTagToUserModifiedSymbols(ByRef ImagedataUser As ImageData)
-        Dim k As Integer = 0
-
         For j As Integer = 0 To LocalPAGEDATA.Rows.Count - 1
             ' DBNull.Equals returns False for a string, so the Not(...) part is True for a null
             ' ModifiedBy. The IsDBNull test is what keeps null rows out. Only the three listed
@@ -694,7 +692,6 @@ Partial Public Class UpdateLibrary
             Or LocalPAGEDATA.Rows(j).Item("ModifiedBy").Equals("Vest") _
             Or LocalPAGEDATA.Rows(j).Item("ModifiedBy").Equals("vest")) _
             AndAlso IsDBNull(LocalPAGEDATA.Rows(j).Item("ModifiedBy")) = False Then
-                k = k + 1
                 ' Column 0 of LocalPAGEDATA is compared as the drawing name.
                 If ImagedataUser.DrawingName = LocalPAGEDATA.Rows(j).Item(0) Then
                     ImagedataUser.IsUserModify = True
@@ -709,7 +706,6 @@ Partial Public Class UpdateLibrary
         For i As Integer = 0 To ImageDataCollection.Count - 1
             If ImageDataCollection(i).IsUserModify = True Then
 
-                Dim imgarr As Byte() = ImageDataCollection(i).Image
                 Dim ImgDrwName As String = ImageDataCollection.Item(i).DrawingName
 
                 ' Removes every list item with this name. ImageDataCollection itself is left

@@ -56,7 +56,6 @@ Partial Public Class UpdateLibrary
             Try
                 For index As Integer = 0 To ImageDataCollection.Count - 1
                     Dim ImageData As HyDrawDataService.ImageData = ImageDataCollection(index)
-                    Dim str As String = ImageDataCollection(index).DrawingName
                     'add thid fun for AR-6626  not showing full image.
                     AddTagToUserModifiedSymbols(ImageData)
                     Dim FoundFlag As Boolean = False
@@ -431,11 +430,9 @@ Partial Public Class UpdateLibrary
             Dim resManager As VestLocalization.ResManager = New VestLocalization.ResManager
             System.Windows.Forms.Application.DoEvents()
 
-            Dim cnt As Integer
             Dim list As Object()
             list = New Object(0) {}
             list(0) = DrgNamesColl.Item(0)
-            cnt = 1
             Dim vcoll As BindingList(Of HyDrawDataService.VisioFilesData) = New BindingList(Of HyDrawDataService.VisioFilesData)
             Try
                 ' The modified-symbol operations serve the modified tab (1), the new-symbol ones the new tab.

@@ -59,7 +59,6 @@ TVAdd.DrawNode
                 Dim nodeFont As Font = e.Node.NodeFont
                 If nodeFont Is Nothing Then nodeFont = TVAdd.Font
                 Dim Clr As Brush = SystemBrushes.WindowText
-                Dim nodecolor As Color = Color.Red
                 Dim r As Rectangle = Rect
                 ' Text width is node width plus 95, then 6 more on each side. Example: a selected
                 ' node 60 wide gives 65 + 95 = 160, inflated to 172, starting 6 left of the node.
@@ -129,7 +128,6 @@ TVModify.DrawNode
                 Dim nodeFont As Font = e.Node.NodeFont
                 If nodeFont Is Nothing Then nodeFont = TVAdd.Font
                 Dim Clr As Brush = SystemBrushes.WindowText
-                Dim nodecolor As Color = Color.Red
                 Dim r As Rectangle = Rect
                 r.Width = r.Width + 95
                 e.Graphics.DrawString(e.Node.Text, nodeFont, Clr, Rectangle.Inflate(r, 6, 0))
