@@ -29,10 +29,10 @@ Partial Class UpdateLibrary
 
         End Try
         FinalDt.BeginLoadData()
-        Dim ServerRow() As DataRow
+        Dim ClientRows() As DataRow
         For Each parentrow As DataRow In ServerDT.Rows
-            ServerRow = parentrow.GetChildRows(Relation)
-            If ServerRow Is Nothing Or ServerRow.Length = 0 Then
+            ClientRows = parentrow.GetChildRows(Relation)
+            If ClientRows Is Nothing Or ClientRows.Length = 0 Then
                 FinalDt.LoadDataRow(parentrow.ItemArray(), True)
             End If
         Next
@@ -58,10 +58,10 @@ Partial Class UpdateLibrary
         Relation = New DataRelation(String.Empty, ServerdColumns(0), ClientColumns(0), False)
         joinDS.Relations.Add(Relation)
         FinalDt.BeginLoadData()
-        Dim ServerRow() As DataRow
+        Dim ClientRows() As DataRow
         For Each parentrow As DataRow In ServerDT.Rows
-            ServerRow = parentrow.GetChildRows(Relation)
-            If ServerRow Is Nothing Or ServerRow.Length = 0 Then
+            ClientRows = parentrow.GetChildRows(Relation)
+            If ClientRows Is Nothing Or ClientRows.Length = 0 Then
                 FinalDt.LoadDataRow(parentrow.ItemArray(), True)
             End If
         Next
