@@ -45,8 +45,8 @@ Partial Public Class UpdateLibrary
             LstViewImages.OwnerDraw = False
             Dim imax As Integer
             Dim iMay As Integer
-            Dim imin As Integer = 16
-            Dim imayMax As Integer = 16
+            Dim cellWidth As Integer = 16
+            Dim cellHeight As Integer = 16
             imax = 0
             iMay = 0
             ImageList = New ImageList
@@ -80,8 +80,8 @@ Partial Public Class UpdateLibrary
 
                             ' The cell size starts at 16x16 and only grows, so it stays 16x16 when
                             ' no image matches or every image fails to decode.
-                            If imax > imin Then imin = imax
-                            If iMay > imayMax Then imayMax = iMay
+                            If imax > cellWidth Then cellWidth = imax
+                            If iMay > cellHeight Then cellHeight = iMay
                         Catch ex As Exception
                             Continue For
                         End Try
@@ -93,7 +93,7 @@ Partial Public Class UpdateLibrary
 
                 ' ImageList.ImageSize is set before any image is added, because changing it later
                 ' clears the images the list already holds.
-                ImageList.ImageSize = New Size(imin, imayMax)
+                ImageList.ImageSize = New Size(cellWidth, cellHeight)
                 For index As Integer = 0 To ImageDataCollection.Count - 1
                     Dim ImageData As HyDrawDataService.ImageData = ImageDataCollection(index)
                     'add this fun for AR-6626  not showing full image.
@@ -116,9 +116,9 @@ Partial Public Class UpdateLibrary
 
                                 Dim bm As Bitmap
                                 Dim g As Graphics
-                                bm = New Bitmap(imin, imayMax)
+                                bm = New Bitmap(cellWidth, cellHeight)
                                 g = Graphics.FromImage(bm)
-                                If image.Width <= imin And image.Height <= imayMax Then
+                                If image.Width <= cellWidth And image.Height <= cellHeight Then
                                     g.DrawImage(image, 0, 0)
                                     ' The edit icon is drawn after the symbol so it sits on top,
                                     ' 20 px in from the right edge.
@@ -128,10 +128,10 @@ Partial Public Class UpdateLibrary
                                     ' ratios, so the aspect ratio is kept. For example, a 400x200
                                     ' image in a 256x170 cell gives min(0.64, 0.85) = 0.64 and is
                                     ' drawn at 255x127.
-                                    Dim y As Double = imin / image.Width 'Make width Fit
+                                    Dim y As Double = cellWidth / image.Width 'Make width Fit
 
-                                    If y > (imayMax / image.Height) Then
-                                        y = imayMax / image.Height
+                                    If y > (cellHeight / image.Height) Then
+                                        y = cellHeight / image.Height
                                     End If
                                     g.DrawImage(image, 0, 0, CInt(image.Width * y) - 1, CInt(image.Height * y) - 1)
                                     g.DrawImage(im, bm.Width - 20, 0)
@@ -163,15 +163,15 @@ Partial Public Class UpdateLibrary
 
                                 Dim bm As Bitmap
                                 Dim g As Graphics
-                                bm = New Bitmap(imin, imayMax)
+                                bm = New Bitmap(cellWidth, cellHeight)
                                 g = Graphics.FromImage(bm)
-                                If image.Width <= imin And image.Height <= imayMax Then
+                                If image.Width <= cellWidth And image.Height <= cellHeight Then
                                     g.DrawImage(image, 0, 0)
                                 Else
-                                    Dim y As Double = imin / image.Width 'Make width Fit
+                                    Dim y As Double = cellWidth / image.Width 'Make width Fit
 
-                                    If y > (imayMax / image.Height) Then
-                                        y = imayMax / image.Height
+                                    If y > (cellHeight / image.Height) Then
+                                        y = cellHeight / image.Height
                                     End If
                                     g.DrawImage(image, 0, 0, CInt(image.Width * y) - 1, CInt(image.Height * y) - 1)
                                 End If
