@@ -26,7 +26,6 @@ Class CLibraryList
     ''' Copies each LibraryDetails row into the next slot, in table order.
     ''' </summary>
     Private Sub GetLibraryData()
-        Dim strAppPath As String = String.Empty
         Dim strDatabaseName As String
         Dim strSymbolPath As String
         Dim strLibraryID As String

@@ -195,8 +195,6 @@ Public Class PublicFunctions
     ''' before Open so the settings are in place when the channel connects.
     ''' </summary>
     Public Sub ProxyChecking()
-        Dim ReadError As String = ""
-        Dim ProxyServer As String = ""
         Dim ProxyAddress As String = ""
         Dim ProxyPort As String = ""
         Dim ProxyUserName As String = ""

@@ -108,7 +108,6 @@ Partial Public Class UpdateLibrary
         Dim i As Short
         Dim strLibraryName As String = String.Empty
         Dim strDatabasePath As String
-        Dim strLibraryPath As String = String.Empty
 
         strDatabasePath = ""
 
