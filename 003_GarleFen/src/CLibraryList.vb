@@ -26,10 +26,8 @@ Class CLibraryList
     ''' Copies each LibraryDetails row into the next slot, in table order.
     ''' </summary>
     Private Sub GetLibraryData()
-        Dim strAppPath As String = String.Empty
         Dim strDatabaseName As String
         Dim strSymbolPath As String
-        Dim strLibraryPath As String
         Dim strLibraryID As String
         Dim strLibraryName As String
         Dim strDatabasePath As Object = String.Empty

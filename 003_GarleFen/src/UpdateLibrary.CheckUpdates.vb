@@ -29,10 +29,10 @@ Partial Class UpdateLibrary
 
         End Try
         FinalDt.BeginLoadData()
-        Dim ServerRow() As DataRow
+        Dim ClientRows() As DataRow
         For Each parentrow As DataRow In ServerDT.Rows
-            ServerRow = parentrow.GetChildRows(Relation)
-            If ServerRow Is Nothing Or ServerRow.Length = 0 Then
+            ClientRows = parentrow.GetChildRows(Relation)
+            If ClientRows Is Nothing Or ClientRows.Length = 0 Then
                 FinalDt.LoadDataRow(parentrow.ItemArray(), True)
             End If
         Next
@@ -58,10 +58,10 @@ Partial Class UpdateLibrary
         Relation = New DataRelation(String.Empty, ServerdColumns(0), ClientColumns(0), False)
         joinDS.Relations.Add(Relation)
         FinalDt.BeginLoadData()
-        Dim ServerRow() As DataRow
+        Dim ClientRows() As DataRow
         For Each parentrow As DataRow In ServerDT.Rows
-            ServerRow = parentrow.GetChildRows(Relation)
-            If ServerRow Is Nothing Or ServerRow.Length = 0 Then
+            ClientRows = parentrow.GetChildRows(Relation)
+            If ClientRows Is Nothing Or ClientRows.Length = 0 Then
                 FinalDt.LoadDataRow(parentrow.ItemArray(), True)
             End If
         Next
@@ -352,19 +352,19 @@ Partial Class UpdateLibrary
 
     Private Sub DeleteNode(node As TreeNode)
         If LstViewImages.Items.Count = 0 Then
-            Dim StrToBeDeletedNode As TreeNode = node
+            Dim nodeToDelete As TreeNode = node
             Try
                 node = node.Parent
-                If Not IsNothing(StrToBeDeletedNode) Then
+                If Not IsNothing(nodeToDelete) Then
                     ' Removed from its parent's nodes: under Mono the tree's own Nodes.Remove takes top nodes only.
-                    StrToBeDeletedNode.Remove()
+                    nodeToDelete.Remove()
                 End If
                 ' The parent goes too only when no other folder is left under it.
                 If Not IsNothing(node) AndAlso node.Nodes.Count = 0 Then Call DeleteNode(node)
             Catch excep As Exception
                 Try
-                    If Not IsNothing(StrToBeDeletedNode) Then
-                        StrToBeDeletedNode.Remove()
+                    If Not IsNothing(nodeToDelete) Then
+                        nodeToDelete.Remove()
                         Exit Sub
                     End If
                 Catch
@@ -440,7 +440,6 @@ Partial Class UpdateLibrary
     Private Sub CompareSelectedSymbol_Click(sender As System.Object, e As System.EventArgs) Handles CompareSelectedSymbol.Click
         RepCount = 0
         Dim ObjcompData As New HyDrawDataManger.ComponentData("", Nothing)
-        Dim oImageData As New GarleFen.HyDrawDataService.ImageData
         Dim Symbol As String = LstViewImages.Items(LstViewImages.FocusedItem.Index).Name
         Dim ListSymbolDataObj As New List(Of GarleFen.HyDrawDataService.ImageData)
 
